@@ -1,0 +1,8 @@
+using System;
+
+namespace Cyralor.Framework
+{
+    [AttributeUsage(AttributeTargets.Field)]
+    public class PersistAttribute : Attribute
+    {}
+}

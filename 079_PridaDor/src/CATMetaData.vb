@@ -1,0 +1,377 @@
+''' <summary>
+''' This template writes a single class, CATMetaData, whose lookups read only the metadata rows
+''' loaded once in its constructor.
+''' </summary>
+Public Class Template
+
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Each Write call appends text and each WriteLine ends a line, so the order of the calls
+    ''' is exactly the order of the generated source. Splitting a generated line across several
+    ''' Write calls only works because nothing is written in between.
+    ''' </summary>
+    Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerADO.SchemaGenerator)
+        ' Adding 20 spaces before taking 20 characters keeps the Substring from throwing on a
+        ' short name, and it pads the name to the width of the "By" column. Names longer than
+        ' 20 characters are cut to 20.
+        Dim PaddedUserName As String = Generator.Parameters("UserName") & "                    "
+        PaddedUserName = PaddedUserName.Substring(0, 20)
+        Generator.WriteLine("' ===============================================================================")
+        Generator.WriteLine("' Class Name:   CATMetaData")
+        Generator.WriteLine("'")
+        Generator.Write("' Project Name: ")
+        Generator.Write(Generator.Parameters("SystemDescription"))
+        Generator.WriteLine("")
+        Generator.WriteLine("'")
+        Generator.WriteLine("' Description:  Framework Meta Data support class")
+        Generator.WriteLine("' ===============================================================================")
+        Generator.WriteLine("'")
+        Generator.WriteLine("' Date         Build#  By                   Modifications")
+        Generator.WriteLine("' ===============================================================================")
+        Generator.Write("' ")
+        ' The date is written as day, abbreviated month name and four-digit year. The month
+        ' name follows the current culture of the machine that runs the wizard.
+        Generator.Write(DateTime.Today.ToString("dd-MMM-yyyy"))
+        ' This gap fills the Build# column, which the initial entry leaves empty.
+        Generator.Write("          ")
+        Generator.Write(PaddedUserName)
+        Generator.WriteLine(" Initial release")
+        Generator.WriteLine("'")
+        Generator.WriteLine("' ===============================================================================")
+        ' Each Imports line ends with a trailing space, which is harmless in the generated
+        ' file. The project namespace and its BL and DL sub-namespaces are imported so that
+        ' the business classes and entities can be used unqualified.
+        Generator.WriteLine("Imports System ")
+        Generator.WriteLine("Imports System.Collections ")
+        Generator.Write("Imports ")
+        Generator.Write(Generator.Parameters("Namespace"))
+        Generator.WriteLine(" ")
+        Generator.Write("Imports ")
+        Generator.Write(Generator.Parameters("Namespace"))
+        Generator.Write(".")
+        Generator.Write(Generator.Parameters("BLNamespace"))
+        Generator.WriteLine(" ")
+        Generator.Write("Imports ")
+        Generator.Write(Generator.Parameters("Namespace"))
+        Generator.Write(".")
+        Generator.Write(Generator.Parameters("DLNamespace"))
+        Generator.WriteLine(" ")
+        Generator.WriteLine("Imports Cyralor.Framework ")
+        Generator.Write("Namespace ")
+        Generator.Write(Generator.Parameters("Namespace"))
+        Generator.WriteLine(" ")
+        Generator.WriteLine("")
+        Generator.WriteLine(" Public Class CATMetaData ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Sub New(ByVal TableName As String) ")
+        Generator.WriteLine("     Try ")
+        ' The same filter, made of table, project and connection name with each value passed
+        ' through EncodeSql, is reused for both the table load and the column load. Column
+        ' rows are therefore limited to this table as well.
+        Generator.WriteLine("       Dim WhereClause As String = ""TableName = '"" + StringHandling.EncodeSql(TableName) + ""'"" ")
+        Generator.WriteLine("       WhereClause += "" AND ProjectName = '"" + StringHandling.EncodeSql(Settings.ProjectName) + ""'"" ")
+        Generator.WriteLine("       WhereClause += "" AND ConnectionName = '"" + StringHandling.EncodeSql(Settings.ConnectionName) + ""'"" ")
+        ' The table list must be filled before any Get method runs, because the lookups read
+        ' these lists directly. A load failure is rethrown, so no instance is created with
+        ' empty lists.
+        Generator.WriteLine("       TableAttributesList = CATMetadataTableBusiness.LoadAll(""ConnectionString"", WhereClause) ")
+        Generator.WriteLine("       ColumnAttributesList = CATMetadataColumnBusiness.LoadAll(""ConnectionString"", WhereClause) ")
+        Generator.WriteLine("     Catch ex As Exception ")
+        Generator.WriteLine("       Throw ex ")
+        Generator.WriteLine("     End Try ")
+        Generator.WriteLine("   End Sub ")
+        ' The constructor is the only place these lists are assigned.
+        Generator.WriteLine("   Private ColumnAttributesList As ArrayList ")
+        Generator.WriteLine("   Private TableAttributesList As ArrayList ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetItemAttribute(ByVal AttributeType As String, ByVal ColumnName As String) As String ")
+        ' The plain overload uses "" as the default, so callers get "" and never Nothing when
+        ' the attribute is missing.
+        Generator.WriteLine("     Return GetItemAttribute(AttributeType, ColumnName, """") ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetItemAttribute(ByVal AttributeType As String, ByVal ColumnName As String, ByVal DefaultValue As String) As String ")
+        Generator.WriteLine("     Dim ParameterValue As String = DefaultValue ")
+        Generator.WriteLine("     Try ")
+        ' The default is used in two cases: when the lookup throws, and when no entry matched
+        ' (Nothing). A matched empty string is returned as "" and does not fall back to the
+        ' default.
+        Generator.WriteLine("       ParameterValue = GetAttributeValue(""Column"", AttributeType, ColumnName) ")
+        Generator.WriteLine("     Catch ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("     End Try ")
+        Generator.WriteLine("     If ParameterValue Is Nothing Then ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("     End If ")
+        ' A non-empty Description value gets a trailing colon, and this includes a non-empty
+        ' DefaultValue. "Name" becomes "Name:", "Name:" stays as it is, and "" is left empty.
+        Generator.WriteLine("     If AttributeType = ""Description"" Then ")
+        Generator.WriteLine("       If Not (ParameterValue.Length = 0) AndAlso Not (ParameterValue.Substring(ParameterValue.Length - 1, 1) = "":"") Then ")
+        Generator.WriteLine("         ParameterValue += "":"" ")
+        Generator.WriteLine("       End If ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterValue ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetItemAttributeBoolean(ByVal AttributeType As String, ByVal ColumnName As String) As Boolean ")
+        ' The plain overload defaults to False when the attribute is missing.
+        Generator.WriteLine("     Return GetItemAttributeBoolean(AttributeType, ColumnName, False) ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetItemAttributeBoolean(ByVal AttributeType As String, ByVal ColumnName As String, ByVal DefaultValue As Boolean) As Boolean ")
+        Generator.WriteLine("     Dim ParameterValue As Boolean = DefaultValue ")
+        Generator.WriteLine("     Dim ParameterValueString As String = Nothing ")
+        Generator.WriteLine("     Try ")
+        Generator.WriteLine("       ParameterValueString = GetAttributeValue(""Column"", AttributeType, ColumnName) ")
+        Generator.WriteLine("     Catch ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("       Return ParameterValue ")
+        Generator.WriteLine("     End Try ")
+        Generator.WriteLine("     If ParameterValueString Is Nothing Then ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("       Return ParameterValue ")
+        Generator.WriteLine("     End If ")
+        ' Only "TRUE" in any letter case yields True. Any other stored value, such as "1",
+        ' "yes" or "", yields False rather than the default. The default applies only when the
+        ' entry is absent or the lookup fails.
+        Generator.WriteLine("     If ParameterValueString.ToUpper = ""TRUE"" Then ")
+        Generator.WriteLine("       ParameterValue = True ")
+        Generator.WriteLine("     Else ")
+        Generator.WriteLine("       ParameterValue = False ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterValue ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        ' This returns True for any matched entry, even one whose value is the empty string.
+        ' It returns False only when there is no match or the lookup throws.
+        Generator.WriteLine("   Public Function ItemAttributeExists(ByVal AttributeType As String, ByVal ColumnName As String) As Boolean ")
+        Generator.WriteLine("     Dim ParameterExists As Boolean = False ")
+        Generator.WriteLine("     Dim ParameterValue As String = Nothing ")
+        Generator.WriteLine("     Try ")
+        Generator.WriteLine("       ParameterValue = GetAttributeValue(""Column"", AttributeType, ColumnName) ")
+        Generator.WriteLine("     Catch ")
+        Generator.WriteLine("       ParameterExists = False ")
+        Generator.WriteLine("       Return ParameterExists ")
+        Generator.WriteLine("     End Try ")
+        Generator.WriteLine("     If ParameterValue Is Nothing Then ")
+        Generator.WriteLine("       ParameterExists = False ")
+        Generator.WriteLine("     Else ")
+        Generator.WriteLine("       ParameterExists = True ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterExists ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetObjectAttribute(ByVal AttributeName As String) As String ")
+        Generator.WriteLine("     Return GetObjectAttribute(AttributeName, """") ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetObjectAttribute(ByVal AttributeName As String, ByVal DefaultValue As String) As String ")
+        Generator.WriteLine("     Dim ParameterValue As String = DefaultValue ")
+        Generator.WriteLine("     Try ")
+        ' Table scope ignores the column argument, so "" is passed only to fill the parameter.
+        Generator.WriteLine("       ParameterValue = GetAttributeValue(""Table"", AttributeName, """") ")
+        Generator.WriteLine("     Catch ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("     End Try ")
+        Generator.WriteLine("     If ParameterValue Is Nothing Then ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterValue ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetObjectAttributeBoolean(ByVal AttributeName As String) As Boolean ")
+        Generator.WriteLine("     Return GetObjectAttributeBoolean(AttributeName, False) ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetObjectAttributeBoolean(ByVal AttributeName As String, ByVal DefaultValue As Boolean) As Boolean ")
+        Generator.WriteLine("     Dim ParameterValue As Boolean = DefaultValue ")
+        Generator.WriteLine("     Dim ParameterValueString As String = Nothing ")
+        Generator.WriteLine("     Try ")
+        Generator.WriteLine("       ParameterValueString = GetAttributeValue(""Table"", AttributeName, """") ")
+        Generator.WriteLine("     Catch ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("       Return ParameterValue ")
+        Generator.WriteLine("     End Try ")
+        Generator.WriteLine("     If ParameterValueString Is Nothing Then ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("       Return ParameterValue ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     If ParameterValueString.ToUpper = ""TRUE"" Then ")
+        Generator.WriteLine("       ParameterValue = True ")
+        Generator.WriteLine("     Else ")
+        Generator.WriteLine("       ParameterValue = False ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterValue ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function ObjectAttributeExists(ByVal AttributeName As String) As Boolean ")
+        Generator.WriteLine("     Dim ParameterExists As Boolean = False ")
+        Generator.WriteLine("     Dim ParameterValue As String = Nothing ")
+        Generator.WriteLine("     Try ")
+        Generator.WriteLine("       ParameterValue = GetAttributeValue(""Table"", AttributeName, """") ")
+        Generator.WriteLine("     Catch ")
+        Generator.WriteLine("       ParameterExists = False ")
+        Generator.WriteLine("       Return ParameterExists ")
+        Generator.WriteLine("     End Try ")
+        Generator.WriteLine("     If ParameterValue Is Nothing Then ")
+        Generator.WriteLine("       ParameterExists = False ")
+        Generator.WriteLine("     Else ")
+        Generator.WriteLine("       ParameterExists = True ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterExists ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        ' This is a linear scan that returns the first matching entry, so with duplicate rows
+        ' the earlier entry in the loaded list wins. A scope other than "Table" or "Column"
+        ' returns Nothing, which callers treat as absent.
+        Generator.WriteLine("   Private Function GetAttributeValue(ByVal AttributeScope As String, ByVal AttributeName As String, ByVal ColumnName As String) As String ")
+        Generator.WriteLine("     Dim AttributeValue As String = Nothing ")
+        Generator.WriteLine("     If AttributeScope = ""Table"" Then ")
+        Generator.WriteLine("       Dim i As Integer = 0 ")
+        Generator.WriteLine("       While i < TableAttributesList.Count ")
+        Generator.WriteLine("         Dim obj As CATMetadataTableEntity = CType(TableAttributesList(i), CATMetadataTableEntity) ")
+        Generator.WriteLine("         If obj.AttributeName = AttributeName Then ")
+        Generator.WriteLine("           AttributeValue = obj.AttributeValue ")
+        Generator.WriteLine("           Return AttributeValue ")
+        Generator.WriteLine("         End If ")
+        ' The only effect of this line is i += 1. The Min result is discarded, and the loop
+        ' depends on this increment to end.
+        Generator.WriteLine("         System.Math.Min(System.Threading.Interlocked.Increment(i),i-1) ")
+        Generator.WriteLine("       End While ")
+        Generator.WriteLine("     Else ")
+        Generator.WriteLine("       If AttributeScope = ""Column"" Then ")
+        Generator.WriteLine("         Dim i As Integer = 0 ")
+        Generator.WriteLine("         While i < ColumnAttributesList.Count ")
+        Generator.WriteLine("           Dim obj As CATMetadataColumnEntity = CType(ColumnAttributesList(i), CATMetadataColumnEntity) ")
+        ' A column entry must match both the attribute name and the column name. Matching the
+        ' attribute name alone is not enough.
+        Generator.WriteLine("           If obj.AttributeName = AttributeName AndAlso obj.ColumnName = ColumnName Then ")
+        Generator.WriteLine("             AttributeValue = obj.AttributeValue ")
+        Generator.WriteLine("             Return AttributeValue ")
+        Generator.WriteLine("           End If ")
+        Generator.WriteLine("           System.Math.Min(System.Threading.Interlocked.Increment(i),i-1) ")
+        Generator.WriteLine("         End While ")
+        Generator.WriteLine("       End If ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return AttributeValue ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetItemAttributeXML(ByVal AttributeType As String, ByVal ColumnName As String, ByVal XMLTag As String) As String ")
+        Generator.WriteLine("     Return GetItemAttributeXML(AttributeType, ColumnName, XMLTag, """") ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetItemAttributeXML(ByVal AttributeType As String, ByVal ColumnName As String, ByVal XMLTag As String, ByVal DefaultValue As String) As String ")
+        Generator.WriteLine("     Dim ParameterValueXML As String = DefaultValue ")
+        ' The two-argument overload is called, so the attribute lookup itself defaults to "".
+        ' This method's DefaultValue is returned when the attribute is empty or missing, or
+        ' when the tag is absent or has empty content.
+        Generator.WriteLine("     Dim ParameterValue As String = GetItemAttribute(AttributeType, ColumnName) ")
+        Generator.WriteLine("     If Not (ParameterValue.Length = 0) Then ")
+        Generator.WriteLine("       Dim TempString As String = GetXMLElement(ParameterValue, XMLTag) ")
+        ' An empty tag content, such as "<a></a>", is treated the same as a missing tag and
+        ' keeps the default.
+        Generator.WriteLine("       If Not (TempString.Length = 0) Then ")
+        Generator.WriteLine("         ParameterValueXML = TempString ")
+        Generator.WriteLine("       End If ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterValueXML ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetItemAttributeXMLBoolean(ByVal AttributeType As String, ByVal ColumnName As String, ByVal XMLTag As String) As Boolean ")
+        Generator.WriteLine("     Return GetItemAttributeXMLBoolean(AttributeType, ColumnName, XMLTag, False) ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetItemAttributeXMLBoolean(ByVal AttributeType As String, ByVal ColumnName As String, ByVal XMLTag As String, ByVal DefaultValue As Boolean) As Boolean ")
+        Generator.WriteLine("     Dim ParameterValue As Boolean = DefaultValue ")
+        ' The empty-string default makes "" mean that no usable tag content was found. That
+        ' lets DefaultValue apply here instead of the TRUE test turning an empty value into
+        ' False.
+        Generator.WriteLine("     Dim ParameterValueString As String = GetItemAttributeXML(AttributeType, ColumnName, XMLTag, """") ")
+        Generator.WriteLine("     If ParameterValueString.Length = 0 Then ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("       Return ParameterValue ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     If ParameterValueString.ToUpper = ""TRUE"" Then ")
+        Generator.WriteLine("       ParameterValue = True ")
+        Generator.WriteLine("     Else ")
+        Generator.WriteLine("       ParameterValue = False ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterValue ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetObjectAttributeXML(ByVal AttributeType As String, ByVal XMLTag As String) As String ")
+        Generator.WriteLine("     Return GetObjectAttributeXML(AttributeType, XMLTag, """") ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetObjectAttributeXML(ByVal AttributeType As String, ByVal XMLTag As String, ByVal DefaultValue As String) As String ")
+        Generator.WriteLine("     Dim ParameterValueXML As String = DefaultValue ")
+        ' The one-argument overload is used, so a missing table attribute arrives as "" and
+        ' the XML default applies.
+        Generator.WriteLine("     Dim ParameterValue As String = GetObjectAttribute(AttributeType) ")
+        Generator.WriteLine("     If Not (ParameterValue.Length = 0) Then ")
+        Generator.WriteLine("       Dim TempString As String = GetXMLElement(ParameterValue, XMLTag) ")
+        Generator.WriteLine("       If Not (TempString.Length = 0) Then ")
+        Generator.WriteLine("         ParameterValueXML = TempString ")
+        Generator.WriteLine("       End If ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterValueXML ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetObjectAttributeXMLBoolean(ByVal AttributeType As String, ByVal XMLTag As String) As Boolean ")
+        Generator.WriteLine("     Return GetObjectAttributeXMLBoolean(AttributeType, XMLTag, False) ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Public Function GetObjectAttributeXMLBoolean(ByVal AttributeType As String, ByVal XMLTag As String, ByVal DefaultValue As Boolean) As Boolean ")
+        Generator.WriteLine("     Dim ParameterValue As Boolean = DefaultValue ")
+        Generator.WriteLine("     Dim ParameterValueString As String = GetObjectAttributeXML(AttributeType, XMLTag, """") ")
+        Generator.WriteLine("     If ParameterValueString.Length = 0 Then ")
+        Generator.WriteLine("       ParameterValue = DefaultValue ")
+        Generator.WriteLine("       Return ParameterValue ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     If ParameterValueString.ToUpper = ""TRUE"" Then ")
+        Generator.WriteLine("       ParameterValue = True ")
+        Generator.WriteLine("     Else ")
+        Generator.WriteLine("       ParameterValue = False ")
+        Generator.WriteLine("     End If ")
+        Generator.WriteLine("     Return ParameterValue ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine("")
+        Generator.WriteLine("   Private Function GetXMLElement(ByVal XMLData As String, ByVal Element As String) As String ")
+        Generator.WriteLine("     Try ")
+        Generator.WriteLine("       Dim StartPointer As Integer ")
+        Generator.WriteLine("       Dim EndPointer As Integer ")
+        ' Only the first occurrence of the exact text "<Element>" is found. A tag carrying
+        ' attributes or spacing does not match, and with repeated tags the first closing tag
+        ' ends the slice.
+        Generator.WriteLine("       StartPointer = XMLData.IndexOf(""<"" + Element + "">"") ")
+        Generator.WriteLine("       If StartPointer = -1 Then ")
+        Generator.WriteLine("         Return """" ")
+        Generator.WriteLine("       End If ")
+        Generator.WriteLine("       EndPointer = XMLData.IndexOf(""</"" + Element + "">"") ")
+        Generator.WriteLine("       If EndPointer = -1 Then ")
+        Generator.WriteLine("         Return """" ")
+        Generator.WriteLine("       End If ")
+        Generator.WriteLine("       Try ")
+        ' The offset skips the opening tag, whose length is the element name plus 2 for "<"
+        ' and ">". With XMLData "<a>xyz</a>" and Element "a", StartPointer is 0 and EndPointer
+        ' is 6, so the start is 0+1+2=3 and the length is 6-0-1-2=3, which gives "xyz". If the
+        ' closing tag comes before the opening one, the length is negative, Substring throws,
+        ' and the Catch returns "".
+        Generator.WriteLine("         Dim strRet As String = XMLData.Substring(StartPointer + Element.Length + 2, EndPointer - StartPointer - Element.Length - 2) ")
+        Generator.WriteLine("         Return strRet ")
+        Generator.WriteLine("       Catch ")
+        Generator.WriteLine("         Return """" ")
+        Generator.WriteLine("       End Try ")
+        ' The outer Catch also returns "", so GetXMLElement never throws to its callers and
+        ' always returns a string.
+        Generator.WriteLine("     Catch generatedExceptionVariable0 As Exception ")
+        Generator.WriteLine("       Return """" ")
+        Generator.WriteLine("     End Try ")
+        Generator.WriteLine("   End Function ")
+        Generator.WriteLine(" End Class ")
+        Generator.WriteLine("End Namespace")
+    End Sub
+
+End Class

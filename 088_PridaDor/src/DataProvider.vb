@@ -1,0 +1,112 @@
+Public Class Template
+
+    Public Sub New()
+    End Sub
+
+    ''' <summary>
+    ''' Emits the whole DataProvider source through Generator, in order. Apart from fixed text,
+    ''' the output depends only on the "CompanyName" and "RootName" parameters.
+    ''' </summary>
+    Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerADO.SchemaGenerator)
+        Generator.WriteLine("'")
+        Generator.WriteLine("' DotNetNuke� - http://www.dotnetnuke.com")
+        Generator.WriteLine("' Copyright (c) 2002-2006")
+        Generator.WriteLine("' by Perpetual Motion Interactive Systems Inc. ( http://www.perpetualmotion.ca )")
+        Generator.WriteLine("'")
+        Generator.WriteLine("' Permission is hereby granted, free of charge, to any person obtaining a copy of this software and associated ")
+        Generator.WriteLine("' documentation files (the ""Software""), to deal in the Software without restriction, including without limitation ")
+        Generator.WriteLine("' the rights to use, copy, modify, merge, publish, distribute, sublicense, and/or sell copies of the Software, and ")
+        Generator.WriteLine("' to permit persons to whom the Software is furnished to do so, subject to the following conditions:")
+        Generator.WriteLine("'")
+        Generator.WriteLine("' The above copyright notice and this permission notice shall be included in all copies or substantial portions ")
+        Generator.WriteLine("' of the Software.")
+        Generator.WriteLine("'")
+        Generator.WriteLine("' THE SOFTWARE IS PROVIDED ""AS IS"", WITHOUT WARRANTY OF ANY KIND, EXPRESS OR IMPLIED, INCLUDING BUT NOT LIMITED ")
+        Generator.WriteLine("' TO THE WARRANTIES OF MERCHANTABILITY, FITNESS FOR A PARTICULAR PURPOSE AND NONINFRINGEMENT. IN NO EVENT SHALL ")
+        Generator.WriteLine("' THE AUTHORS OR COPYRIGHT HOLDERS BE LIABLE FOR ANY CLAIM, DAMAGES OR OTHER LIABILITY, WHETHER IN AN ACTION OF ")
+        Generator.WriteLine("' CONTRACT, TORT OR OTHERWISE, ARISING FROM, OUT OF OR IN CONNECTION WITH THE SOFTWARE OR THE USE OR OTHER ")
+        Generator.WriteLine("' DEALINGS IN THE SOFTWARE.")
+        Generator.WriteLine("'")
+        Generator.WriteLine("")
+        Generator.WriteLine("Imports System")
+        Generator.WriteLine("Imports DotNetNuke")
+        Generator.WriteLine("")
+        ' Write appends to the current output line and WriteLine("") ends it, so these calls
+        ' produce a single line such as "Namespace MyCo.Modules.Link".
+        Generator.Write("Namespace ")
+        Generator.Write(Generator.Parameters("CompanyName"))
+        Generator.Write(".Modules.")
+        Generator.Write(Generator.Parameters("RootName"))
+        Generator.WriteLine("")
+        Generator.WriteLine("")
+        Generator.WriteLine("    ''' -----------------------------------------------------------------------------")
+        Generator.WriteLine("    ''' <summary>")
+        Generator.WriteLine("    ''' An abstract class for the data access layer")
+        Generator.WriteLine("    ''' </summary>")
+        Generator.WriteLine("    ''' <remarks>")
+        Generator.WriteLine("    ''' </remarks>")
+        Generator.WriteLine("    ''' <history>")
+        Generator.WriteLine("    ''' </history>")
+        Generator.WriteLine("    ''' -----------------------------------------------------------------------------")
+        Generator.WriteLine("    Public MustInherit Class DataProvider")
+        Generator.WriteLine("")
+        Generator.WriteLine("#Region ""Shared/Static Methods""")
+        Generator.WriteLine("")
+        Generator.WriteLine("        ' singleton reference to the instantiated object ")
+        Generator.WriteLine("        Private Shared objProvider As DataProvider = Nothing")
+        Generator.WriteLine("")
+        Generator.WriteLine("        ' constructor")
+        ' In the generated class, the shared constructor runs CreateProvider once, before
+        ' DataProvider is first used, so every call to Instance returns that same object.
+        Generator.WriteLine("        Shared Sub New()")
+        Generator.WriteLine("            CreateProvider()")
+        Generator.WriteLine("        End Sub")
+        Generator.WriteLine("")
+        Generator.WriteLine("        ' dynamically create provider")
+        Generator.WriteLine("        Private Shared Sub CreateProvider()")
+        ' The name passed to CreateObject is built from the same parameters and pattern as the
+        ' namespace above. Changing one without the other makes them disagree. Doubled quotes
+        ' emit single quote characters, so this line and the next emit CreateObject("data",
+        ' "MyCo.Modules.Link", "").
+        Generator.Write("            objProvider = CType(Framework.Reflection.CreateObject(""data"", """)
+        Generator.Write(Generator.Parameters("CompanyName"))
+        Generator.Write(".Modules.")
+        Generator.Write(Generator.Parameters("RootName"))
+        Generator.WriteLine(""", """"), DataProvider)")
+        Generator.WriteLine("        End Sub")
+        Generator.WriteLine("")
+        Generator.WriteLine("        ' return the provider")
+        Generator.WriteLine("        Public Shared Shadows Function Instance() As DataProvider")
+        Generator.WriteLine("            Return objProvider")
+        Generator.WriteLine("        End Function")
+        Generator.WriteLine("")
+        Generator.WriteLine("#End Region")
+        Generator.WriteLine("")
+        Generator.WriteLine("#Region ""Abstract methods""")
+        Generator.WriteLine("")
+        ' The list method is named "Get" + RootName + "s". RootName "Link" gives GetLinks here
+        ' and GetLink below. A RootName that already ends in "s" gets a second one.
+        Generator.Write("        Public MustOverride Function Get")
+        Generator.Write(Generator.Parameters("RootName"))
+        Generator.WriteLine("s(ByVal ModuleId As Integer) As IDataReader")
+        Generator.Write("        Public MustOverride Function Get")
+        Generator.Write(Generator.Parameters("RootName"))
+        Generator.WriteLine("(ByVal ModuleId As Integer,ByVal ItemId As Integer) As IDataReader")
+        Generator.Write("        Public MustOverride Sub Add")
+        Generator.Write(Generator.Parameters("RootName"))
+        Generator.WriteLine("(ByVal ModuleId As Integer, ByVal Content As String, ByVal UserId As Integer)")
+        Generator.Write("        Public MustOverride Sub Update")
+        Generator.Write(Generator.Parameters("RootName"))
+        Generator.WriteLine("(ByVal ModuleId As Integer, ByVal ItemId As Integer, ByVal Content As String, ByVal UserId As Integer)")
+        Generator.Write("        Public MustOverride Sub Delete")
+        Generator.Write(Generator.Parameters("RootName"))
+        Generator.WriteLine("(ByVal ModuleId As Integer,ByVal ItemId As Integer)")
+        Generator.WriteLine("")
+        Generator.WriteLine("#End Region")
+        Generator.WriteLine("")
+        Generator.WriteLine("    End Class")
+        Generator.WriteLine("")
+        Generator.WriteLine("End Namespace")
+    End Sub
+
+End Class
