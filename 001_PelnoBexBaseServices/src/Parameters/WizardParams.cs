@@ -1010,17 +1010,17 @@ namespace PelnoBex.BaseServices.Parameters
 				m_WizardTypeGUID = value;
 				if (m_WizardTypeGUID == PelnoBex.BaseServices.Constants.VS_GUID_NEW_PROJECT)
 				{
-					m_eWizardType = vsWizardType.vsWizardNewProject;
+					m_eWizardType = vsWizardType.CONTENT_GENERATION;
 					return;
 				}
 				if (m_WizardTypeGUID == PelnoBex.BaseServices.Constants.VS_GUID_NEW_ITEM)
 				{
-					m_eWizardType = vsWizardType.vsWizardAddItem;
+					m_eWizardType = vsWizardType.ITEM_TEMPLATE;
 					return;
 				}
 				if (m_WizardTypeGUID == PelnoBex.BaseServices.Constants.VS_GUID_ADD_PROJECT)
 				{
-					m_eWizardType = vsWizardType.vsWizardAddSubProject;
+					m_eWizardType = vsWizardType.PROJECT_TEMPLATE;
 					return;
 				}
 				throw new System.Exception(PelnoBex.BaseServices.ExceptionHandler.ExceptionMessages.WIZARDPARAMS_UNKNOWN_WIZARDTYPE_GUID);
@@ -1817,9 +1817,9 @@ namespace PelnoBex.BaseServices.Parameters
 
 		public enum vsWizardType : int
 		{
-			vsWizardNewProject = 0,
-			vsWizardAddItem = 1,
-			vsWizardAddSubProject = 2,
+			CONTENT_GENERATION = 0,
+			ITEM_TEMPLATE = 1,
+			PROJECT_TEMPLATE = 2,
 		}
 
 		#region Member Variables
