@@ -81,7 +81,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		{
 			// The parent name must be set before CreateControl runs, because it decides the
 			// workbench flag.
-			wzParentName = ParentName;
+			parentName = ParentName;
 			// Defaults come before the XML so any tag the node omits keeps its default.
 			InitilizeControlVariables();
 			TALDARIAWizardBaseX = objRootForm;
@@ -158,14 +158,14 @@ namespace PelnoBex.BaseServices.WizardForm
 		{
             // Only the control name and the wizard reach the control; position, size and the rest
             // stay on the handler.
-            PelnoBex.BaseServices.UserControls.CATCodeGeneration CATCodeGenerationControl = new PelnoBex.BaseServices.UserControls.CATCodeGeneration(wzControlName, TALDARIAWizardBaseX);
+            PelnoBex.BaseServices.UserControls.CATCodeGeneration CATCodeGenerationControl = new PelnoBex.BaseServices.UserControls.CATCodeGeneration(controlNode, TALDARIAWizardBaseX);
 
             // In a workbench the Tag is replaced with the control name, whatever Tag the XML gave.
-            if (wzParentName == BestPractices.WorkbenchControlName)
+            if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Control is being created inside a Workbench
                 CATCodeGenerationControl.InWorkBench = true;
-                CATCodeGenerationControl.Tag = wzControlName;
+                CATCodeGenerationControl.Tag = controlNode;
             }
             else
             {

@@ -101,7 +101,7 @@ namespace PelnoBex.BaseServices.WizardForm
         public CATConnectionDataGridControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName) 
 		{
 			// The parent name is stored first so CreateControl can mark a workbench grid.
-			wzParentName = ParentName;
+			parentName = ParentName;
 			// Defaults are set before the XML is read so missing tags keep them.
 			InitilizeControlVariables();
 			rootForm = objRootForm;
@@ -193,14 +193,14 @@ namespace PelnoBex.BaseServices.WizardForm
 		{
             // Only the control name and root form reach the grid; the settings above stay on the
             // handler, and no columns are read.
-            PelnoBex.BaseServices.UserControls.CATConnectionDataGrid CATConnectionDataGridControl = new PelnoBex.BaseServices.UserControls.CATConnectionDataGrid(wzControlName, rootForm);
+            PelnoBex.BaseServices.UserControls.CATConnectionDataGrid CATConnectionDataGridControl = new PelnoBex.BaseServices.UserControls.CATConnectionDataGrid(controlNode, rootForm);
 
             // In a workbench the Tag is replaced with the control name.
-            if (wzParentName == BestPractices.WorkbenchControlName)
+            if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Grid is being created inside a Workbench
                 CATConnectionDataGridControl.InWorkBench = true;
-                CATConnectionDataGridControl.Tag = wzControlName;
+                CATConnectionDataGridControl.Tag = controlNode;
             }
             else
             {

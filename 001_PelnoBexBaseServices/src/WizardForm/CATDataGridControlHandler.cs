@@ -118,7 +118,7 @@ private BaseWizard rootForm;
         public CATDataGridControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName) 
 		{
 			// The parent name is stored first; the columns built below inherit it.
-			wzParentName = ParentName;
+			parentName = ParentName;
 			InitilizeControlVariables();
 			rootForm = objRootForm;
 			// The grid's own settings are read before its columns.
@@ -208,14 +208,14 @@ private BaseWizard rootForm;
 		{
             // The grid gets only the control name and the root form; the settings and ColumnsList
             // are not applied here.
-            PelnoBex.BaseServices.UserControls.CATDataGrid CATDataGridControl = new PelnoBex.BaseServices.UserControls.CATDataGrid(wzControlName, rootForm);
+            PelnoBex.BaseServices.UserControls.CATDataGrid CATDataGridControl = new PelnoBex.BaseServices.UserControls.CATDataGrid(controlNode, rootForm);
 
             // In a workbench the Tag is replaced with the control name.
-            if (wzParentName == BestPractices.WorkbenchControlName)
+            if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Grid is being created inside a Workbench
                 CATDataGridControl.InWorkBench = true;
-                CATDataGridControl.Tag = wzControlName;
+                CATDataGridControl.Tag = controlNode;
             }
             else
             {
@@ -277,7 +277,7 @@ private BaseWizard rootForm;
                     if (xnNode.Name == BestPractices.ColumnControl)
                     {
                         // Each column gets the grid's parent name, not the grid's own name.
-                        ColumnControlHandler column = new ColumnControlHandler(rootForm, xnNode, wzParentName);
+                        ColumnControlHandler column = new ColumnControlHandler(rootForm, xnNode, parentName);
                         columns.Add(column);
                     }
                 }

@@ -88,7 +88,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		{
 			// The parent name is stored before defaults are set so CreateControl can later tell
 			// whether this button sits in a workbench.
-			wzParentName = ParentName;
+			parentName = ParentName;
 			// Defaults go in first so any tag missing from the XML keeps its default rather than
 			// being left unset.
 			InitilizeControlVariables();
@@ -175,15 +175,15 @@ namespace PelnoBex.BaseServices.WizardForm
 		{
             // Only the control name and the wizard are passed to the button; the position, size
             // and text read above are not applied here.
-            PelnoBex.BaseServices.UserControls.CATGlobalSettingsButton CATGlobalSettingsButtonControl = new PelnoBex.BaseServices.UserControls.CATGlobalSettingsButton(wzControlName, TALDARIAWizardBaseX);
+            PelnoBex.BaseServices.UserControls.CATGlobalSettingsButton CATGlobalSettingsButtonControl = new PelnoBex.BaseServices.UserControls.CATGlobalSettingsButton(controlNode, TALDARIAWizardBaseX);
 
             // Inside a workbench the control's Tag is overwritten with the control name, replacing
             // any Tag given in the XML.
-            if (wzParentName == BestPractices.WorkbenchControlName)
+            if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Button is being created inside a Workbench
                 CATGlobalSettingsButtonControl.InWorkBench = true;
-                CATGlobalSettingsButtonControl.Tag = wzControlName;
+                CATGlobalSettingsButtonControl.Tag = controlNode;
             }
             else
             {

@@ -88,7 +88,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		{
 			// The parent name is stored first so CreateControl can decide whether this button
 			// belongs to a workbench.
-			wzParentName = ParentName;
+			parentName = ParentName;
 			// Defaults are set before the node is read so tags missing from the XML keep them.
 			InitilizeControlVariables();
 			TALDARIAWizardBaseX = objRootForm;
@@ -170,14 +170,14 @@ namespace PelnoBex.BaseServices.WizardForm
 		{
             // The button receives only the control name and the wizard; the other settings read
             // above are not copied onto it.
-            PelnoBex.BaseServices.UserControls.CATLoadParamsButton CATLoadParamsButtonControl = new PelnoBex.BaseServices.UserControls.CATLoadParamsButton(wzControlName, TALDARIAWizardBaseX);
+            PelnoBex.BaseServices.UserControls.CATLoadParamsButton CATLoadParamsButtonControl = new PelnoBex.BaseServices.UserControls.CATLoadParamsButton(controlNode, TALDARIAWizardBaseX);
 
             // In a workbench the Tag becomes the control name, overriding any Tag from the XML.
-            if (wzParentName == BestPractices.WorkbenchControlName)
+            if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Button is being created inside a Workbench
                 CATLoadParamsButtonControl.InWorkBench = true;
-                CATLoadParamsButtonControl.Tag = wzControlName;
+                CATLoadParamsButtonControl.Tag = controlNode;
             }
             else
             {

@@ -3,7 +3,6 @@ using System.Windows.Forms;
 using System.ComponentModel;
 using PelnoBex.BaseServices.UserControls;
 using PelnoBex.BaseServices.WizardForm;
-using PelnoBex.BaseServices.WizardProject;
 namespace PelnoBex.BaseServices.WizardForm
 {
 	/// <summary>
@@ -23,7 +22,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public CATSQLConnectionControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
 		{
-			base.ParentName = ParentName;
+			parentName = ParentName;
 			InitClass();
 			_objRootform = objRootForm;
 			ProcessControl(XmlControlNode);
@@ -157,18 +156,18 @@ namespace PelnoBex.BaseServices.WizardForm
 		}//end sub LoadExistingControlChoices
 
 		/// <summary>
-		/// Only the parent name and root form reach the control. The parsed layout properties are
+		/// Only the control node and root form reach the control. The parsed layout properties are
 		/// kept on the handler, not copied here.
 		/// </summary>
 		public PelnoBex.BaseServices.UserControls.CATSQLConnection CreateControl()
 		{
-			PelnoBex.BaseServices.UserControls.CATSQLConnection CATSQLConnectionControl = new PelnoBex.BaseServices.UserControls.CATSQLConnection(ParentName, _objRootform);
+			PelnoBex.BaseServices.UserControls.CATSQLConnection CATSQLConnectionControl = new PelnoBex.BaseServices.UserControls.CATSQLConnection(controlNode, _objRootform);
 			// Workbench controls are marked InWorkBench and tagged with the parent name. All other
 			// controls get InWorkBench false.
-			if (ParentName == CGGlobals.ControlType_WorkBench())
+			if (parentName == CGGlobals.ControlType_WorkBench())
 			{
 				CATSQLConnectionControl.InWorkBench = true;
-				CATSQLConnectionControl.Tag = ParentName;
+				CATSQLConnectionControl.Tag = parentName;
 
 			}
 			else

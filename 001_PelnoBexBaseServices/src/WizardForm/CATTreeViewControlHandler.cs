@@ -135,7 +135,7 @@ namespace PelnoBex.BaseServices.WizardForm
     /// <param name="XmlControlNode">the control node</param>
     public CATTreeViewControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
     {
-      strParentName = ParentName;
+      parentName = ParentName;
 
       //set the class defaults
       InitializeClassDefaults();
@@ -233,15 +233,15 @@ namespace PelnoBex.BaseServices.WizardForm
     {
       // The tree view is built only from the control name and the root form; the location, size,
       // visibility and other values parsed by this handler are not applied to it.
-      CATTreeView retTreeView = new CATTreeView(strControlName, objRootForm);
+      CATTreeView retTreeView = new CATTreeView(controlNode, objRootForm);
 
       // Under the workbench parent the tree is flagged InWorkBench and tagged with its control
       // name; under any other parent the flag is cleared and the Tag is left alone.
-      if (strParentName == Constants.my.cur())
+      if (parentName == Constants.my.cur())
       {
         retTreeView.InWorkBench = true;
         //apply .NET attribute event handling
-        retTreeView.Tag = strControlName;
+        retTreeView.Tag = controlNode;
       }
       else
       {

@@ -3,7 +3,6 @@ using System.Windows.Forms;
 using System.ComponentModel;
 using PelnoBex.BaseServices.UserControls;
 using PelnoBex.BaseServices.WizardForm;
-using PelnoBex.BaseServices.WizardProject;
 namespace PelnoBex.BaseServices.WizardForm
 {
 	/// <summary>
@@ -24,7 +23,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public CATUserRoleDataGridControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
 		{
-			base.ParentName = ParentName;
+			parentName = ParentName;
 			InitClass();
 			_objRootform = objRootForm;
 			ProcessControl(XmlControlNode);
@@ -183,13 +182,13 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public PelnoBex.BaseServices.UserControls.CATUserRoleDataGrid CreateControl()
 		{
-			PelnoBex.BaseServices.UserControls.CATUserRoleDataGrid CATUserRoleDataGridControl = new PelnoBex.BaseServices.UserControls.CATUserRoleDataGrid(ParentName, _objRootform);
+			PelnoBex.BaseServices.UserControls.CATUserRoleDataGrid CATUserRoleDataGridControl = new PelnoBex.BaseServices.UserControls.CATUserRoleDataGrid(controlNode, _objRootform);
 			// Inside the workbench the Tag becomes the parent name rather than the XML Tag value.
 			// Elsewhere Tag is left untouched.
-			if (ParentName == CGGlobals.ControlType_WorkBench())
+			if (parentName == CGGlobals.ControlType_WorkBench())
 			{
 				CATUserRoleDataGridControl.InWorkBench = true;
-				CATUserRoleDataGridControl.Tag = ParentName;
+				CATUserRoleDataGridControl.Tag = parentName;
 
 			}
 			else

@@ -104,7 +104,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		{
 			// The parent name is stored first; CreateControl uses it to pick the workbench flag
 			// and Tag.
-			wzParentName = ParentName;
+			parentName = ParentName;
 			// Defaults come before the XML so omitted tags keep them; a check box with no Checked
 			// tag starts checked.
 			InitilizeControlVariables();
@@ -139,7 +139,7 @@ namespace PelnoBex.BaseServices.WizardForm
 			GetProperties();
             // Events are read from the raw node after the properties and replace the empty default
             // list.
-            Events = GetEvents(xnControlNode);
+            Events = GetEventCollection(xnControlNode);
 		}
 
 		/// <summary>
@@ -210,10 +210,10 @@ namespace PelnoBex.BaseServices.WizardForm
 
             // This check runs after Tag was assigned, so inside a workbench the control name
             // replaces the Tag from the XML.
-            if (wzParentName == BestPractices.WorkbenchControlName)
+            if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Control is being created inside a Workbench
-                objCheckBoxControl.Tag = wzControlName;
+                objCheckBoxControl.Tag = controlNode;
                 objCheckBoxControl.InWorkBench = true;
             }
             else

@@ -92,7 +92,7 @@ private BaseWizard TALDARIAWizardBaseX;
         public ColumnControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName) 
 		{
 			// The column keeps its grid's parent name, as passed in by the grid handler.
-			wzParentName = ParentName;
+			parentName = ParentName;
 			InitilizeControlVariables();
 			TALDARIAWizardBaseX = objRootForm;
 			ProcessControlNodeForControl(XmlControlNode);

@@ -99,13 +99,13 @@ namespace PelnoBex.BaseServices.WizardForm
 
         public ComboBoxControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName) 
 		{
-			wzParentName = ParentName;
+			parentName = ParentName;
 			InitilizeControlVariables();
 			// A null root form is allowed; CreateControl then skips wiring the selection event.
 			rootForm = objRootForm;
 			ProcessControlNodeForControl(XmlControlNode);
 			// Items are read after the properties, straight from the node's item children.
-			_Items = GetItems(XmlControlNode, BestPractices.ComboBoxControlItemTagName);
+			_Items = GetAttributeCollection(XmlControlNode, BestPractices.ComboBoxControlItemTagName);
 		}
 
 		/// <summary>
@@ -224,10 +224,10 @@ namespace PelnoBex.BaseServices.WizardForm
 
             // In a workbench the Tag becomes the control name; unlike the other handlers there is
             // no InWorkBench flag here.
-            if (wzParentName == BestPractices.WorkbenchControlName)
+            if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Control is being created inside a Workbench
-                cb.Tag = wzControlName;
+                cb.Tag = controlNode;
             }
 
 			return cb;

@@ -17,7 +17,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		private BaseWizard	rootForm;
 		private Control wizardPageContainer;
 		private string m_NameSpace;
-		private SmartDevice.GenericControlCollection grandWizardPageContainer;
+		private Form grandWizardPageContainer;
 		private Control.ControlCollection UIControlCollection;
 		private WizardPageCollection wizardContainer;
 
@@ -59,7 +59,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// This constructor leaves rootForm null, so the page handlers created for it receive a
 		/// null root form.
 		/// </summary>
-		internal FormHandler(SmartDevice.GenericControlCollection objGrandWizardPageContainer, Control.ControlCollection objUIControlContainer, string XMLConfigFilePath, string ParentName)
+		internal FormHandler(Form objGrandWizardPageContainer, Control.ControlCollection objUIControlContainer, string XMLConfigFilePath, string ParentName)
 		{
 			m_NameSpace = ParentName;
 			grandWizardPageContainer = objGrandWizardPageContainer;

@@ -23,7 +23,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public GroupBoxControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
 		{
-			base.ParentName = ParentName;
+			parentName = ParentName;
 			InitClass();
 			_objFormHandler = objRootForm;
 			ProcessControl(XmlControlNode);
@@ -198,9 +198,9 @@ namespace PelnoBex.BaseServices.WizardForm
 			readXMLChildrenNodes(_xmlChildrenNode, GroupBoxControl);
             
 			// In the workbench the XML Tag is replaced by the parent name.
-			if (ParentName == CGGlobals.ControlType_WorkBench())
+			if (parentName == CGGlobals.ControlType_WorkBench())
 			{
-				GroupBoxControl.Tag = ParentName;
+				GroupBoxControl.Tag = parentName;
 			}
 			return GroupBoxControl;
 		}//end function CreateControl
@@ -229,79 +229,79 @@ namespace PelnoBex.BaseServices.WizardForm
 						if (ControlType == CGGlobals.ControlType_Button())
 						{
 							//--Create Button Control
-							ButtonControlHandler buttonHandler = new ButtonControlHandler( _objFormHandler, ChildNode, ParentName);
+							ButtonControlHandler buttonHandler = new ButtonControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(buttonHandler.CreateControl());
 						}
                         if (ControlType == CGGlobals.ControlType_CATAttributesButton())
                         {
                             //--Create Attribute Button Control
-                            CATAttributesButtonControlHandler buttonAttributesHandler = new CATAttributesButtonControlHandler( _objFormHandler, ChildNode, ParentName);
+                            CATAttributesButtonControlHandler buttonAttributesHandler = new CATAttributesButtonControlHandler( _objFormHandler, ChildNode, parentName);
                             parent.Controls.Add(buttonAttributesHandler.CreateControl());
                         }
                         if (ControlType == CGGlobals.ControlType_CATErrorListButton())
                         {
                             //--Create Error List Button Control
-                            CATErrorListButtonControlHandler buttonErrorListHandler = new CATErrorListButtonControlHandler(_objFormHandler, ChildNode, ParentName);
+                            CATErrorListButtonControlHandler buttonErrorListHandler = new CATErrorListButtonControlHandler(_objFormHandler, ChildNode, parentName);
                             parent.Controls.Add(buttonErrorListHandler.CreateControl());
                         }
                         if (ControlType == CGGlobals.ControlType_CATAboutUsButton())
                         {
                             //--Create About Us Button Control
-                            CATAboutUsButtonControlHandler buttonAboutUsHandler = new CATAboutUsButtonControlHandler(_objFormHandler, ChildNode, ParentName);
+                            CATAboutUsButtonControlHandler buttonAboutUsHandler = new CATAboutUsButtonControlHandler(_objFormHandler, ChildNode, parentName);
                             parent.Controls.Add(buttonAboutUsHandler.CreateControl());
                         }
                         if (ControlType == CGGlobals.ControlType_CATRegisterButton())
                         {
                             //--Create Register Button Control
-                            CATRegisterButtonControlHandler buttonRegisterHandler = new CATRegisterButtonControlHandler(_objFormHandler, ChildNode, ParentName);
+                            CATRegisterButtonControlHandler buttonRegisterHandler = new CATRegisterButtonControlHandler(_objFormHandler, ChildNode, parentName);
                             parent.Controls.Add(buttonRegisterHandler.CreateControl());
                         }
                         if (ControlType == CGGlobals.ControlType_CATThemeSelectorControl())
                         {
                             //--Create Theme Selector Control
-                            CATThemeSelectorControlHandler themeSelectorControlHandler = new CATThemeSelectorControlHandler( _objFormHandler, ChildNode, ParentName);
+                            CATThemeSelectorControlHandler themeSelectorControlHandler = new CATThemeSelectorControlHandler( _objFormHandler, ChildNode, parentName);
                             parent.Controls.Add(themeSelectorControlHandler.CreateControl());
                         }
                         if (ControlType == CGGlobals.ControlType_CATBalloonHelpButton())
                         {
                             //--Create BalloonHelp Button Control
-                            CATBalloonHelpButtonControlHandler buttonBalloonHelpHandler = new CATBalloonHelpButtonControlHandler( _objFormHandler, ChildNode, ParentName);
+                            CATBalloonHelpButtonControlHandler buttonBalloonHelpHandler = new CATBalloonHelpButtonControlHandler( _objFormHandler, ChildNode, parentName);
                             parent.Controls.Add(buttonBalloonHelpHandler.CreateControl());
                         }
                         if (ControlType == CGGlobals.ControlType_CATLoadParamsButton())
 						{
 							//--Create Load Params Button Control
-							CATLoadParamsButtonControlHandler buttonLoadParamsHandler = new CATLoadParamsButtonControlHandler( _objFormHandler, ChildNode, ParentName);
+							CATLoadParamsButtonControlHandler buttonLoadParamsHandler = new CATLoadParamsButtonControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(buttonLoadParamsHandler.CreateControl());
 						}
 					    if (ControlType == CGGlobals.ControlType_CATCodeGenerationButton())
 						{
 							//--Create Code Generation Control
-							CATCodeGenerationControlHandler CodeGenerationControlHandler = new CATCodeGenerationControlHandler( _objFormHandler, ChildNode, ParentName);
+							CATCodeGenerationControlHandler CodeGenerationControlHandler = new CATCodeGenerationControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(CodeGenerationControlHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_CATGlobalSettingsButton())
 						{
 							//--Create Global Settings Button Control
-							CATGlobalSettingsButtonControlHandler buttonGlobalSettingsHandler = new CATGlobalSettingsButtonControlHandler( _objFormHandler, ChildNode, ParentName);
+							CATGlobalSettingsButtonControlHandler buttonGlobalSettingsHandler = new CATGlobalSettingsButtonControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(buttonGlobalSettingsHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_CheckBox())
 						{
 							//--Create CheckBox Control
-							CheckBoxControlHandler CheckBoxHandler = new CheckBoxControlHandler( _objFormHandler, ChildNode, ParentName);
+							CheckBoxControlHandler CheckBoxHandler = new CheckBoxControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(CheckBoxHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_ComboBox())
 						{
 							//--Create Combobox Control
-							ComboBoxControlHandler ComboboxHandler = new ComboBoxControlHandler( _objFormHandler, ChildNode, ParentName);
+							ComboBoxControlHandler ComboboxHandler = new ComboBoxControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(ComboboxHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_CATDataGrid())
 						{
 							//--Create DAta Grid Control
-							CATDataGridControlHandler CATDataGridControlHandler = new CATDataGridControlHandler( _objFormHandler, ChildNode, ParentName);
+							CATDataGridControlHandler CATDataGridControlHandler = new CATDataGridControlHandler( _objFormHandler, ChildNode, parentName);
 							// The data-grid column flag is copied before CreateControl so the grid
 							// can use it while building.
 							CATDataGridControlHandler.CreateDataGridColumns = _CreateDataGridColumns;
@@ -310,25 +310,25 @@ namespace PelnoBex.BaseServices.WizardForm
 						if (ControlType == CGGlobals.ControlType_ConnectionDataGrid())
 						{
 							//--Create Connection DAta Grid Control
-							CATConnectionDataGridControlHandler CATConnectionDataGridControlHandler = new CATConnectionDataGridControlHandler( _objFormHandler, ChildNode, ParentName);
+							CATConnectionDataGridControlHandler CATConnectionDataGridControlHandler = new CATConnectionDataGridControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(CATConnectionDataGridControlHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_UserRoleDataGrid())
 						{
 							//--Create User Role Data Grid Control
-							CATUserRoleDataGridControlHandler CATUserRoleDataGridControlHandler = new CATUserRoleDataGridControlHandler( _objFormHandler, ChildNode, ParentName);
+							CATUserRoleDataGridControlHandler CATUserRoleDataGridControlHandler = new CATUserRoleDataGridControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(CATUserRoleDataGridControlHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_SQLConnection())
 						{
 							//--Create SQL Connection Control
-							CATSQLConnectionControlHandler CATSQLConnectionControlHandler = new CATSQLConnectionControlHandler( _objFormHandler, ChildNode, ParentName);
+							CATSQLConnectionControlHandler CATSQLConnectionControlHandler = new CATSQLConnectionControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(CATSQLConnectionControlHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_GroupBox())
 						{
 							//--Create Group Box Control
-							GroupBoxControlHandler GroupBoxHandler = new GroupBoxControlHandler( _objFormHandler, ChildNode, ParentName);
+							GroupBoxControlHandler GroupBoxHandler = new GroupBoxControlHandler( _objFormHandler, ChildNode, parentName);
 							// A nested group box inherits the flag, so it reaches grids at any
 							// depth of nesting.
 							GroupBoxHandler.CreateDataGridColumns = _CreateDataGridColumns;
@@ -337,43 +337,43 @@ namespace PelnoBex.BaseServices.WizardForm
 						if (ControlType == CGGlobals.ControlType_Label())
 						{
 							//--Create Label Control
-							LabelControlHandler LabelHandler = new LabelControlHandler( _objFormHandler, ChildNode, ParentName);
+							LabelControlHandler LabelHandler = new LabelControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(LabelHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_ListBox())
 						{
 							//--Create ListBox Control
-							ListBoxControlHandler ListBoxHandler = new ListBoxControlHandler( _objFormHandler, ChildNode, ParentName);
+							ListBoxControlHandler ListBoxHandler = new ListBoxControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(ListBoxHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_ProgressBar())
 						{
 							//--Create Progress Bar Control
-							ProgressBarControlHandler ProgressBarHandler = new ProgressBarControlHandler( _objFormHandler, ChildNode, ParentName);
+							ProgressBarControlHandler ProgressBarHandler = new ProgressBarControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(ProgressBarHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_RadioButton())
 						{
 							//--Create Radio Button Control
-							RadioButtonControlHandler RadioButtonHandler = new RadioButtonControlHandler( _objFormHandler, ChildNode, ParentName);
+							RadioButtonControlHandler RadioButtonHandler = new RadioButtonControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(RadioButtonHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_TextBox())
 						{
 							//--Create TextBox Control
-							TextBoxControlHandler TextBoxHandler = new TextBoxControlHandler( _objFormHandler, ChildNode, ParentName);
+							TextBoxControlHandler TextBoxHandler = new TextBoxControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(TextBoxHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_CATTreeView())
 						{
 							//--Create TreeView Control
-							CATTreeViewControlHandler TreeviewHandler = new CATTreeViewControlHandler( _objFormHandler, ChildNode, ParentName);
+							CATTreeViewControlHandler TreeviewHandler = new CATTreeViewControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(TreeviewHandler.CreateControl());
 						}
 						if (ControlType == CGGlobals.ControlType_WizardPage())
 						{
 							//--Create Wizard Page Control
-							WizardPageControlHandler WizardPageHandler = new WizardPageControlHandler( _objFormHandler, ChildNode, ParentName);
+							WizardPageControlHandler WizardPageHandler = new WizardPageControlHandler( _objFormHandler, ChildNode, parentName);
 							parent.Controls.Add(WizardPageHandler.CreateControl());
 						}
 					}

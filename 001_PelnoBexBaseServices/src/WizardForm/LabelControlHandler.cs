@@ -20,7 +20,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public LabelControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
 		{
-			base.ParentName = ParentName;
+			parentName = ParentName;
 			InitClass();
 			_objFormHandler= objRootForm;
 			ProcessControl(XmlControlNode);
@@ -168,9 +168,9 @@ namespace PelnoBex.BaseServices.WizardForm
 			LabelControl.Tag = _Tag;
 			LabelControl.Text = _Text;
 			LabelControl.Visible = _Visible;
-			if (ParentName == CGGlobals.ControlType_WorkBench())
+			if (parentName == CGGlobals.ControlType_WorkBench())
 			{
-				LabelControl.Tag = ParentName;
+				LabelControl.Tag = parentName;
 			}
 			return LabelControl;
 		}//end function CreateControl

@@ -18,13 +18,13 @@ namespace PelnoBex.BaseServices.WizardForm
 
 		public ListBoxControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
 		{
-			base.ParentName = ParentName;
+			parentName = ParentName;
 			InitClass();
 			_objFormHandler= objRootForm;
 			ProcessControl(XmlControlNode);
 			// The item list is read after the properties. CreateControl depends on it being
 			// non-null.
-			_xmlItemList = GetXMLChildList(XmlControlNode, CGGlobals.ItemList_Node());
+			_xmlItemList = GetAttributeCollection(XmlControlNode, CGGlobals.ItemList_Node());
 		}//end Constructor
 			
 		#region "Local Variables"
@@ -178,9 +178,9 @@ namespace PelnoBex.BaseServices.WizardForm
 				ListBoxControl.SelectedIndexChanged += new System.EventHandler(_objFormHandler.GenericEvent_SelectedIndexChanged);
 			}
 			// The workbench check comes last, so it overrides the XML Tag.
-			if (ParentName == CGGlobals.ControlType_WorkBench())
+			if (parentName == CGGlobals.ControlType_WorkBench())
 			{
-				ListBoxControl.Tag = ParentName;
+				ListBoxControl.Tag = parentName;
 			}
 			return ListBoxControl;
 		}//end function CreateControl

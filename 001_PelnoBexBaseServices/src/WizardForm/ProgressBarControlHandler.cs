@@ -20,7 +20,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public ProgressBarControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
 		{
-			base.ParentName = ParentName;
+			parentName = ParentName;
 			InitClass();
 			_objFormHandler= objRootForm;
 			ProcessControl(XmlControlNode);
@@ -140,9 +140,9 @@ namespace PelnoBex.BaseServices.WizardForm
 			ProgressBarControl.Visible = _Visible;
 			// Tag is set only for the workbench. Elsewhere the bar's Tag stays unset, since no XML
 			// Tag is read for it.
-			if (ParentName == CGGlobals.ControlType_WorkBench())
+			if (parentName == CGGlobals.ControlType_WorkBench())
 			{
-				ProgressBarControl.Tag = ParentName;
+				ProgressBarControl.Tag = parentName;
 			}
 			return ProgressBarControl;
 		}//end function CreateControl

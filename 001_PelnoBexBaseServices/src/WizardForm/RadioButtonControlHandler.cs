@@ -19,7 +19,7 @@ namespace PelnoBex.BaseServices.WizardForm
 
 		public RadioButtonControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
 		{
-			base.ParentName = ParentName;
+			parentName = ParentName;
 			InitClass();
 			_objFormHandler= objRootForm;
 			ProcessControl(XmlControlNode);
@@ -132,7 +132,7 @@ namespace PelnoBex.BaseServices.WizardForm
 			LoadExistingControlChoices();
 			// The event list is read after the properties. It replaces the empty list created in
 			// InitClass.
-			Events = GetXMLChildList(XmlControlNode);
+			Events = GetEventCollection(XmlControlNode);
 		}//end sub ProcessControl
 		
 		/// <summary>
@@ -187,9 +187,9 @@ namespace PelnoBex.BaseServices.WizardForm
 			RadioButtonControl.ControlEvents = _Events;
 			// Workbench buttons take the parent name as Tag and are flagged InWorkBench. Other
 			// buttons keep the XML Tag.
-			if (ParentName == CGGlobals.ControlType_WorkBench())
+			if (parentName == CGGlobals.ControlType_WorkBench())
 			{
-				RadioButtonControl.Tag = ParentName;
+				RadioButtonControl.Tag = parentName;
 				RadioButtonControl.InWorkBench = true;
 			}
 			else

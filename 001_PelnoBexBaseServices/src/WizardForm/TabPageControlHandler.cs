@@ -144,7 +144,7 @@ namespace PelnoBex.BaseServices.WizardForm
     /// </summary>
     public TabPageControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
     {
-      strParentName = ParentName;
+      parentName = ParentName;
 
       //set the class defaults
       InitializeClassDefaults();
@@ -262,10 +262,10 @@ namespace PelnoBex.BaseServices.WizardForm
       //Call Adding Sons Controls
       AddSonControls(_childNodes, retTabPage);
       //apply .NET attribute event handling
-      if (strParentName == Constants.my.cur())
+      if (parentName == Constants.my.cur())
       {
         // Inside the workbench the control name replaces the Tag set above.
-        retTabPage.Tag = strControlName;
+        retTabPage.Tag = controlNode;
       }
       return (retTabPage);
     }
@@ -285,120 +285,120 @@ namespace PelnoBex.BaseServices.WizardForm
             string controlType = GetControlType (myNode);
             if (controlType == Constants.my.ctx()) 
             {
-              ButtonControlHandler myControlHandler = new ButtonControlHandler(this.objRootForm, myNode, strParentName);
+              ButtonControlHandler myControlHandler = new ButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cty()) 
             {
-              CATAttributesButtonControlHandler myControlHandler = new CATAttributesButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATAttributesButtonControlHandler myControlHandler = new CATAttributesButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.ctz()) 
             {
-              CATErrorListButtonControlHandler myControlHandler = new CATErrorListButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATErrorListButtonControlHandler myControlHandler = new CATErrorListButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cau()) 
             {
-              CATAboutUsButtonControlHandler myControlHandler = new CATAboutUsButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATAboutUsButtonControlHandler myControlHandler = new CATAboutUsButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cua()) 
             {
-              CATRegisterButtonControlHandler myControlHandler = new CATRegisterButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATRegisterButtonControlHandler myControlHandler = new CATRegisterButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cub()) 
             {
-              CATBalloonHelpButtonControlHandler myControlHandler = new CATBalloonHelpButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATBalloonHelpButtonControlHandler myControlHandler = new CATBalloonHelpButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuc()) 
             {
-              CATLoadParamsButtonControlHandler myControlHandler = new CATLoadParamsButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATLoadParamsButtonControlHandler myControlHandler = new CATLoadParamsButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cgn()) 
             {
-              CATThemeSelectorControlHandler myControlHandler = new CATThemeSelectorControlHandler(this.objRootForm, myNode, strParentName);
+              CATThemeSelectorControlHandler myControlHandler = new CATThemeSelectorControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cud()) 
             {
-              CATCodeGenerationControlHandler myControlHandler = new CATCodeGenerationControlHandler(this.objRootForm, myNode, strParentName);
+              CATCodeGenerationControlHandler myControlHandler = new CATCodeGenerationControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cue()) 
             {
-              CATGlobalSettingsButtonControlHandler myControlHandler = new CATGlobalSettingsButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATGlobalSettingsButtonControlHandler myControlHandler = new CATGlobalSettingsButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuf()) 
             {
-              CheckBoxControlHandler myControlHandler = new CheckBoxControlHandler(this.objRootForm, myNode, strParentName);
+              CheckBoxControlHandler myControlHandler = new CheckBoxControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cug()) 
             {
-              ComboBoxControlHandler myControlHandler = new ComboBoxControlHandler(this.objRootForm, myNode, strParentName);
+              ComboBoxControlHandler myControlHandler = new ComboBoxControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             // The grid receives the flag before it is built, because CreateControl uses it then.
             if (controlType == Constants.my.cuh()) 
             {
-              CATDataGridControlHandler myControlHandler = new CATDataGridControlHandler(this.objRootForm, myNode, strParentName);
+              CATDataGridControlHandler myControlHandler = new CATDataGridControlHandler(this.objRootForm, myNode, parentName);
               myControlHandler.CreateDataGridColumns = this.CreateDataGridColumns;
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.bmr()) 
             {
-              CATConnectionDataGridControlHandler myControlHandler = new CATConnectionDataGridControlHandler(this.objRootForm, myNode, strParentName);
+              CATConnectionDataGridControlHandler myControlHandler = new CATConnectionDataGridControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.bny()) 
             {
-              CATUserRoleDataGridControlHandler myControlHandler = new CATUserRoleDataGridControlHandler(this.objRootForm, myNode, strParentName);
+              CATUserRoleDataGridControlHandler myControlHandler = new CATUserRoleDataGridControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cui()) 
             {
-              CATSQLConnectionControlHandler myControlHandler = new CATSQLConnectionControlHandler(this.objRootForm, myNode, strParentName);
+              CATSQLConnectionControlHandler myControlHandler = new CATSQLConnectionControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuj()) 
             {
-              GroupBoxControlHandler myControlHandler = new GroupBoxControlHandler(this.objRootForm, myNode, strParentName);
+              GroupBoxControlHandler myControlHandler = new GroupBoxControlHandler(this.objRootForm, myNode, parentName);
               myControlHandler.CreateDataGridColumns = this.CreateDataGridColumns;
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuk()) 
             {
-              LabelControlHandler myControlHandler = new LabelControlHandler(this.objRootForm, myNode, strParentName);
+              LabelControlHandler myControlHandler = new LabelControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cul()) 
             {
-              ListBoxControlHandler myControlHandler = new ListBoxControlHandler(this.objRootForm, myNode, strParentName);
+              ListBoxControlHandler myControlHandler = new ListBoxControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cum()) 
             {
-              ProgressBarControlHandler myControlHandler = new ProgressBarControlHandler(this.objRootForm, myNode, strParentName);
+              ProgressBarControlHandler myControlHandler = new ProgressBarControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cun()) 
             {
-              RadioButtonControlHandler myControlHandler = new RadioButtonControlHandler(this.objRootForm, myNode, strParentName);
+              RadioButtonControlHandler myControlHandler = new RadioButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuo()) 
             {
-              TextBoxControlHandler myControlHandler = new TextBoxControlHandler(this.objRootForm, myNode, strParentName);
+              TextBoxControlHandler myControlHandler = new TextBoxControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cup()) 
             {
-              CATTreeViewControlHandler myControlHandler = new CATTreeViewControlHandler(this.objRootForm, myNode, strParentName);
+              CATTreeViewControlHandler myControlHandler = new CATTreeViewControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             // Nested pages of this type recurse as TabPages. The list here leaves out nothing
@@ -406,7 +406,7 @@ namespace PelnoBex.BaseServices.WizardForm
             // theme entries.
             if (controlType == Constants.my.cuq()) 
             {
-              TabPageControlHandler myControlHandler = new TabPageControlHandler(this.objRootForm, myNode, strParentName);
+              TabPageControlHandler myControlHandler = new TabPageControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
           }

@@ -147,7 +147,7 @@ namespace PelnoBex.BaseServices.WizardForm
     {
       // strParentName is stored before anything else because CreateControl compares it with the
       // workbench parent name to decide what ends up in Tag.
-      strParentName = ParentName;
+      parentName = ParentName;
 
       //set the class defaults
       InitializeClassDefaults();
@@ -270,11 +270,11 @@ namespace PelnoBex.BaseServices.WizardForm
       retTextBox.Visible = this._Visible;
 
       //apply .NET attribute event handling
-      if (strParentName == Constants.my.cur())
+      if (parentName == Constants.my.cur())
       {
         // Inside the workbench the Tag from the XML is replaced with the control name, so any Tag
         // value read from the node is lost there.
-        retTextBox.Tag = strControlName;
+        retTextBox.Tag = controlNode;
       }
       return (retTextBox);
     }

@@ -195,7 +195,7 @@ namespace PelnoBex.BaseServices.WizardForm
     {
       // The order matters: defaults first, then the XML values, then the search for the child
       // container, which CreateControl needs later.
-      strParentName = ParentName;
+      parentName = ParentName;
 
       //set the class defaults
       InitializeClassDefaults();
@@ -356,10 +356,10 @@ namespace PelnoBex.BaseServices.WizardForm
       AddSonControls(_childNodes, retWizardPage);
 
       //apply .NET attribute event handling
-      if (strParentName == Constants.my.cur())
+      if (parentName == Constants.my.cur())
       {
         // Inside the workbench the control name replaces any Tag read from the XML.
-        retWizardPage.Tag = strControlName;
+        retWizardPage.Tag = controlNode;
       }
       return (retWizardPage);
     }
@@ -391,67 +391,67 @@ namespace PelnoBex.BaseServices.WizardForm
             {
               // Every child handler receives this page's parent name, not the page itself, so the
               // workbench check passes through unchanged to any depth.
-              ButtonControlHandler myControlHandler = new ButtonControlHandler(this.objRootForm, myNode, strParentName);
+              ButtonControlHandler myControlHandler = new ButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cty()) 
             {
-              CATAttributesButtonControlHandler myControlHandler = new CATAttributesButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATAttributesButtonControlHandler myControlHandler = new CATAttributesButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.ctz()) 
             {
-              CATErrorListButtonControlHandler myControlHandler = new CATErrorListButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATErrorListButtonControlHandler myControlHandler = new CATErrorListButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cau()) 
             {
-              CATAboutUsButtonControlHandler myControlHandler = new CATAboutUsButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATAboutUsButtonControlHandler myControlHandler = new CATAboutUsButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cua()) 
             {
-              CATRegisterButtonControlHandler myControlHandler = new CATRegisterButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATRegisterButtonControlHandler myControlHandler = new CATRegisterButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cub()) 
             {
-              CATBalloonHelpButtonControlHandler myControlHandler = new CATBalloonHelpButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATBalloonHelpButtonControlHandler myControlHandler = new CATBalloonHelpButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cgn()) 
             {
-              CATThemeSelectorControlHandler myControlHandler = new CATThemeSelectorControlHandler(this.objRootForm, myNode, strParentName);
+              CATThemeSelectorControlHandler myControlHandler = new CATThemeSelectorControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuc()) 
             {
-              CATLoadParamsButtonControlHandler myControlHandler = new CATLoadParamsButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATLoadParamsButtonControlHandler myControlHandler = new CATLoadParamsButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cud()) 
             {
-              CATCodeGenerationControlHandler myControlHandler = new CATCodeGenerationControlHandler(this.objRootForm, myNode, strParentName);
+              CATCodeGenerationControlHandler myControlHandler = new CATCodeGenerationControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cue()) 
             {
-              CATGlobalSettingsButtonControlHandler myControlHandler = new CATGlobalSettingsButtonControlHandler(this.objRootForm, myNode, strParentName);
+              CATGlobalSettingsButtonControlHandler myControlHandler = new CATGlobalSettingsButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuf()) 
             {
-              CheckBoxControlHandler myControlHandler = new CheckBoxControlHandler(this.objRootForm, myNode, strParentName);
+              CheckBoxControlHandler myControlHandler = new CheckBoxControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cug()) 
             {
-              ComboBoxControlHandler myControlHandler = new ComboBoxControlHandler(this.objRootForm, myNode, strParentName);
+              ComboBoxControlHandler myControlHandler = new ComboBoxControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuh()) 
             {
-              CATDataGridControlHandler myControlHandler = new CATDataGridControlHandler(this.objRootForm, myNode, strParentName);
+              CATDataGridControlHandler myControlHandler = new CATDataGridControlHandler(this.objRootForm, myNode, parentName);
               // The column-creation setting has to be set before CreateControl, because that call
               // builds the grid.
               myControlHandler.CreateDataGridColumns = this.CreateDataGridColumns;
@@ -459,22 +459,22 @@ namespace PelnoBex.BaseServices.WizardForm
             }
             if (controlType == Constants.my.bmr()) 
             {
-              CATConnectionDataGridControlHandler myControlHandler = new CATConnectionDataGridControlHandler(this.objRootForm, myNode, strParentName);
+              CATConnectionDataGridControlHandler myControlHandler = new CATConnectionDataGridControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.bny()) 
             {
-              CATUserRoleDataGridControlHandler myControlHandler = new CATUserRoleDataGridControlHandler(this.objRootForm, myNode, strParentName);
+              CATUserRoleDataGridControlHandler myControlHandler = new CATUserRoleDataGridControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cui()) 
             {
-              CATSQLConnectionControlHandler myControlHandler = new CATSQLConnectionControlHandler(this.objRootForm, myNode, strParentName);
+              CATSQLConnectionControlHandler myControlHandler = new CATSQLConnectionControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuj()) 
             {
-              GroupBoxControlHandler myControlHandler = new GroupBoxControlHandler(this.objRootForm, myNode, strParentName);
+              GroupBoxControlHandler myControlHandler = new GroupBoxControlHandler(this.objRootForm, myNode, parentName);
               // Group boxes receive the flag too, so grids nested inside them follow the same
               // setting.
               myControlHandler.CreateDataGridColumns = this.CreateDataGridColumns;
@@ -482,39 +482,39 @@ namespace PelnoBex.BaseServices.WizardForm
             }
             if (controlType == Constants.my.cuk()) 
             {
-              LabelControlHandler myControlHandler = new LabelControlHandler(this.objRootForm, myNode, strParentName);
+              LabelControlHandler myControlHandler = new LabelControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cul()) 
             {
-              ListBoxControlHandler myControlHandler = new ListBoxControlHandler(this.objRootForm, myNode, strParentName);
+              ListBoxControlHandler myControlHandler = new ListBoxControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cum()) 
             {
-              ProgressBarControlHandler myControlHandler = new ProgressBarControlHandler(this.objRootForm, myNode, strParentName);
+              ProgressBarControlHandler myControlHandler = new ProgressBarControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cun()) 
             {
-              RadioButtonControlHandler myControlHandler = new RadioButtonControlHandler(this.objRootForm, myNode, strParentName);
+              RadioButtonControlHandler myControlHandler = new RadioButtonControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuo()) 
             {
-              TextBoxControlHandler myControlHandler = new TextBoxControlHandler(this.objRootForm, myNode, strParentName);
+              TextBoxControlHandler myControlHandler = new TextBoxControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cup()) 
             {
-              CATTreeViewControlHandler myControlHandler = new CATTreeViewControlHandler(this.objRootForm, myNode, strParentName);
+              CATTreeViewControlHandler myControlHandler = new CATTreeViewControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
             // A nested page of the same type recurses through a new handler; the depth is limited
             // only by how deeply the XML is nested.
             if (controlType == Constants.my.cuq()) 
             {
-              WizardPageControlHandler myControlHandler = new WizardPageControlHandler(this.objRootForm, myNode, strParentName);
+              WizardPageControlHandler myControlHandler = new WizardPageControlHandler(this.objRootForm, myNode, parentName);
               g.Controls.Add(myControlHandler.CreateControl());
             }
           }
