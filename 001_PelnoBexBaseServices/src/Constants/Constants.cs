@@ -86,7 +86,7 @@ namespace PelnoBex.BaseServices
 		public const string PELNOBEX_FILEOPTION_SKIPALL = "SkipAll";
 		public const string PELNOBEX_FW_ASSEMBLY_PATH_PARAM = "LocalDirectory";
 		public const string PELNOBEX_FW_ASSEMBLY_PREFIX = "bin";
-		public const string PELNOBEX_InstallInfo = "SOFTWARE\\Normenex\\PelnoBex\\InstallInfo";
+		public const string PELNOBEX_InstallInfo = "SOFTWARE\\Microsoft\\Windows\\CurrentVersion\\App Paths\\Normenex\\PelnoBex.exe";
 		public const string PELNOBEX_POSTPERSIST_PATH_REGKEY = "PostPersistPath";
 		public const string PELNOBEX_PROJECT_TYPE_CONSOLE = "VBCONSOLEPROJ";
 		public const string PELNOBEX_PROJECT_TYPE_PARAM = "Project_Type";

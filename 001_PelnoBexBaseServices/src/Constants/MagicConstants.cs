@@ -1,0 +1,15 @@
+// MagicConstants: database type names of the SQL cache table (SQLCacheHelper).
+namespace PelnoBex.BaseServices.MagicDB
+{
+	public class MagicConstants
+	{
+		private MagicConstants()
+		{
+		}
+
+		public const string DATABASETYPE_MSACCESS = "MSACCESS";
+		public const string DATABASETYPE_SQLSERVER = "SQLSERVER";
+		public const string PTYPE_AZURE = "AZURE";
+		public const string PTYPE_MSSQL = "MSSQL";
+	}
+}

@@ -1,0 +1,14 @@
+// VendorRegistryKeys: registry value names of the registration (user, company, key).
+namespace PelnoBex.BaseServices
+{
+	public class VendorRegistryKeys
+	{
+		private VendorRegistryKeys()
+		{
+		}
+
+		public const string CWCompany = "RegisteredCompany";
+		public const string CWKey = "RegistrationKey";
+		public const string CWUser = "RegisteredUser";
+	}
+}
