@@ -12,7 +12,7 @@ using System.Data.SqlClient;
 using MSDASC;
 using ADODB;
 using System.IO;
-using GlobalWizardParams = PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams;
+using static PelnoBex.BaseServices.Parameters.ParamCache;
 
 
 namespace PelnoBex.BaseServices.ConnectionItem

@@ -35,7 +35,7 @@ namespace PelnoBex.BaseServices.UserControls
 
             if (wizardControlNode != null)
             {
-                this.WizardControl_CaptureXmlParams(wizardControlNode);
+                this.SetCATBaseUserControlParams(wizardControlNode);
 
                 this.WizardControl_SetControlParams();
             }
@@ -65,29 +65,29 @@ namespace PelnoBex.BaseServices.UserControls
                 this.attributesButton.Text = GetControlTagValueString(b.ak.cav());
 
             if (ControlTagExists(b.ak.bmu()))
-                this.Enabled = GetControlTagValueBoolean(b.ak.bmu());
+                this.Enabled = GetControlTagValueBool(b.ak.bmu());
 
             if (ControlTagExists(b.ak.bmv()))
-                this.Left = GetControlTagValueInt32(b.ak.bmv());
+                this.Left = GetControlTagValueInt(b.ak.bmv());
 
             if (ControlTagExists(b.ak.bmw()))
-                this.Top = GetControlTagValueInt32(b.ak.bmw());
+                this.Top = GetControlTagValueInt(b.ak.bmw());
 
             if (ControlTagExists(b.ak.bmx()))
                 this.Name = GetControlTagValueString(b.ak.bmx());
 
             if (ControlTagExists(b.ak.bmz()))
-                this.Width = GetControlTagValueInt32(b.ak.bmz());
+                this.Width = GetControlTagValueInt(b.ak.bmz());
 
             if (ControlTagExists(b.ak.bna()))
-                this.Height = GetControlTagValueInt32(b.ak.bna());
+                this.Height = GetControlTagValueInt(b.ak.bna());
 
             if (ControlTagExists(b.ak.bnb()))
                 if (!InWorkBench)
                     this.Tag = GetControlTagValueString(b.ak.bnb());
 
             if (ControlTagExists(b.ak.bnc()))
-                this.Visible = GetControlTagValueBoolean(b.ak.bnc());
+                this.Visible = GetControlTagValueBool(b.ak.bnc());
         }
 
         private void InitializeComponent()
@@ -125,7 +125,7 @@ namespace PelnoBex.BaseServices.UserControls
                         // TreeNodeCollection; the catch below logs it instead of letting it escape
                         // the click handler.
                         TreeNodeCollection objAttributeSchema = (TreeNodeCollection)ParamCache.GlobalWizardParams.FindCustomParamObject(b.ak.dav());
-                        BaseWizard wizardForm = this.RootFormObject;
+                        BaseWizard wizardForm = this.RootForm;
                         wizardForm.ShowAttributeEditor(objAttributeSchema);
                     }
                 }

@@ -79,6 +79,10 @@ namespace PelnoBex.BaseServices.UserControls
 		/// are ignored.
 		/// </summary>
 		protected SortedList ControlAttributes = new SortedList();
+		/// <summary>
+		/// Name of an event element in a control's XML definition.
+		/// </summary>
+		protected const string C_Node_Event = Constants.cEVENT;
 
 		#region "Constructors/Destructors"
 

@@ -77,7 +77,7 @@ namespace PelnoBex.BaseServices.UserControls
 			if (this.RootForm != null)
 			{
 				RootForm.AddGeneratorStatusUpdateEvent(new BaseServices.Orchestration.BaseOrchestrator.GeneratorStatusUpdateEventHandler(UpdateOverallProgress));
-				RootForm.AddGeneratorPhaseStatusUpdateEvent(new BaseServices.Orchestration.BaseOrchestrator.GeneratorPhaseStatusUpdateEventHandler(UpdateOverallProgress));
+				RootForm.AddGeneratorPhaseStatusUpdateEvent(new BaseServices.Orchestration.BaseOrchestrator.GeneratorPhaseStatusUpdateEventHandler(UpdateTaskProgress));
 			}
 			
 		}

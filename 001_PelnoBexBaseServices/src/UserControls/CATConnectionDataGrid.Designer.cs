@@ -100,7 +100,7 @@ namespace PelnoBex.BaseServices.UserControls
             SetBaseDefaultPropertyValues();
             if (node != null)
             {
-                SetControlBaseTagValueProperties(node);
+                SetCATBaseUserControlParams(node);
                 SetValuesFromXml();
             }
 
@@ -130,50 +130,50 @@ namespace PelnoBex.BaseServices.UserControls
         {
             try
             {
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CAPTIONTEXT))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CAPTIONTEXT))
                 {
                     CaptionText = GetControlTagValueString(XmlConstants.XML_POC_NODE_CAPTIONTEXT);
                 }
 
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CAPTIONVISIBLE))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CAPTIONVISIBLE))
                 {
                     CaptionVisible = GetControlTagValueBool(XmlConstants.XML_POC_NODE_CAPTIONVISIBLE);
                 }
 
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CONTROL_ENABLED))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CONTROL_ENABLED))
                 {
                     this.Enabled = GetControlTagValueBool(XmlConstants.XML_POC_NODE_CONTROL_ENABLED);
                 }
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CONTROL_LEFT))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CONTROL_LEFT))
                 {
                     this.Left = GetControlTagValueInt(XmlConstants.XML_POC_NODE_CONTROL_LEFT);
                 }
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CONTROL_TOP))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CONTROL_TOP))
                 {
                     this.Top = GetControlTagValueInt(XmlConstants.XML_POC_NODE_CONTROL_TOP);
                 }
 
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CONTROL_NAME))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CONTROL_NAME))
                 {
                     this.Name = GetControlTagValueString(XmlConstants.XML_POC_NODE_CONTROL_NAME);
                 }
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_READONLY))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_READONLY))
                 {
                     ReadOnly = GetControlTagValueBool(XmlConstants.XML_POC_NODE_READONLY);
                 }
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CONTROL_WIDTH))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CONTROL_WIDTH))
                 {
                     this.Width = GetControlTagValueInt(XmlConstants.XML_POC_NODE_CONTROL_WIDTH);
                 }
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CONTROL_HEIGHT))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CONTROL_HEIGHT))
                 {
                     this.Height = GetControlTagValueInt(XmlConstants.XML_POC_NODE_CONTROL_HEIGHT);
                 }
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CONTROL_TAG))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CONTROL_TAG))
                 {
                     this.Tag = GetControlTagValueString(XmlConstants.XML_POC_NODE_CONTROL_TAG);
                 }
-                if (TagValueContainsKey(XmlConstants.XML_POC_NODE_CONTROL_VISIBLE))
+                if (ControlTagExists(XmlConstants.XML_POC_NODE_CONTROL_VISIBLE))
                 {
                     this.Visible = GetControlTagValueBool(XmlConstants.XML_POC_NODE_CONTROL_VISIBLE);
                 }

@@ -570,23 +570,23 @@ namespace PelnoBex.BaseServices.UserControls {
         void SetUIForSavingCustom(bool isSaving) {
             try {
                 if (isSaving) {
-                    objRootForm.Cursor = Cursors.WaitCursor;
+                    RootForm.Cursor = Cursors.WaitCursor;
                     // Eleven progress calls in OnNextClick post-increment from 0, so the values
                     // run 0 through 10 and stay within this Maximum. Adding a step that pushes the
                     // value past 11 makes the ProgressBar throw; UpdateProgressBarManually logs it
                     // and the label for that step is not shown.
                     progressBar.Maximum = 11;
-                    objRootForm.Wizard.EnableFinishButton = Crownwood.Magic.Controls.WizardControl.Status.No;
-                    objRootForm.Wizard.EnableCancelButton = Crownwood.Magic.Controls.WizardControl.Status.No;
-                    objRootForm.Wizard.EnableNextButton = Crownwood.Magic.Controls.WizardControl.Status.No;
-                    objRootForm.Wizard.EnableBackButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+                    RootForm.Wizard.EnableFinishButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+                    RootForm.Wizard.EnableCancelButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+                    RootForm.Wizard.EnableNextButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+                    RootForm.Wizard.EnableBackButton = Crownwood.Magic.Controls.WizardControl.Status.No;
 
                 } else {
-                    objRootForm.Wizard.EnableFinishButton = Crownwood.Magic.Controls.WizardControl.Status.No;
-                    objRootForm.Wizard.EnableCancelButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
-                    objRootForm.Wizard.EnableNextButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
-                    objRootForm.Wizard.EnableBackButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
-                    objRootForm.Cursor = Cursors.Default;
+                    RootForm.Wizard.EnableFinishButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+                    RootForm.Wizard.EnableCancelButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
+                    RootForm.Wizard.EnableNextButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
+                    RootForm.Wizard.EnableBackButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
+                    RootForm.Cursor = Cursors.Default;
                 }
             } catch (Exception ex) {
                 ExceptionLogger.PublishCATException(ex);

@@ -8,8 +8,8 @@ using System.Xml;
 using System.Resources;
 
 using MagicLibrary;
-using PelnoBex.BaseServices.Common;
-using PelnoBex.BaseServices.Constants;
+using static PelnoBex.BaseServices.Common;
+using static PelnoBex.BaseServices.Constants;
 using PelnoBex.BaseServices.ExceptionHandler;
 using PelnoBex.BaseServices.WizardForm;
 using PelnoBex.BaseServices.Parameters;
@@ -116,7 +116,7 @@ namespace PelnoBex.BaseServices.UserControls
                 // iterate it.
                 if (XmlControlNode != null)
                 {
-                    this.LoadControlValues(XmlControlNode);
+                    this.SetCATBaseUserControlParams(XmlControlNode);
                     this.InitializeProperties();
                     this.columnHandlers = this.GenerateColumnHandlers(XmlControlNode);
                 }
@@ -171,59 +171,59 @@ namespace PelnoBex.BaseServices.UserControls
             {
                 // Each setting is applied only when the template holds it; otherwise the
                 // GlobalInitializing default stays.
-                if (HasValue(TemplateConstants.CAPTION_TEXT))
+                if (ControlTagExists(TemplateConstants.CAPTION_TEXT))
                 {
                     this.CaptionText = GetControlTagValueString(TemplateConstants.CAPTION_TEXT);
                 }
 
-                if (HasValue(TemplateConstants.CAPTION_VISIBLE))
+                if (ControlTagExists(TemplateConstants.CAPTION_VISIBLE))
                 {
-                    this.CaptionVisible = GetControlTagValueBoolean(TemplateConstants.CAPTION_VISIBLE);
+                    this.CaptionVisible = GetControlTagValueBool(TemplateConstants.CAPTION_VISIBLE);
                 }
 
-                if (HasValue(TemplateConstants.ENABLED))
+                if (ControlTagExists(TemplateConstants.ENABLED))
                 {
-                    this.Enabled = GetControlTagValueBoolean(TemplateConstants.ENABLED);
+                    this.Enabled = GetControlTagValueBool(TemplateConstants.ENABLED);
                 }
 
-                if (HasValue(TemplateConstants.LEFT))
+                if (ControlTagExists(TemplateConstants.LEFT))
                 {
-                    this.Left = GetControlTagValueInteger(TemplateConstants.LEFT);
+                    this.Left = GetControlTagValueInt(TemplateConstants.LEFT);
                 }
 
-                if (HasValue(TemplateConstants.TOP))
+                if (ControlTagExists(TemplateConstants.TOP))
                 {
-                    this.Top = GetControlTagValueInteger(TemplateConstants.TOP);
+                    this.Top = GetControlTagValueInt(TemplateConstants.TOP);
                 }
 
-                if (HasValue(TemplateConstants.NAME))
+                if (ControlTagExists(TemplateConstants.NAME))
                 {
                     this.Name = GetControlTagValueString(TemplateConstants.NAME);
                 }
 
-                if (HasValue(TemplateConstants.READ_ONLY))
+                if (ControlTagExists(TemplateConstants.READ_ONLY))
                 {
-                    this.ReadOnly = GetControlTagValueBoolean(TemplateConstants.READ_ONLY);
+                    this.ReadOnly = GetControlTagValueBool(TemplateConstants.READ_ONLY);
                 }
 
-                if (HasValue(TemplateConstants.WIDTH))
+                if (ControlTagExists(TemplateConstants.WIDTH))
                 {
-                    this.Width = GetControlTagValueInteger(TemplateConstants.WIDTH);
+                    this.Width = GetControlTagValueInt(TemplateConstants.WIDTH);
                 }
 
-                if (HasValue(TemplateConstants.HEIGHT))
+                if (ControlTagExists(TemplateConstants.HEIGHT))
                 {
-                    this.Height = GetControlTagValueInteger(TemplateConstants.HEIGHT);
+                    this.Height = GetControlTagValueInt(TemplateConstants.HEIGHT);
                 }
 
-                if (HasValue(TemplateConstants.TAG) && !InWorkBench)
+                if (ControlTagExists(TemplateConstants.TAG) && !InWorkBench)
                 {
                     this.Tag = GetControlTagValueString(TemplateConstants.TAG);
                 }
 
-                if (HasValue(TemplateConstants.VISIBLE))
+                if (ControlTagExists(TemplateConstants.VISIBLE))
                 {
-                    this.Visible = GetControlTagValueBoolean(TemplateConstants.VISIBLE);
+                    this.Visible = GetControlTagValueBool(TemplateConstants.VISIBLE);
                 }
             }
             catch (Exception ex)
@@ -497,7 +497,7 @@ namespace PelnoBex.BaseServices.UserControls
                     return;
                 }
                
-                ADOTableWrapper[] arrTables = DatabaseWrapper.GetADOTables();
+                ADOTableWrapper[] arrTables = RootForm.GetADOTables();
 
                 DataSet objSettingsSource = (DataSet)ParamCache.GlobalWizardParams.FindCustomParamObject(ParamName);
                 DataSet objDataSet = new DataSet();
@@ -759,7 +759,7 @@ namespace PelnoBex.BaseServices.UserControls
                         intPropNameCounter++;
                     }
                 }
-                DatabaseWrapper.SetADOTableProperties(strConnection, strSchema, strTableName, arrPropertyNames, arrValues);
+                RootForm.SetADOTableProperties(strConnection, strSchema, strTableName, arrPropertyNames, arrValues);
             }
             catch (Exception ex)
             {

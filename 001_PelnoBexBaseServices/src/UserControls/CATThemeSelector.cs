@@ -4,15 +4,8 @@ using System.Collections;
 using System.Windows.Forms;
 using System.Xml;
 using PelnoBex.BaseServices.WizardForm;
-using PelnoBex.BaseServices.ContextControls;
-using PelnoBex.BaseServices.ProcessGenerator;
-using PelnoBex.BaseServices.ActionsAndSteps.ActionParameters;
 using PelnoBex.BaseServices.ExceptionHandler;
 using PelnoBex.BaseServices.Parameters;
-using PelnoBex.BaseServices.ControlsXmlHandler;
-using PelnoBex.BaseServices.ControlsDecorator;
-using PelnoBex.BaseServices.ProcessGenerator.Map;
-using PageDisplayConditionEvaluator;
 
 
 namespace PelnoBex.BaseServices.UserControls
@@ -77,7 +70,7 @@ namespace PelnoBex.BaseServices.UserControls
         {
           // Attributes must be read before SetAllCommonParameters, which only applies the
           // attributes that are present.
-          ReadAllCommonParameters(XmlControlNode);
+          SetCATBaseUserControlParams(XmlControlNode);
           SetAllCommonParameters();
         }
       }
@@ -114,38 +107,38 @@ namespace PelnoBex.BaseServices.UserControls
     {
       try
       {
-        if (ReadAttributeValue(m_XAEnabled))
+        if (ControlTagExists(Constants.TagEnabled()))
         {
-          this.Enabled = String2Bool(m_XAEnabled);
+          this.Enabled = GetControlTagValueBool(Constants.TagEnabled());
         }
-        if (ReadAttributeValue(m_XALeft))
+        if (ControlTagExists(Constants.TagLeft()))
         {
-          this.Left = String2Int(m_XALeft);
+          this.Left = GetControlTagValueInt(Constants.TagLeft());
         }
-        if (ReadAttributeValue(m_XATop))
+        if (ControlTagExists(Constants.TagTop()))
         {
-          this.Top = String2Int(m_XATop);
+          this.Top = GetControlTagValueInt(Constants.TagTop());
         }
-        if (ReadAttributeValue(m_XAName))
+        if (ControlTagExists(Constants.TagName()))
         {
-          this.Name = GetControlTagValueString(m_XAName);
+          this.Name = GetControlTagValueString(Constants.TagName());
         }
-        if (ReadAttributeValue(m_XAWidth))
+        if (ControlTagExists(Constants.TagWidth()))
         {
-          this.Width = String2Int(m_XAWidth);
+          this.Width = GetControlTagValueInt(Constants.TagWidth());
         }
-        if (ReadAttributeValue(m_XAHeight))
+        if (ControlTagExists(Constants.TagHeight()))
         {
-          this.Height = String2Int(m_XAHeight);
+          this.Height = GetControlTagValueInt(Constants.TagHeight());
         }
         // In the workbench the Tag is left alone, so no tooltip text is written there.
-        if (ReadAttributeValue(m_XAToolTip) && !InWorkBench)
+        if (ControlTagExists(Constants.TagParameterTag()) && !InWorkBench)
         {
-          this.Tag = GetControlTagValueString(m_XAToolTip);
+          this.Tag = GetControlTagValueString(Constants.TagParameterTag());
         }
-        if (ReadAttributeValue(m_XAVisible))
+        if (ControlTagExists(Constants.TagVisible()))
         {
-          this.Visible = String2Bool(m_XAVisible);
+          this.Visible = GetControlTagValueBool(Constants.TagVisible());
         }
       }
       catch (System.Exception ex)

@@ -5,9 +5,8 @@ using Crownwood.Magic.Controls;
 using PelnoBex.BaseServices.SchemaReader;
 using System.Data;
 using System.Xml;
-using BaseServices.UserControls;
 using PelnoBex.BaseServices.Parameters;
-using PelnoBex.BaseServices.SchemaReader.BaseSchemaReader;
+using static PelnoBex.BaseServices.SchemaReader.BaseSchemaReader;
 using PelnoBex.BaseServices.Generator;
 using PelnoBex.BaseServices.ExceptionHandler;
 
@@ -184,14 +183,14 @@ namespace PelnoBex.BaseServices.UserControls
 			ClearDefaultValues();
 			if(objXmlNode != null)
 			{
-				LoadXmlProperties(objXmlNode);
+				SetCATBaseUserControlParams(objXmlNode);
 				AssignPropertyValues();
 			}
 		}
 
 		private void AssignPropertyValues()
 		{
-			if( CheckTagParamInXml(CTConst.CheckboxValuesTag))
+			if( ControlTagExists(CTConst.CheckboxValuesTag))
 			{
 				// Both trees get the same setting so that the filtered copy shows the same
 				// checkboxes as trvAllTables.
@@ -199,42 +198,42 @@ namespace PelnoBex.BaseServices.UserControls
                 this.trvTableSchema.CheckBoxes = GetControlTagValueBool(CTConst.CheckboxValuesTag);
 			}
 
-			if( CheckTagParamInXml(CTConst.LeftPositionTag))
+			if( ControlTagExists(CTConst.LeftPositionTag))
 			{
 				this.Left =  GetControlTagValueInt(CTConst.LeftPositionTag);
 			}
 
-			if( CheckTagParamInXml(CTConst.TopPostionTag))
+			if( ControlTagExists(CTConst.TopPostionTag))
 			{
 				this.Top  =  GetControlTagValueInt(CTConst.TopPostionTag);
 			}
 
-			if( CheckTagParamInXml(CTConst.NameTag))
+			if( ControlTagExists(CTConst.NameTag))
 			{
 				this.Name =  GetControlTagValueString(CTConst.NameTag);
 			}
 
-			if( CheckTagParamInXml(CTConst.WidthTag))
+			if( ControlTagExists(CTConst.WidthTag))
 			{
 				this.Width =  GetControlTagValueInt(CTConst.WidthTag);
 			}
 
-			if( CheckTagParamInXml(CTConst.HeightTag))
+			if( ControlTagExists(CTConst.HeightTag))
 			{
 				this.Height = GetControlTagValueInt(CTConst.HeightTag);
 			}
 
-			if( CheckTagParamInXml(CTConst.TagTag))
+			if( ControlTagExists(CTConst.TagTag))
 			{
 				this.Tag =  GetControlTagValueString(CTConst.TagTag);
 			}
 
-			if( CheckTagParamInXml(CTConst.EnabledTag))
+			if( ControlTagExists(CTConst.EnabledTag))
 			{
 				this.Enabled = GetControlTagValueBool(CTConst.EnabledTag);
 			}
 
-			if( CheckTagParamInXml(CTConst.VisibleTag))
+			if( ControlTagExists(CTConst.VisibleTag))
 			{
 				this.Visible =  GetControlTagValueBool(CTConst.VisibleTag);
 			}

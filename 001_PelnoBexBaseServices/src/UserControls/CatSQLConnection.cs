@@ -86,7 +86,7 @@ namespace PelnoBex.BaseServices.UserControls
 
 			if (XmlControlNode != null) //In the place where the Serialise constructor is called, this can be nothing.
 			{
-				SetDefaultsFromXmlNode(XmlControlNode);
+				SetCATBaseUserControlParams(XmlControlNode);
 				LoadControlState();
 			}
 		}
@@ -123,42 +123,42 @@ namespace PelnoBex.BaseServices.UserControls
 		{
 			try
 			{
-				if (ControlNodeHasAttribute( ControlNodeAttributes.ENABLED ))
+				if (ControlTagExists( ControlNodeAttributes.ENABLED ))
 				{
 					Enabled = GetControlTagValueBool( ControlNodeAttributes.ENABLED );
 				}
 
-				if (ControlNodeHasAttribute( ControlNodeAttributes.LEFT ))
+				if (ControlTagExists( ControlNodeAttributes.LEFT ))
 				{
-					Left = Convert.ToInt32( GetControlTagValueNumeric( ControlNodeAttributes.LEFT ) );
+					Left = Convert.ToInt32( GetControlTagValueInt( ControlNodeAttributes.LEFT ) );
 				}
 
-				if (ControlNodeHasAttribute( ControlNodeAttributes.TOP ))
+				if (ControlTagExists( ControlNodeAttributes.TOP ))
 				{
-					Top = Convert.ToInt32( GetControlTagValueNumeric( ControlNodeAttributes.TOP ) );
+					Top = Convert.ToInt32( GetControlTagValueInt( ControlNodeAttributes.TOP ) );
 				}
 
-				if (ControlNodeHasAttribute( ControlNodeAttributes.NAME ))
+				if (ControlTagExists( ControlNodeAttributes.NAME ))
 				{
 					Name = GetControlTagValueString( ControlNodeAttributes.NAME );
 				}
 
-				if (ControlNodeHasAttribute( ControlNodeAttributes.WIDTH ))
+				if (ControlTagExists( ControlNodeAttributes.WIDTH ))
 				{
-					Width = Convert.ToInt32( GetControlTagValueNumeric( ControlNodeAttributes.WIDTH ) );
+					Width = Convert.ToInt32( GetControlTagValueInt( ControlNodeAttributes.WIDTH ) );
 				}
 
-				if (ControlNodeHasAttribute( ControlNodeAttributes.HEIGHT ))
+				if (ControlTagExists( ControlNodeAttributes.HEIGHT ))
 				{
-					Height = Convert.ToInt32( GetControlTagValueNumeric( ControlNodeAttributes.HEIGHT ) );
+					Height = Convert.ToInt32( GetControlTagValueInt( ControlNodeAttributes.HEIGHT ) );
 				}
 
-				if (ControlNodeHasAttribute( ControlNodeAttributes.TAG ))
+				if (ControlTagExists( ControlNodeAttributes.TAG ))
 				{
 					Tag = GetControlTagValueString( ControlNodeAttributes.TAG );
 				}
 
-				if (ControlNodeHasAttribute( ControlNodeAttributes.VISIBLE ))
+				if (ControlTagExists( ControlNodeAttributes.VISIBLE ))
 				{
 					Visible = GetControlTagValueBool( ControlNodeAttributes.VISIBLE );
 				}
@@ -863,20 +863,20 @@ namespace PelnoBex.BaseServices.UserControls
 			{
 				if (isBusy)
 				{
-					BaseWizardForm.Cursor = Cursors.WaitCursor;
+					RootForm.Cursor = Cursors.WaitCursor;
 					progressBarSetup.Maximum = 11;
-					BaseWizardForm.Wizard.EnableFinishButton = Crownwood.Magic.Controls.WizardControl.Status.No;
-					BaseWizardForm.Wizard.EnableCancelButton = Crownwood.Magic.Controls.WizardControl.Status.No;
-					BaseWizardForm.Wizard.EnableNextButton = Crownwood.Magic.Controls.WizardControl.Status.No;
-					BaseWizardForm.Wizard.EnableBackButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+					RootForm.Wizard.EnableFinishButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+					RootForm.Wizard.EnableCancelButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+					RootForm.Wizard.EnableNextButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+					RootForm.Wizard.EnableBackButton = Crownwood.Magic.Controls.WizardControl.Status.No;
 				}
 				else
 				{
-					BaseWizardForm.Wizard.EnableFinishButton = Crownwood.Magic.Controls.WizardControl.Status.No;
-					BaseWizardForm.Wizard.EnableCancelButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
-					BaseWizardForm.Wizard.EnableNextButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
-					BaseWizardForm.Wizard.EnableBackButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
-					BaseWizardForm.Cursor = Cursors.Default;		
+					RootForm.Wizard.EnableFinishButton = Crownwood.Magic.Controls.WizardControl.Status.No;
+					RootForm.Wizard.EnableCancelButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
+					RootForm.Wizard.EnableNextButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
+					RootForm.Wizard.EnableBackButton = Crownwood.Magic.Controls.WizardControl.Status.Yes;
+					RootForm.Cursor = Cursors.Default;		
 				}
 				
 			}
