@@ -641,12 +641,12 @@ namespace PelnoBex.BaseServices.WizardForm
         /// </summary>
         public void SetWizardPage(int PageNumber)
         {
-            // PageNumber values below 1 or above the page count are ignored. Values in range are
-            // assigned directly as SelectedIndex.
+            // PageNumber values below 1 or above the page count are ignored. PageNumber counts
+            // from 1, SelectedIndex from 0.
             if (PageNumber < 1) return;
             if (PageNumber > this.wizardControl.WizardPages.Count) return;
 
-            this.wizardControl.SelectedIndex = PageNumber;
+            this.wizardControl.SelectedIndex = PageNumber - 1;
 
         }
 

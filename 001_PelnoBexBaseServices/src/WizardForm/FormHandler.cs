@@ -452,8 +452,8 @@ namespace PelnoBex.BaseServices.WizardForm
 			{
 				Counter--;
 				int intLastIndex = NewCurrentDict.LastIndexOf(MagicLibrary.TextResource.Wi_BackWardSlash);
-				// A separator at position 0 is kept, so a path cannot be shortened to nothing.
-				if ( intLastIndex != 0 )
+				// A folder with no separator, or one only at position 0, is kept as it is.
+				if ( intLastIndex > 0 )
 				{
 					NewCurrentDict = NewCurrentDict.Substring(0, intLastIndex);
 				}
