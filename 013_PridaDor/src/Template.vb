@@ -124,7 +124,7 @@ Partial Public Class Template
             For Each objColumn In objTable.Columns
 
                 ' get the column display properties
-                ColumnDisplayType = objColumn.FindCustomParamWithDefault("ColumnDisplayType")
+                ColumnDisplayType = objColumn.FindCustomParamWithDefault("ColumnDisplayType", "")
                 ControlType = Generator.GetXMLElement(ColumnDisplayType, "ControlType")
                 LookupConnectionDefault = Generator.GetXMLElement(ColumnDisplayType, "LookupConnectionDefault")
                 LookupTable = Generator.GetXMLElement(ColumnDisplayType, "LookupTable")

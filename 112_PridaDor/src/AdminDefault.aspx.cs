@@ -2,8 +2,6 @@ namespace PridaDor
 {
     using PelnoBex.BaseServices;
     using PelnoBex.BaseServices.Generator;
-    using PelnoBex.BaseServices.Template;
-    using PelnoBex.BaseServices.Resource;
 	
 	public class Template 
 	{

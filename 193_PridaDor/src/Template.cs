@@ -9,6 +9,7 @@ namespace PridaDor
 	{
 		public partial class CascadeItems 
 		{
+			private System.Collections.ArrayList CascadeItemsArray = new System.Collections.ArrayList();
 			public int GetCount()
 			{
 				int returnValue = CascadeItemsArray.Count;

@@ -274,11 +274,7 @@ Partial Public Class Template
     Partial Public Class ColumnExtender
         Inherits ADOColumn
 
-        Private Generator As SchemaGenerator
-        Private adoTable As ADOTable
         Private SelectString As String
-        Private SelectedNamespace As String
-        Private ColumnDisplayType As String
         Private ColumnDescription As String = ""
         Private DesignerCodeIndent As String
         Private Visible As Boolean = True

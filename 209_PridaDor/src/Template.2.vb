@@ -136,12 +136,8 @@ Partial Public Class Template
 
     Partial Public Class ColumnExtender
         Inherits ADOColumn
-        Dim Generator As SchemaGenerator
-        Dim adoTable As ADOTable
         Dim SelectString As String
 
-        Private SelectedNamespace As String
-        Private ColumnDisplayType As String
         Private ColumnDescription As String = ""
 
         Private DesignerCodeIndent As String

@@ -1,6 +1,7 @@
 namespace PridaDor {
     public partial class Template {
         public partial class CascadeItems {
+            private System.Collections.ArrayList CascadeItemsArray = new System.Collections.ArrayList();
             public bool IsCascadeFromColumn(string ColumnName) {
                 bool functionReturnValue = false;
                 bool blnTempBatch = false;
