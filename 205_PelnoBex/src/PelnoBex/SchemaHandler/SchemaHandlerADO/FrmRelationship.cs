@@ -3,7 +3,6 @@ using System.Collections;
 using System.ComponentModel;
 using System.Drawing;
 using System.Windows.Forms;
-using PelnoBex.BaseServices.BaseDomain;
 using PelnoBex.BaseServices.ExceptionHandler;
 using PelnoBex.BaseServices.TextManipulation;
 using SchemaDialogs;

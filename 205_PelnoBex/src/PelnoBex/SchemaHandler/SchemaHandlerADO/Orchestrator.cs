@@ -10,10 +10,7 @@ using Crownwood.Magic.Controls;
 
 using PelnoBex.BaseServices;
 using PelnoBex.BaseServices.ConnectionItem;
-using PelnoBex.BaseServices.CustomException;
-using PelnoBex.BaseServices.DatabaseAnalyzerHelperDB;
 using PelnoBex.BaseServices.ExceptionHandler;
-using PelnoBex.BaseServices.Framework;
 using PelnoBex.BaseServices.Generator;
 using PelnoBex.BaseServices.MetaData;
 using PelnoBex.BaseServices.Orchestration;

@@ -7,7 +7,6 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
     using System.ComponentModel;
     using System.Windows.Forms;
     using PelnoBex.BaseServices;
-    using PelnoBex.BaseServices.XMLTools;
     using PelnoBex.BaseServices.ExceptionHandler;
     using PelnoBex.BaseServices.Parameters;
     using SchemaDialogs;
