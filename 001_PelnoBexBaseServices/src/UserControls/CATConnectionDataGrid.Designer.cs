@@ -7,7 +7,6 @@ using System.Xml;
 using PelnoBex.BaseServices.ConnectionAccess;
 using PelnoBex.BaseServices.Orchestration;
 using PelnoBex.BaseServices.ExceptionHandler;
-using PelnoBex.BaseServices.CodeArchitecture;
 using PelnoBex.BaseServices.Parameters;
 
 namespace PelnoBex.BaseServices.UserControls

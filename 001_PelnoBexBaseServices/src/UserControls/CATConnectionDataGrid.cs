@@ -11,7 +11,6 @@ using PelnoBex.BaseServices.ConnectionItem;
 using PelnoBex.BaseServices.ConnectionAccess;
 using PelnoBex.BaseServices.Orchestration;
 using PelnoBex.BaseServices.ExceptionHandler;
-using PelnoBex.BaseServices.CodeArchitecture;
 using PelnoBex.BaseServices.Parameters;
 using PelnoBex.BaseServices.MetaData;
 using PelnoBex.BaseServices.Security;

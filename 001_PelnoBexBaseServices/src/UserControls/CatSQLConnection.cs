@@ -558,7 +558,7 @@ namespace PelnoBex.BaseServices.UserControls
 					}
 
 					PelnoBex.BaseServices.ConnectionItem.ConnectionItemHelper.SaveToDataSet(
-						"", Common.connectionXML_dBaseType_SQL, PelnoBex.BaseServices.ConnectionItem.Constants.CONNECTION_TYPE_ADO, 
+						"", Common.connectionXML_dBaseType_SQL, PelnoBex.BaseServices.Constants.CONNECTION_TYPE_ADO, 
 						false, 
 						true, 
 						true, 
@@ -743,7 +743,7 @@ namespace PelnoBex.BaseServices.UserControls
 
 							if (!PelnoBex.BaseServices.ConnectionItem.ConnectionItemHelper.IsValidADOCOnnectionString(connectionString))
 							{
-								MessageBox.Show(PelnoBex.BaseServices.ConnectionItem.Constants.NOT_USING_SQLSERVER, Common.sCaption, MessageBoxButtons.OK, MessageBoxIcon.Error);
+								MessageBox.Show(PelnoBex.BaseServices.Constants.NOT_USING_SQLSERVER, Common.sCaption, MessageBoxButtons.OK, MessageBoxIcon.Error);
 								ShowNextPage = false;
 							}
 							else
@@ -1015,11 +1015,11 @@ namespace PelnoBex.BaseServices.UserControls
 
 				if (ConnectionString.IndexOf(Common.MELROZO_SQLSERVER) != -1)
 				{ 
-					dBase_Type = PelnoBex.BaseServices.ConnectionItem.Constants.connectionXML_dBaseType_SQL;
+					dBase_Type = PelnoBex.BaseServices.Constants.connectionXML_dBaseType_SQL;
 				} 
-				else if (ConnectionString.IndexOf(PelnoBex.BaseServices.ConnectionItem.Constants.ADO_SQL_PROVIDER) != -1 || ConnectionString.IndexOf(PelnoBex.BaseServices.ConnectionItem.Constants.ADO_OLEDB_PROVIDER) != -1)
+				else if (ConnectionString.IndexOf(PelnoBex.BaseServices.Constants.ADO_SQL_PROVIDER) != -1 || ConnectionString.IndexOf(PelnoBex.BaseServices.Constants.ADO_OLEDB_PROVIDER) != -1)
 				{
-					dBase_Type = PelnoBex.BaseServices.ConnectionItem.Constants.CONNECTION_TYPE_ADO;
+					dBase_Type = PelnoBex.BaseServices.Constants.CONNECTION_TYPE_ADO;
 				}
 				else if (ConnectionString.IndexOf(Common.MELROZO_IS_SHAREPOINT) != -1)
 				{
