@@ -5,7 +5,6 @@ using System.Text;
 using EnvDTE;
 using PelnoBex.BaseServices.TextManipulation;
 using PelnoBex.BaseServices.MetaData;
-using PelnoBex.BaseServices.HelperClasses;
 using PelnoBex.BaseServices.Security;
 using PelnoBex.BaseServices.ExceptionHandler;
 using PelnoBex.BaseServices.RegistryHelper;
@@ -536,6 +535,11 @@ namespace PelnoBex.BaseServices.Generator
             }
         }
 
+        public void WriteLine()
+        {
+            WriteLine("");
+        }
+
         public void WriteLine(string InputText)
         {
             try
@@ -816,6 +820,42 @@ namespace PelnoBex.BaseServices.Generator
                 rvalue = RegistryAccessor.GetLocalMachineStringValueWithDefault(Constants.WINDOWS_CURRENTVERSION_REGKEY, Constants.REGISTERED_ORGANIZATION_REGVALUE, "");
             }
             return (rvalue);
+        }
+
+        /// <summary>
+        /// Tries the registration site (registry value RegAgentSite) through the proxy. Returns an empty
+        /// text when it answers, else the reason it could not be reached.
+        /// </summary>
+        public static string TestProxyAccess(System.Net.WebProxy Proxy)
+        {
+            string SiteUrl = RegistryAccessor.GetLocalMachineStringValueWithDefault("RegAgentSite", "");
+            if (SiteUrl.Length == 0)
+            {
+                return "No registration site is set (registry value RegAgentSite).";
+            }
+            try
+            {
+                System.Net.WebRequest Request = System.Net.WebRequest.Create(SiteUrl);
+                Request.Proxy = Proxy;
+                Request.Timeout = 15000;
+                using (System.Net.WebResponse Response = Request.GetResponse())
+                {
+                }
+                return "";
+            }
+            catch (Exception e)
+            {
+                return e.Message;
+            }
+        }
+
+        /// <summary>
+        /// A key counts as valid only in the registration key form and with a registration ticket the
+        /// licence library holds for it.
+        /// </summary>
+        public static bool ValidateKey(string Key)
+        {
+            return SecurityHelper.HasValidRegistrationKey(Key) && SecurityHelper.HasValidRegistrationTicket();
         }
 
         /// <summary>
@@ -1318,7 +1358,7 @@ namespace PelnoBex.BaseServices.Generator
         /// the file, or reconstruct it passing in with the file name only (will lookup the
         /// correct path in such a case)
         /// </summary>
-        public void AddReference(Project project, string strAssemblyName)
+        public void AddReference(EnvDTE.Project project, string strAssemblyName)
         {
             try
             {
@@ -2790,7 +2830,7 @@ namespace PelnoBex.BaseServices.Generator
                         if (ci.Tables[0].Rows.Count != 0)
                         {
                             dr = ci.Tables[0].Rows[0];
-                            retConnectionString = dr[Naming.ConnectionItems.ConnectionString].ToString();
+                            retConnectionString = dr[PelnoBex.GlobalConstants.ConnectionItemConstants.ConnectionString1Column].ToString();
                         }
                     }
                 }
@@ -2818,7 +2858,7 @@ namespace PelnoBex.BaseServices.Generator
                     if (ci.Tables[0].Rows.Count != 0)
                     {
                         dr = ci.Tables[0].Rows[0];
-                        retConnectionString = dr[Naming.ConnectionItems.ConnectionName].ToString();
+                        retConnectionString = dr[PelnoBex.GlobalConstants.ConnectionItemConstants.ConnectionNameColumn].ToString();
                     }
                 }
             }
@@ -2843,7 +2883,7 @@ namespace PelnoBex.BaseServices.Generator
                     if (ci.Tables[0].Rows.Count != 0)
                     {
                         dr = ci.Tables[0].Rows[0];
-                        retConnectionString = dr[Naming.ConnectionItems.ConnectionString].ToString();
+                        retConnectionString = dr[PelnoBex.GlobalConstants.ConnectionItemConstants.ConnectionString1Column].ToString();
                     }
                 }
             }

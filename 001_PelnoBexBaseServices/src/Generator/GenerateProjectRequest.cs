@@ -13,7 +13,7 @@ namespace PelnoBex.BaseServices.Generator
         /// <summary>
         /// Null until set by the constructor, the proj setter or CreateProject.
         /// </summary>
-        private Project _prj;
+        private EnvDTE.Project _prj;
         private string _prjName = "";
         /// <summary>
         /// Defaults to false, so CreateProject does nothing unless a caller opts in.
@@ -59,7 +59,7 @@ namespace PelnoBex.BaseServices.Generator
         /// </summary>
         /// <param name="proj"></param>
         /// <param name="ProjectName"></param>
-        public GenerateProjectRequest(Project proj,string ProjectName)
+        public GenerateProjectRequest(EnvDTE.Project proj,string ProjectName)
         {
             // Use this constructor when the project already exists and IsProjectCreateRequired
             // stays false.
@@ -69,7 +69,7 @@ namespace PelnoBex.BaseServices.Generator
         /// <summary>
         /// proj
         /// </summary>
-        public Project proj 
+        public EnvDTE.Project proj 
         {
              get 
             {

@@ -10,9 +10,9 @@ namespace PelnoBex.BaseServices.Generator
 		#region "Data structure properties"
 
 		/// <summary>
-		/// Prompt lets the caller defer the overwrite choice instead of deciding up front.
+		/// YesNoToAll lets the caller defer the overwrite choice instead of deciding up front.
 		/// </summary>
-		public enum OverwriteEnum { No, Yes, Prompt };
+		public enum OverwriteEnum { No, Yes, YesNoToAll };
 		private object _BoundObject;
 		private OverwriteEnum _OverwriteExisting; 
 		private bool _FormatDocument; 

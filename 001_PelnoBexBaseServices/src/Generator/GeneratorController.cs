@@ -1,12 +1,9 @@
 using System;
 using System.Collections;
 using System.Windows.Forms;
-using PelnoBex.BaseServices.ObjectModel;
-using PelnoBex.BaseServices.WizardObjectModel;
 using PelnoBex.BaseServices.ExceptionHandler;
 using PelnoBex.BaseServices.Orchestration;
 using PelnoBex.BaseServices.Parameters;
-using PelnoBex.BaseServices.Database;
 using bak = PelnoBex.BaseServices.Keyword;
 using EnvDTE;
 using System.Xml;

@@ -3,7 +3,6 @@ using EnvDTE;
 using System.Windows.Forms;
 using Microsoft.Win32;
 using PelnoBex.BaseServices.WizardForm;
-using Crownwood.Magic.Panels;
 using Crownwood.Magic.Controls;
 using PelnoBex.BaseServices.SchemaReader;
 using PelnoBex.BaseServices.Parameters;

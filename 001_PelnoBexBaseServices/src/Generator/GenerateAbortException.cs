@@ -1,0 +1,25 @@
+// Thrown by a template to stop its own generation.
+namespace PelnoBex.BaseServices.Generator
+{
+	using System;
+
+	[Serializable]
+	public class GenerateAbortException : System.Exception 
+	{
+		public GenerateAbortException()
+		{
+		}
+
+		public GenerateAbortException(string message) : base(message)
+		{
+		}
+
+		public GenerateAbortException(string message, Exception inner) : base(message, inner)
+		{
+		}
+
+		protected GenerateAbortException(System.Runtime.Serialization.SerializationInfo info,System.Runtime.Serialization.StreamingContext context) : base(info, context)
+		{
+		}
+	}
+}
