@@ -388,7 +388,16 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         /// </summary>
         public SimpleBusinessRules SimpleBusinessRules
         {
-            get { return new SimpleBusinessRules(this); }
+            get { return mSimpleBusinessRules ?? new SimpleBusinessRules(this); }
+        }
+        private SimpleBusinessRules mSimpleBusinessRules;
+
+        /// <summary>
+        /// reads the saved rules once, so later reads use them
+        /// </summary>
+        public void LoadSimpleBusinessRules()
+        {
+            mSimpleBusinessRules = new SimpleBusinessRules(this);
         }
 
         /// <summary>
@@ -441,6 +450,31 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             catch (Exception wce)
             {
                 ExceptionLogger.PublishCATException(wce);
+            }
+        }
+
+        public void AddCustomParam(string ParamKey, object ParamValue)
+        {
+            try
+            {
+                ParamCache.GlobalWizardParams.AddCustomParam(ConnectionName, Schema, TableName, ColumnName, ParamKey, ParamValue);
+            }
+            catch (Exception wce)
+            {
+                ExceptionLogger.PublishCATException(wce);
+            }
+        }
+
+        public bool CustomParamExists(string ParamKey)
+        {
+            try
+            {
+                return ParamCache.GlobalWizardParams.CustomParamExists(ConnectionName, Schema, TableName, ColumnName, ParamKey);
+            }
+            catch (Exception wce)
+            {
+                ExceptionLogger.PublishCATException(wce);
+                return false;
             }
         }
 

@@ -6,6 +6,7 @@ using System.Data.OleDb;
 using PelnoBex.BaseServices.Parameters;
 using PelnoBex.BaseServices.TextManipulation;
 using PelnoBex.BaseServices.ExceptionHandler;
+using PelnoBex.BaseServices.SQLRepository;
 using PelnoBex.SchemaHandler.SchemaHandlerADO;
 using SchemaDialogs;
 

@@ -16,7 +16,7 @@ using SchemaDialogs;
 
 namespace PelnoBex.SchemaHandler.SchemaHandlerADO
     {
-    public  class SchemaReader : BaseSchemaReader
+    public partial class SchemaReader : BaseSchemaReader
 	{
 		#region Variables
 

@@ -2,6 +2,7 @@ using System.ComponentModel;
 using System.Data;
 using System.Drawing;
 using System.Windows.Forms;
+using static PelnoBex.SchemaHandler.SchemaHandlerADO.SchemaCache;
 
 namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 {
