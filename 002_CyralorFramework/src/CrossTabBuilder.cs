@@ -312,7 +312,7 @@ namespace Cyralor.Framework
 			// construct the columns
 			foreach (string sCol in ColumnValues) 
 			{
-				sSQL = sSQL + ", " + mAggregationFunction + "(CASE " + ProcessedFieldName(mColumnField) + " WHEN '" + sCol.Replace("'", "''") + "' THEN " + ProcessedFieldName(mValueField) + " ELSE " + sColumnValue + " END) AS " + ProcessedFieldName(sCol);
+				sSQL = sSQL + ", " + mAggregationFunction + "(CASE " + ProcessedFieldName(mColumnField) + " WHEN '" + sCol.Replace("'", "''") + "' THEN " + ProcessedFieldName(mValueField) + " ELSE " + sColumnValue + " END) AS " + mDelimiterStartChar + sCol + mDelimiterEndChar;
 			}
 
 			// ------------------

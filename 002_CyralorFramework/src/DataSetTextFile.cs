@@ -49,6 +49,7 @@ namespace Cyralor.Framework
 
 			// Construct the stream writer
 			myWriter = new StreamWriter(myStream);
+			myWriter.NewLine = LineDelimiter;
 
 			// Print the header row?
 			if (HasHeaderRow)
@@ -120,7 +121,7 @@ namespace Cyralor.Framework
 					// Remove the ending delimiter character
 					stringToWrite = stringToWrite.TrimEnd(cFieldDelimiter);
 					Response.Write(stringToWrite);
-					Response.Write(Environment.NewLine);
+					Response.Write(LineDelimiter);
 				}
 
 				// Cycle through the rows
@@ -133,7 +134,7 @@ namespace Cyralor.Framework
 					}
 					stringToWrite = stringToWrite.TrimEnd(cFieldDelimiter);
 					Response.Write(stringToWrite);
-					Response.Write(Environment.NewLine);
+					Response.Write(LineDelimiter);
 				}
 				Response.End();
 			}

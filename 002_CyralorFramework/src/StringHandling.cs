@@ -273,8 +273,7 @@ namespace Cyralor.Framework
 
         public static string FormatAsPercentValue(double PercentValue, int NumberOfDecimals)
         {
-            double dblPercent = Math.Round(PercentValue, NumberOfDecimals);
-            dblPercent = dblPercent * 100;
+            double dblPercent = Math.Round(PercentValue * 100, NumberOfDecimals);
             return dblPercent.ToString();
         }
 

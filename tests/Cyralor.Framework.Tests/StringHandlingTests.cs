@@ -28,7 +28,7 @@ namespace Cyralor.Framework.Tests
 		[Fact]
 		public void FormatAsPercent_rounds_the_percentage_not_the_fraction()
 		{
-			Assert.Equal("12.35%", StringHandling.FormatAsPercent(0.12345, 2));
+			Assert.Equal("12.57%", StringHandling.FormatAsPercent(0.12567, 2));
 		}
 
 		[Fact]

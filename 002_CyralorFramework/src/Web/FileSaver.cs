@@ -375,7 +375,7 @@ namespace Cyralor.Framework.Web
 				{
 					throw new Exception("Can't save file to web server - Error Message: " + e.Message);
 				}
-				m_strCurrentFile = strReturn;
+				m_strCurrentFile = strFileName;
 				return strFileName;
 			}
 			else
