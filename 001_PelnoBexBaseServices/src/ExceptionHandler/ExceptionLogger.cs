@@ -127,6 +127,9 @@ namespace PelnoBex.BaseServices.ExceptionHandler
 		}
 		static void InitializeExceptionLogger()
 		{
+			// Marked done before the registry is read, so an exception logged while reading it does
+			// not start the setup again.
+			m_blnInitializationDone = true;
 			// If the registry value is absent, the default is an empty folder, so Path.Combine
 			// returns the bare file name. That name resolves against the current working
 			// directory.
@@ -134,7 +137,6 @@ namespace PelnoBex.BaseServices.ExceptionHandler
 				(R.cgv(),"");
 			m_strLogFile = Path.Combine(strLogFilePath,R.cgw());
 				
-			m_blnInitializationDone = true;
 			// Resetting here would clear the flag if initialization ran again. Because the method
 			// is guarded, it only runs once.
 			m_blnExceptionsGenerated = false;

@@ -205,7 +205,8 @@ namespace PelnoBex.BaseServices.RegistryHelper
         public static void SetRegistryValue(string RegKey, string RegValue)
         {
             
-                using (RegistryKey regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(GetRegistryRootNode(), true))
+                // CreateSubKey opens the node for writing and makes it first when it is missing.
+                using (RegistryKey regKey = Microsoft.Win32.Registry.LocalMachine.CreateSubKey(GetRegistryRootNode()))
                 {
                     regKey.SetValue(RegKey, RegValue);
                     regKey.Close();
@@ -269,6 +270,12 @@ namespace PelnoBex.BaseServices.RegistryHelper
             try
             {
                 RegistryKey regKey = Microsoft.Win32.Registry.LocalMachine.OpenSubKey(RegistryPath);
+                // A missing key reads like a missing value, and is not logged: the exception logger
+                // itself reads its folder through here.
+                if (regKey == null)
+                {
+                    return null;
+                }
                 retVal = (string)regKey.GetValue(KeyName);
                 regKey.Close();
             }
