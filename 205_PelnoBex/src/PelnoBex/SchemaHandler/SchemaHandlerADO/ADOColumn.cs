@@ -199,6 +199,18 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             }
         }
 
+        /// <summary>
+        /// a national (two-byte) character column
+        /// </summary>
+        public bool IsUnicode
+        {
+            get
+            {
+                string cno = SqlDbType;
+                return cno == "NChar" || cno == "NVarChar" || cno == "NText";
+            }
+        }
+
         public bool IsDecimal
         {
             get

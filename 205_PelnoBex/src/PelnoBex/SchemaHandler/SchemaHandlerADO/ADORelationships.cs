@@ -214,8 +214,6 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                             {
                                 newRelationship.LoadChildren(conn);
                             }
-                            // Keys are boxed longs, so the string indexer, which looks up a string
-                            // key, never finds an item.
                             mIndexVal ++;
                         }
                         previousFKeyName = FKeyNameTest;
@@ -410,23 +408,23 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 		}
 
 		/// <summary>
-		/// The stored values are ADORelationship objects, so this cast to ADOColumn only succeeds
-		/// if that type converts. An unknown key gives index -1, and GetByIndex then throws.
+		/// Key is the insertion index as text. An unknown key gives index -1, and GetByIndex then
+		/// throws.
 		/// </summary>
-		public ADOColumn this[string Key] 
+		public ADORelationship this[string Key] 
 		{
 			get 
 			{
-				return (ADOColumn) mRelationshipItemsCol.GetByIndex(
-					mRelationshipItemsCol.IndexOfKey(Key));
+				return (ADORelationship) mRelationshipItemsCol.GetByIndex(
+					mRelationshipItemsCol.IndexOfKey(long.Parse(Key)));
 			}
 		}
 
-        public ADOColumn this[int Index] 
+        public ADORelationship this[int Index] 
         {
             get 
             {
-                return (ADOColumn) mRelationshipItemsCol.GetByIndex(
+                return (ADORelationship) mRelationshipItemsCol.GetByIndex(
                     Index);
             }
         }

@@ -137,7 +137,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 				if (e.EntityGroup.ToUpper() == EntityGroup.ToUpper() && e.EntityId > LowerEntityId)
 				{
 					string Key = e.EntityGroup + StringTable.ReadStringAt8692Len2() + e.EntityId.ToString();
-					Result.Add(Key);
+					Result.Add(Key.ToUpper());
 				}
 			}
 

@@ -1255,11 +1255,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                             oEntityDom.SetAttribute(StringTable.ReadStringAt6Len10(), postFix);
                             oEntityDom.SaveParameters();
                             string nodeName = entityGroup + StringTable.ReadStringAt8692Len2() + tableID.ToString();
-                            // The existence check uses the key as built, but the add uses the
-                            // upper-cased key. A node whose name differs only in case is therefore
-                            // checked against one key and stored under another, so a duplicate
-                            // upper-case key can still reach Add.
-                            if (SchemaCache.GlobalEntities.ContainsKey(nodeName) == false)
+                            if (SchemaCache.GlobalEntities.ContainsKey(nodeName.ToUpper()) == false)
                             {
                                 SchemaCache.GlobalEntities.Add(nodeName.ToUpper(), oEntityDom);
                             }

@@ -72,11 +72,10 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO {
 			string attributeRoles =
 				BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParamWithDefault(
 					ConnectionName, SchemaName, TableName, AttributeName, "" );
-			// With no entry for this attribute, the form starts from DefaultRolesKey followed by
-			// the default owner roles. The first token then comes from DefaultRolesKey rather than
-			// from a saved flag.
+			// With no entry for this attribute, the form starts from the default roles setting
+			// followed by the default owner roles.
 			if( attributeRoles.Length == 0 ) {
-				attributeRoles = Common.DefaultRolesKey +
+				attributeRoles = BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParamWithDefault( Common.DefaultRolesKey, "" ) +
 					BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParamWithDefault(
 						Common.DefaultOwnerRolesKey, "" );
 			}

@@ -26,6 +26,25 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 		public ADOTable Table;
 		/// <summary><para>Holds a reference to the Entities parameter object</para></summary>
 		public Entities GlobalEntities;
+		/// <summary><para>The schema problems found for the current table, one per line; "" when none</para></summary>
+		public string SchemaErrorMessage
+		{
+			get
+			{
+				string message = "";
+				if (schemaReader != null && Table != null)
+				{
+					foreach (DataRow row in schemaReader.cmd().Tables[Appendix.VALIDATION_TABLE_NAME].Rows)
+					{
+						if (row[0].ToString() == Table.FullTableName)
+						{
+							message += (message == "" ? "" : Environment.NewLine) + row[1];
+						}
+					}
+				}
+				return message;
+			}
+		}
 		/// <summary><para>Schema Generator</para></summary>
 		public SchemaGenerator()
 		{

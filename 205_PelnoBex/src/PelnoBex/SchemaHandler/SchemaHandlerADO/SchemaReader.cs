@@ -580,7 +580,6 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                                 {
                                 columndisplaytypedomain.DateControl = StringTable.Text4588L20();
                                 }
-                            columndisplaytypedomain.DateControl = StringTable.Text4588L20();
                             columndisplaytypedomain.SaveParameters();
                             }
                         }
@@ -1854,9 +1853,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 foreach (DataRow dr in dsDatabase.Tables[0].Rows)
 				    {
                     string strConnectionName = dr[StringTable.ReadStringAt5338Len28()].ToString();
-                    // The count is passed by value, so each connection's progress starts again
-                    // from zero rather than continuing the overall count.
-                    this.LoadItemTreeview(strConnectionName, iCurrTotal, iTotal, tvwTables);
+                    this.LoadItemTreeview(strConnectionName, ref iCurrTotal, iTotal, tvwTables);
                     }
                 }
             catch (Exception ex)
@@ -1865,7 +1862,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 }
             }
 
-        private void LoadItemTreeview(string ConnectionName, int table_count, int total_tables, TreeView tvwTables)
+        private void LoadItemTreeview(string ConnectionName, ref int table_count, int total_tables, TreeView tvwTables)
             {
             try
                 {

@@ -526,7 +526,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 				// The key comes from the hidden labels that the constructor set, not from the
 				// combos.
 				string TagValue = GetTagValue();
-                PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.AddCustomParam(this.ConnectionName.Text, this.SchemaName.Text, this.TableName.Text, this.AttributeName.Text, TagValue);
+                PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.AddCustomParam(this.ConnectionName.Text, this.SchemaName.Text, this.DatabaseName.Text, this.AttributeName.Text, TagValue);
 				Close();
 			}
 		}
@@ -567,7 +567,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 		{
 			try
 			{
-                PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.DeleteCustomParam(this.ConnectionName.Text, this.SchemaName.Text, this.TableName.Text, this.AttributeName.Text);
+                PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.DeleteCustomParam(this.ConnectionName.Text, this.SchemaName.Text, this.DatabaseName.Text, this.AttributeName.Text);
 				Close();
 			}
 			catch (Exception ex)
