@@ -891,39 +891,39 @@ namespace PelnoBex.BaseServices.Security
 				RegistryHelper.RegistryAccessor.SetRegistryValue(b.ak.bkb(), signature);
 				// Every value the pool thread needs is copied here on the UI thread.
 				// SendRegistration therefore never reads a control from a non-UI thread.
-				b.k info = new b.k();
-				info.fu = this.firstNameTextBox.Text;
-				info.fv = this.middleNameTextBox.Text;
-				info.fw = this.lastNameTextBox.Text;
-				info.fx = this.companyTextBox.Text;
-				info.fy = this.detail1TextBox.Text;
-				info.fz = this.detail2TextBox.Text;
-				info.ga = this.detail3TextBox.Text;
-				info.gb = this.emailTextBox.Text;
-				info.gc = this.detail4TextBox.Text;
-				info.gd = this.detail5TextBox.Text;
-				info.ge = this.detail6TextBox.Text;
-				info.gf = this.detail7TextBox.Text;
+				ConnectionStringInfo info = new ConnectionStringInfo();
+				info.Text1 = this.firstNameTextBox.Text;
+				info.Text2 = this.middleNameTextBox.Text;
+				info.Text3 = this.lastNameTextBox.Text;
+				info.Text4 = this.companyTextBox.Text;
+				info.Text5 = this.detail1TextBox.Text;
+				info.Text6 = this.detail2TextBox.Text;
+				info.Text7 = this.detail3TextBox.Text;
+				info.Text8 = this.emailTextBox.Text;
+				info.Text9 = this.detail4TextBox.Text;
+				info.Text10 = this.detail5TextBox.Text;
+				info.Text11 = this.detail6TextBox.Text;
+				info.Text12 = this.detail7TextBox.Text;
 				// The country starts empty so that the service gets an empty string, not null,
 				// when nothing is selected or the selected item has an empty value.
-				info.gg = "";
+				info.Text13 = "";
 				if (this.countryComboBox.SelectedItem != null)
 				{
 					// The cast assumes every item is a CATRegListItem, which holds for the items
 					// added in InitializeFields.
 					if (((CATRegListItem)this.countryComboBox.SelectedItem).Value.Length != 0)
 					{
-						info.gg = ((CATRegListItem)this.countryComboBox.SelectedItem).Value;
+						info.Text13 = ((CATRegListItem)this.countryComboBox.SelectedItem).Value;
 					}
 				}
-				info.gh = this.detail8TextBox.Text;
-				info.gi = this.detail9TextBox.Text;
-				info.gj = this.firstOptionCheckBox.Checked;
-				info.gk = this.secondOptionCheckBox.Checked;
-				info.gl = productCode;
-				info.gm = registrationKey;
-				info.gn = machineCode;
-				info.go = b.ag.ezu();
+				info.Text14 = this.detail8TextBox.Text;
+				info.Text15 = this.detail9TextBox.Text;
+				info.Flag1 = this.firstOptionCheckBox.Checked;
+				info.Flag2 = this.secondOptionCheckBox.Checked;
+				info.Text16 = productCode;
+				info.Text17 = registrationKey;
+				info.Text18 = machineCode;
+				info.Text19 = b.ag.ezu();
 				// Fire and forget: the form can close and the caller continue before the service
 				// call ends. No result or failure comes back to the UI.
 				System.Threading.ThreadPool.QueueUserWorkItem(new System.Threading.WaitCallback(this.SendRegistration), info);
@@ -958,7 +958,7 @@ namespace PelnoBex.BaseServices.Security
 		}
 
 		/// <summary>
-		/// Runs on a thread-pool thread. Anything that is not a non-null b.k is ignored. Any
+		/// Runs on a thread-pool thread. Anything that is not a non-null ConnectionStringInfo is ignored. Any
 		/// exception from the proxy or the call is swallowed, so a failed send leaves no trace and
 		/// does not affect the registry values already written.
 		/// </summary>
@@ -966,11 +966,11 @@ namespace PelnoBex.BaseServices.Security
 		{
 			if (state != null)
 			{
-				if (state is b.k)
+				if (state is ConnectionStringInfo)
 				{
 					try
 					{
-						b.k info = (b.k)state;
+						ConnectionStringInfo info = (ConnectionStringInfo)state;
 						global::BaseServices.RegisterProduct.RegisterProduct service = new global::BaseServices.RegisterProduct.RegisterProduct();
 						// The service address from the registry is used only when it is non-empty.
 						// Otherwise the proxy keeps its own default Url.
@@ -979,7 +979,7 @@ namespace PelnoBex.BaseServices.Security
 						{
 							service.Url = serviceUrl;
 						}
-						service.FullRegisterFreeFenbevioProduct(info.fu, info.fv, info.fw, info.fx, info.fy, info.fz, info.ga, info.gb, info.gc, info.gd, info.ge, info.gf, info.gg, info.gh, info.gi, info.gj, info.gk, info.gl, info.gm, info.gn, info.go);
+						service.FullRegisterFreeFenbevioProduct(info.Text1, info.Text2, info.Text3, info.Text4, info.Text5, info.Text6, info.Text7, info.Text8, info.Text9, info.Text10, info.Text11, info.Text12, info.Text13, info.Text14, info.Text15, info.Flag1, info.Flag2, info.Text16, info.Text17, info.Text18, info.Text19);
 					}
 					catch
 					{

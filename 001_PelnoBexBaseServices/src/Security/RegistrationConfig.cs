@@ -322,7 +322,7 @@ namespace PelnoBex.BaseServices.Security
                     WebProxy proxyWebServer = new WebProxy(proxyString, true);
                     // Test the proxy server information if Offline mode requested
                     string strError = Generator.BaseGenerator.TestProxyAccess(proxyWebServer);
-                    if (strError.Length == 0)
+                    if (strError.Length != 0)
                         this.lblError.Text = strError;
                     else
                         this.Close();

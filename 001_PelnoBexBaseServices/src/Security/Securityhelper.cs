@@ -39,6 +39,25 @@ namespace PelnoBex.BaseServices.Security
 			return WMIKeyServices.WMIKeyControl.CheckProductRegistration();
 		}
 
+		/// <summary>
+		/// The licensed mode only with a valid registration ticket; otherwise the mode named by the
+		/// product's registry setting (e.g. cache mode), which can never be the licensed one.
+		/// </summary>
+		public static string DetermineRuntimeMode()
+		{
+			if (HasValidRegistrationTicket())
+			{
+				return ConstantsInternal.RuntimeModeLicensed;
+			}
+
+			string sRuntimeMode = RegistryAccessor.GetLocalMachineStringValueWithDefault(ConstantsInternal.RuntimeModeValueName, "");
+			if (String.Compare(sRuntimeMode, ConstantsInternal.RuntimeModeLicensed, true) == 0)
+			{
+				sRuntimeMode = "";
+			}
+			return sRuntimeMode;
+		}
+
 		public static bool HasValidRegistrationKey(string RegistrationKey)
 		{
 			bool bRC = true;
@@ -64,10 +83,10 @@ namespace PelnoBex.BaseServices.Security
 			// If user entered a valid registration key or the
 			// valid replies, no need to go further with 
 			// license check
-			if (frmUnregistered.txtRegistrationKey.Text.ToLower() == 
+			if (frmUnregistered.eflag_Text_Box.Text.ToLower() == 
 				ConstantsInternal.ValidRegistrationKeyResult)
 			{
-				return frmUnregistered.txtRegistrationKey.Text;
+				return frmUnregistered.eflag_Text_Box.Text;
 			}
 
 			// Check for BlockOnInvalidKey parameter. This is implemented
@@ -87,7 +106,7 @@ namespace PelnoBex.BaseServices.Security
 			// upgrade to a new trial. Calling module will
 			// take the proper action based on the parameter
 			// passed back.
-			return frmUnregistered.txtRegistrationKey.Text;
+			return frmUnregistered.eflag_Text_Box.Text;
 		}
 
 		/// <summary>
@@ -952,7 +971,7 @@ namespace PelnoBex.BaseServices.Security
 				sParsedConnectionString = "";
 				sSemiColon = ConstantsRuntime.SemiColon;
 				delimStr = sSemiColon.ToCharArray();
-				sEquals = ConstantsRuntime.Equals;
+				sEquals = ConstantsRuntime.EqualsSign;
 				delimStr2 = sEquals.ToCharArray();
 
 				rConnectionString = sRepositoryConnectionString.Split(delimStr);

@@ -68,7 +68,7 @@ namespace PelnoBex.BaseServices.Security
 			frmReg.ShowDialog();
             // The free form counts as successful only when its key text, uppercased, equals the
             // free-license header. Any other result leaves this dialog open.
-            if ((frmReg.license_Key_Text_Box.Text.ToUpper() == AdobeCATEnvironmentSettings.FreeLicenseHeader))
+            if ((frmReg.resultTextBox.Text.ToUpper() == AdobeCATEnvironmentSettings.FreeLicenseHeader))
 			{
 				this.LoadRegInfo();
 				this.Close();

@@ -64,15 +64,15 @@ namespace PelnoBex.BaseServices.Security
           // "1|1".
           Int64.TryParse(
             RegistryAccessor.GetLocalMachineStringValueWithDefault(
-              @"Software\catwesuite\cat_install|MajorVersion", "1" ),
+              @"Software\catwesuite\cat_install", "MajorVersion", "1" ),
             out i64Mjr );
           Int64.TryParse(
             RegistryAccessor.GetLocalMachineStringValueWithDefault(
-              @"Software\catwesuite\cat_install|MinorVersion", "1" ),
+              @"Software\catwesuite\cat_install", "MinorVersion", "1" ),
             out i64Mnr );
 
           sProduct = RegistryAccessor.GetLocalMachineStringValueWithDefault(
-              @"Software\catwesuite\installer|ProductCode", "CATGenericWizard" );
+              @"Software\catwesuite\installer", "ProductCode", "CATGenericWizard" );
 
           sCatVersion = i64Mjr.ToString() + "|" + i64Mnr.ToString();
         }

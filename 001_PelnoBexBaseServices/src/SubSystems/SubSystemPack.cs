@@ -2,11 +2,8 @@ using System;
 using System.Data;
 using System.Data.OleDb;
 using PelnoBex.BaseServices;
-using PelnoBex.BaseServices.DBDocs;
 using PelnoBex.BaseServices.ExceptionHandler;
-using PelnoBex.BaseServices.Exceptions;
 using PelnoBex.BaseServices.Parameters;
-using PelnoBex.BaseServices.Xml;
 using PelnoBex.MagicLibrary;
 
 namespace PelnoBex.BaseServices.SubSystems
@@ -319,7 +316,7 @@ namespace PelnoBex.BaseServices.SubSystems
 					// lands in the catch and is only logged.
 					foreach (SubSystemPackTable objSubSystemPackTable in this.Tables) 
 					{
-						bool ReturnValue = objSubSystemPackTable.CreateForeignKeys(mthConnectionDetails);
+						objSubSystemPackTable.CreateForeignKeys(mthConnectionDetails);
 					}
 				}
 			}

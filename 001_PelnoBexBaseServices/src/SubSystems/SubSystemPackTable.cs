@@ -3,7 +3,6 @@ using System.Data.OleDb;
 using System.Data.SqlClient;
 using System.Xml.Serialization;
 using PelnoBex.BaseServices;
-using PelnoBex.BaseServices.DBDocs;
 using PelnoBex.BaseServices.ExceptionHandler;
 using PelnoBex.BaseServices.Parameters;
 using PelnoBex.BaseServices.SubSystems;

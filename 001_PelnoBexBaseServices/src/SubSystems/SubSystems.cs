@@ -5,8 +5,6 @@ using System.Data.OleDb;
 using PelnoBex.BaseServices.ExceptionHandler;
 using PelnoBex.BaseServices.Parameters;
 using PelnoBex.BaseServices.SQLRepository;
-using PelnoBex.BaseServices.Utilities;
-using PelnoBex.BaseServices.Utilities.StringResources;
 using PelnoBex.BaseServices.Wrappers;
 using MagicLibrary;
 

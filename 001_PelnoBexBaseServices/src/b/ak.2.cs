@@ -1,6 +1,6 @@
 using System.Text;
 namespace b {
-    internal sealed partial class ak {
+    internal partial class ak {
         /// <summary>
         /// Every member of this class follows one pattern. Each decodes `count` bytes of the shared
         /// block `h`, starting at byte `index`, using the encoding `e`, and returns a new string on

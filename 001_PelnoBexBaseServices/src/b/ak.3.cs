@@ -1,6 +1,6 @@
 namespace b
 {
-    internal sealed partial class ak
+    internal partial class ak
     {
         /// <summary>
         /// Each method here returns one stored text, named by its position and length in the pool

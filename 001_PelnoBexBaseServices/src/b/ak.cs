@@ -2,7 +2,7 @@ namespace b
 {
     using System.Text;
 
-    internal sealed partial class ak
+    internal partial class ak
     {
         /// <summary>
         /// Covers 27528 up to 27562; the returned text comes from the range [start, start +
