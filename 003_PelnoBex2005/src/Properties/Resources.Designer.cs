@@ -124,7 +124,7 @@ namespace PelnoBex2005.Properties {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to Registration failed:.
+        ///   Looks up a localized string similar to Exception.
         /// </summary>
         internal static string CAT7_REGISTRATION_TICKET_START {
             get {
