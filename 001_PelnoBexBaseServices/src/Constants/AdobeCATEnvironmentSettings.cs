@@ -12,7 +12,7 @@ namespace PelnoBex.BaseServices
 		public const string CompanyRegistrationURL = "about:blank";
 		public const string DemoGlobalParam = "DemoMode";
 		public const string DemoString = "none";
-		public const string ExceptionFlag = "Exception";
+		public const string ExceptionFlag = "Registration failed:";
 		public const string FreeLicenseHeader = "FREE LICENSE";
 		public const string NoneString = "none";
 		public const string PopupRegBadKey = "The registration key is not valid.";

@@ -24,10 +24,10 @@ namespace PelnoBex.BaseServices
 		public const string COMMON_CONNECTION_STRING_PERSIST_SECURITY_INFO_EQUALS = "Persist Security Info=False";
 		public const string COMMON_CONNECTION_STRING_PROVIDER = "Provider=SQLOLEDB.1";
 		public const string COMMON_CONNECTION_STRING_USER_ID_EQUALS = "User ID=";
-		public const string CONNECTION_KEY_DATA_SOURCE = "Data Source";
-		public const string CONNECTION_KEY_INTEGRATED_SECURITY = "Integrated Security";
-		public const string CONNECTION_KEY_PASSWORD = "Password";
-		public const string CONNECTION_KEY_USER_ID = "User ID";
+		public const string CONNECTION_KEY_DATA_SOURCE = "data source";
+		public const string CONNECTION_KEY_INTEGRATED_SECURITY = "integrated security";
+		public const string CONNECTION_KEY_PASSWORD = "password";
+		public const string CONNECTION_KEY_USER_ID = "user id";
 		public const string CONNECTION_NOT_OK = "Connection failed";
 		public const string CONNECTION_TEST_OK_CAPTION = "Connection test";
 		public const string CONNECTION_TEST_PASSED_WELL_DONE_ONTO_THE_NEXT_PAGE_CAPTION = "The connection test passed. Go on to the next page.";
@@ -58,7 +58,7 @@ namespace PelnoBex.BaseServices
 		public const string KEY_NAME_OLDOLEDBPROVIDER = "SOFTWARE\\Microsoft\\MSSQLServer\\MSSQLServer";
 		public const string KEY_NAME_OLEDB_PROVIDERS = "SOFTWARE\\Microsoft\\Microsoft SQL Server";
 		public const string LANGUAGE_VBNET = "VB.NET";
-		public const string METADATA_CONNECTION_ITEMS = "ConnectionItems";
+		public const string METADATA_CONNECTION_ITEMS = "ConnectionItem";
 		public const string METADATA_XSD_EXCLUDEDSTABLELIST_SCHEMA = "ExcludedTableList.xsd";
 		public const string METADATA_XSD_EXCLUDEDTABLELIST = "ExcludedTableList.xml";
 		public const string METADATA_XSD_MERGEPARAMNAMES = "MergeParamNames.xml";
@@ -237,7 +237,7 @@ namespace PelnoBex.BaseServices
 		public const string cHELPLINK = "HelpLink";
 		public const string cLOCATIONX = "LocationX";
 		public const string cLOCATIONY = "LocationY";
-		public const string cNAME = "Name";
+		public const string cNAME = "NAME";
 		public const string cSIZEX = "SizeX";
 		public const string cSIZEY = "SizeY";
 		public const string cTAG = "Tag";
@@ -279,7 +279,7 @@ namespace PelnoBex.BaseServices
 		public static string ConnectionStringColumn() { return "ConnectionString1"; }
 		public static string ControlEventNodeName() { return "ControlEvent"; }
 		public static string ControlEventsNodeName() { return "ControlEvents"; }
-		public static string DatabaseConnectionParam() { return "ConnectionItems"; }
+		public static string DatabaseConnectionParam() { return "ConnectionItem"; }
 		public static string DefaultDeleteRelationshipText() { return "Delete"; }
 		public static string DefaultGeneratedImageLocation() { return "Images"; }
 		public static string DefaultImageFormat() { return "png"; }

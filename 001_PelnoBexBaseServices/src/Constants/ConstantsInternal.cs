@@ -127,6 +127,8 @@ namespace PelnoBex.BaseServices
 		public const string RoleExistsQuery3 = " AND (r.LoweredRoleName = ";
 		public const string RoleInsert = "INSERT INTO dbo.aspnet_Roles (ApplicationId, RoleName, LoweredRoleName, RoleId) VALUES (";
 		public const string RoleSeparator = ",";
+		public const string RuntimeModeLicensed = "Licensed";
+		public const string RuntimeModeValueName = "RuntimeMode";
 		public const string SQLServerOleDb = "SQLOLEDB";
 		public const string ScriptSeparator = "\r\n";
 		public const string SelectApplicationId = "SELECT ApplicationId FROM dbo.aspnet_Applications WHERE ApplicationName = ";

@@ -271,7 +271,7 @@ namespace PelnoBex.BaseServices.Generator
 						else if ((isErrorFound == false) && (reuseProjectName.Length > 0))
 						{
 							// Reuse an existing project
-							Project reuseProject = masterGenerator.GetProjectFromName(myAppSolution, 
+							EnvDTE.Project reuseProject = masterGenerator.GetProjectFromName(myAppSolution, 
 								reuseProjectName);
 
 							// Prepare the struct for a re-use project
@@ -288,7 +288,7 @@ namespace PelnoBex.BaseServices.Generator
 						else if ((isErrorFound == false) && (reuseProjectNodeIndex != -1))
 						{
 							// Reuse an existing project
-							Project reuseProject = myAppSolution.Projects.Item(reuseProjectNodeIndex);
+							EnvDTE.Project reuseProject = myAppSolution.Projects.Item(reuseProjectNodeIndex);
 
 							// Prepare the struct for a re-use project
 							GenerateProjectRequest generateProjectRequest = 
