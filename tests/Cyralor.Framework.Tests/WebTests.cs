@@ -50,6 +50,7 @@ namespace Cyralor.Framework.Tests
 		[Fact]
 		public void DataSetToWebCSVFile_sends_an_attachment_without_binary_columns()
 		{
+			WebHost.Init();
 			StringWriter output = new StringWriter();
 			HttpContext.Current = new HttpContext(new HttpRequest("export.aspx", "http://localhost/export.aspx", ""), new HttpResponse(output));
 			DataSetTextFile.DataSetToWebCSVFile(NewDataSet(), "people.csv", true);
@@ -129,6 +130,11 @@ namespace Cyralor.Framework.Tests
 
 	public class GridUITests
 	{
+		public GridUITests()
+		{
+			WebHost.Init();
+		}
+
 		private static DataGridItem NewHeader(params string[] sortLinks)
 		{
 			DataGridItem header = new DataGridItem(-1, -1, ListItemType.Header);
