@@ -11,7 +11,7 @@ namespace PelnoBex.BaseServices
 		public const string DashString = "-";
 		public const string DotString = ".";
 		public const string IDString = "ID";
-		public const string InitialCAString = "CA";
+		public const string InitialCAString = "CAT";
 		public const string License = "Enter the registration key you received.";
 		public const string RegistryItem = "RegistrationKey";
 		public const string SoloUnderscore = "_";

@@ -896,16 +896,18 @@ namespace PelnoBex.BaseServices.Generator
                 string TemplateRootDirectory = PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(Constants.PELNOBEX_TEMPLATE_SOURCE_PATH_PARAM);
                 string TemplateFullPath = System.IO.Path.Combine(TemplateRootDirectory, TemplatePath);
 
-                // The namespace is corrected on a throwaway copy, and AddFromTemplate is given the
-                // untouched original. If a .Temp file is left over from an earlier run, File.Copy
-                // throws, and the method logs the error and returns null.
-                System.IO.File.Copy(TemplateFullPath, TemplateFullPath + ".Temp");
+                // The namespace is corrected on a copy that keeps the template's extension, and
+                // AddFromTemplate is given that copy, which is deleted afterwards. If a copy is left
+                // over from an earlier run, File.Copy throws, and the method logs the error and
+                // returns null.
+                string TempTemplatePath = TemplateFullPath + ".Temp" + System.IO.Path.GetExtension(TemplateFullPath);
+                System.IO.File.Copy(TemplateFullPath, TempTemplatePath);
 
-                CorrectNamespace(TemplateFullPath + ".Temp", PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(Constants.PROJECTINFO_NAMESPACE_PARAM));
+                CorrectNamespace(TempTemplatePath, PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(Constants.PROJECTINFO_NAMESPACE_PARAM));
 
-                System.IO.File.Delete(TemplateFullPath + ".Temp");
+                EnvDTE.Project proj = ((EnvDTE._Solution)soln).AddFromTemplate(TempTemplatePath, FullPath, ProjectName, true);
 
-                EnvDTE.Project proj = ((EnvDTE._Solution)soln).AddFromTemplate(TemplateFullPath, FullPath, ProjectName, true);
+                System.IO.File.Delete(TempTemplatePath);
                 return (proj);
             }
             catch (Exception e)
@@ -1427,7 +1429,8 @@ namespace PelnoBex.BaseServices.Generator
                             bool flgAddDLL = true;
                             // Take out release or debug from the file name
                             //  to avoid breaking visual studio updates.
-                            if (CopiedFileName.IndexOf(Constants.BACKWARD_SLASH) != -1)
+                            if ((CopiedFileName.IndexOf(Constants.RELEASE_ASSEMBLY_EXTENSION) != -1) ||
+                                (CopiedFileName.IndexOf(Constants.DEBUG_ASSEMBLY_EXTENSION) != -1))
                             {
                                 if (AssemblyType == Constants.ASSEMBLY_TYPE_RELEASE)
                                 {

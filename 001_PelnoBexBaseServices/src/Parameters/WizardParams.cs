@@ -929,9 +929,9 @@ namespace PelnoBex.BaseServices.Parameters
 				string XPropValue = "";
 
 				int Pos = FullParam.IndexOf(PelnoBex.BaseServices.Constants.XPROP_FIELD_DELIMIT);
-				if (Pos != 0)
+				if (Pos > 0)
 				{
-					XPropName = FullParam.Substring(0, Pos - 1).Trim();
+					XPropName = FullParam.Substring(0, Pos).Trim();
 					XPropValue = FullParam.Substring(Pos + 1, FullParam.Length - Pos - 1).Trim();
 					AddCustomParam(XPropName.ToString().ToUpper(), XPropValue);
 				}

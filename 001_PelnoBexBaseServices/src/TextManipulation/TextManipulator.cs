@@ -160,16 +160,16 @@ namespace PelnoBex.BaseServices.TextManipulation
 				string workString=rawText;
 				//remove the _ID tag
 				int intPos=workText.LastIndexOf(ReferenceData.SoloUnderscore+ReferenceData.IDString);
-				// The tag is removed only when it starts exactly five characters from the end, and
-				// at most one tag is removed because this branch returns before the second check.
-				if(intPos !=-1 && intPos==workText.Length-5)
+				// The tag is removed only when it ends the text, and at most one tag is removed
+				// because this branch returns before the second check.
+				if(intPos !=-1 && intPos==workText.Length-3)
 				{
 					workString=rawText.Substring(0,intPos);
 					return workString;
 				}
 				//remove any trailing _T tag
 				intPos=workText.LastIndexOf(ReferenceData.SoloUnderscore+ReferenceData.TString);
-				if(intPos !=-1 && intPos==workText.Length-3)
+				if(intPos !=-1 && intPos==workText.Length-2)
 				{
 					workString=rawText.Substring(0,intPos);
 					return workString;
@@ -251,7 +251,8 @@ namespace PelnoBex.BaseServices.TextManipulation
 		/// </summary>
 		public static string EscapedForXML(string rawText)
 		{
-			string outString=rawText.Replace("<","&lt;");
+			string outString=rawText.Replace("&","&amp;");
+			outString=outString.Replace("<","&lt;");
 			outString=outString.Replace(">","&gt;");
 			outString=outString.Replace("\"","&quot;");
 			return outString;
