@@ -579,7 +579,7 @@ namespace PelnoBex.BaseServices.UserControls
 						Common.DEFAULT_DBOWNER,
 						Common.DEFAULT_SCHEMA,
 						"",
-						PelnoBex.BaseServices.Personalisation.Constants.DEFAULT_ENGINE
+						PelnoBex.BaseServices.Constants.DEFAULT_ENGINE
 						);
 
 				}

@@ -1,7 +1,7 @@
 using System;
 using System.Collections;
 using System.Windows.Forms;
-using static PelnoBex.BaseServices.SchemaReader.BaseSchemaReader;
+using PelnoBex.BaseServices.SchemaReader;
 
 namespace PelnoBex.BaseServices.UserControls
 {
