@@ -1,0 +1,106 @@
+using System;
+using System.Data;
+using System.IO;
+using PelnoBex.BaseServices.Parameters;
+using Xunit;
+
+namespace PelnoBex.BaseServices.Tests
+{
+	// The wizard's parameter store (ParamCache.GlobalWizardParams) and its XML save/load.
+	[Collection("ParamCache")]
+	public class ParameterStoreTests : IDisposable
+	{
+		public ParameterStoreTests()
+		{
+			ParamCache.InitCache();
+		}
+
+		public void Dispose()
+		{
+			ParamCache.InitCache();
+		}
+
+		[Fact]
+		public void ParametersAreFoundWhateverTheCaseOfTheirName()
+		{
+			WizardParams p = ParamCache.GlobalWizardParams;
+			p.AddCustomParam("Namespace", "Acme.Shop");
+			p.AddCustomParam("Web", "Project_Type", "VBWEBPROJ");
+
+			Assert.Equal("Acme.Shop", p.FindCustomParam("NameSpace"));
+			Assert.Equal("VBWEBPROJ", p.FindCustomParam("web", "project_type"));
+			Assert.Equal("none", p.FindCustomParamWithDefault("Missing", "none"));
+		}
+
+		[Fact]
+		public void SavedParametersLoadBackWithTheirTypes()
+		{
+			string path = Path.Combine(Path.GetTempPath(), "params-" + Guid.NewGuid().ToString("N") + ".xml");
+			try
+			{
+				DataSet items = new DataSet("ConnectionItems");
+				DataTable t = items.Tables.Add("ConnectionItem");
+				t.Columns.Add("ConnectionName");
+				t.Rows.Add("Main");
+				WizardParams p = ParamCache.GlobalWizardParams;
+				p.AddCustomParam("Namespace", "Acme.Shop");
+				p.AddCustomParam("Silent", true);
+				p.AddCustomParam("ConnectionItem", items);
+				p.SerializeParameters(path);
+
+				ParamCache.InitCache();
+				ParamCache.GlobalWizardParams.DeserializeParameters(path);
+
+				WizardParams loaded = ParamCache.GlobalWizardParams;
+				Assert.Equal("Acme.Shop", loaded.FindCustomParam("Namespace"));
+				Assert.True(loaded.FindCustomParamBoolean("Silent"));
+				DataSet back = (DataSet)loaded.FindCustomParamObject("ConnectionItem");
+				Assert.Equal("Main", back.Tables[0].Rows[0]["ConnectionName"]);
+			}
+			finally
+			{
+				File.Delete(path);
+			}
+		}
+
+		[Fact]
+		public void LoadingKeepsParametersAlreadySet()
+		{
+			string path = Path.Combine(Path.GetTempPath(), "params-" + Guid.NewGuid().ToString("N") + ".xml");
+			try
+			{
+				ParamCache.GlobalWizardParams.AddCustomParam("ProjectName", "Saved");
+				ParamCache.GlobalWizardParams.SerializeParameters(path);
+				ParamCache.InitCache();
+				ParamCache.GlobalWizardParams.AddCustomParam("ProjectName", "Current");
+
+				ParamCache.GlobalWizardParams.DeserializeParameters(path);
+
+				Assert.Equal("Current", ParamCache.GlobalWizardParams.FindCustomParam("ProjectName"));
+			}
+			finally
+			{
+				File.Delete(path);
+			}
+		}
+
+		[Fact]
+		public void WizardTypeFollowsTheVisualStudioWizardGuid()
+		{
+			WizardParams p = ParamCache.GlobalWizardParams;
+			p.WizardTypeGUID = Constants.VS_GUID_NEW_PROJECT;
+			Assert.Equal(WizardParams.vsWizardType.CONTENT_GENERATION, p.WizardType);
+			p.WizardTypeGUID = Constants.VS_GUID_NEW_ITEM;
+			Assert.Equal(WizardParams.vsWizardType.ITEM_TEMPLATE, p.WizardType);
+		}
+
+		// issue 8: the name lost its last character and a missing delimiter was not noticed.
+		[Fact]
+		public void NameValueTextIsStoredUnderTheWholeName()
+		{
+			ParamCache.GlobalWizardParams.AddCustomParam("ProjectName=Shop");
+
+			Assert.Equal("Shop", ParamCache.GlobalWizardParams.FindCustomParam("ProjectName"));
+		}
+	}
+}
