@@ -1261,7 +1261,7 @@ namespace PelnoBex.BaseServices.Parameters
 				string XSDFile = System.IO.Path.Combine(XSDFolder, PelnoBex.BaseServices.Constants.METADATA_XSD_XMLSTRUCTURELOOKUPTABLES);
 				string XMLFile = System.IO.Path.Combine(XSDFolder, PelnoBex.BaseServices.Constants.METADATA_XSD_XMLDATALOOKUPTABLES);
 
-				CurrentLookups = PelnoBex.BaseServices.Orchestration.XMLXSDWrapper.LoadDataSetFromXML(XMLFile, XSDFile);
+				CurrentLookups = PelnoBex.BaseServices.Orchestration.XMLXSDWrapper.LoadDataSetFromXML(XSDFile, XMLFile);
 			}
 			catch (System.Exception ex)
 			{
