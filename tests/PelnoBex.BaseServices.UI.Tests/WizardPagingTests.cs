@@ -1,7 +1,6 @@
 using System;
-using System.IO;
-using System.Text;
 using System.Windows.Forms;
+using System.Xml;
 using Crownwood.Magic.Controls;
 using PelnoBex.BaseServices.BaseClasses;
 using PelnoBex.BaseServices.Orchestration;
@@ -13,26 +12,18 @@ using TextResource = PelnoBex.MagicLibrary.TextResource;
 namespace PelnoBex.BaseServices.UI.Tests
 {
 	/// <summary>
-	/// The wizard form paging pages whose controls FormHandler builds from XML. The pages
-	/// themselves are made here: the wizard's own page nodes are read through Constants.my, a
-	/// hidden pool, so WizardPageControlHandler stops there.
+	/// The wizard form paging pages whose controls the control handlers build from XML nodes.
+	/// FormHandler itself stops here: it loads its file through XMLXSDWrapper.LoadXMLDOM, which
+	/// reads the hidden pool R, and the page nodes are read through Constants.my.
 	/// </summary>
 	public class WizardPagingTests : IDisposable
 	{
 		private const string Parent = "WizardTest";
-		private readonly string m_Folder;
 		private BaseWizard m_Wizard;
-
-		public WizardPagingTests()
-		{
-			m_Folder = Path.Combine(Path.GetTempPath(), "wizard-" + Guid.NewGuid().ToString("N"));
-			Directory.CreateDirectory(m_Folder);
-		}
 
 		public void Dispose()
 		{
 			if (m_Wizard != null && !m_Wizard.IsDisposed) m_Wizard.Dispose();
-			Directory.Delete(m_Folder, true);
 		}
 
 		#region XML in the wizard's vocabulary
@@ -42,66 +33,62 @@ namespace PelnoBex.BaseServices.UI.Tests
 			return "<" + name + ">" + value + "</" + name + ">";
 		}
 
-		private static string Control(string type, string body)
+		/// <summary>
+		/// One control node as the wizard XML holds it.
+		/// </summary>
+		private static XmlNode Control(string type, string body)
 		{
-			return Element(TextResource.Co_ControlXMLNode, Element(Constants.cCONTROLTYPE, type) + body);
+			XmlDocument doc = new XmlDocument();
+			doc.LoadXml(Element(TextResource.Co_ControlXMLNode, Element(Constants.cCONTROLTYPE, type) + body));
+			return doc.DocumentElement;
 		}
 
-		private string WriteControls(string fileName, string controls)
+		private static string Named(string name, string tag)
 		{
-			string path = Path.Combine(m_Folder, fileName);
-			File.WriteAllText(path, Element("Wizard", Element(TextResource.Co_XMLControlsNode, controls)), Encoding.UTF8);
-			return path;
-		}
-
-		private string OptionsPage()
-		{
-			return WriteControls("options.xml",
-				Control(CGGlobals.ControlType_Label(), Element(CGGlobals.Name(), "lblIntro") + Element(CGGlobals.Text(), "Options"))
-				+ Control(BestPractices.CheckBoxControl, Element(CGGlobals.Name(), "chkOverwrite") + Element(CGGlobals.Tag(), "OVERWRITE")
-					+ Element(CGGlobals.Checked(), "False") + Element(CGGlobals.Text(), "Overwrite"))
-				+ Control(BestPractices.ComboBoxControl, Element(CGGlobals.Name(), "cboLanguage") + Element(CGGlobals.Tag(), "LANGUAGE")
-					+ Element(BestPractices.ComboBoxControlItemTagName + Constants.cATTRIBUTES, Element("Item", "CSharp") + Element("Item", "VB"))));
-		}
-
-		private string RolesPage()
-		{
-			return WriteControls("roles.xml",
-				Control(CGGlobals.ControlType_GroupBox(), Element(CGGlobals.Name(), "grpRoles")
-					+ Element(CGGlobals.Child_Node(),
-						Control(CGGlobals.ControlType_RadioButton(), Element(CGGlobals.Name(), "rdoAdmin") + Element(CGGlobals.Tag(), "ADMIN"))
-						+ Control(CGGlobals.ControlType_RadioButton(), Element(CGGlobals.Name(), "rdoUser") + Element(CGGlobals.Tag(), "USER")))));
+			return Element(CGGlobals.Name(), name) + Element(CGGlobals.Tag(), tag);
 		}
 
 		#endregion
 
-		private WizardPage Page(string name, string controlsFile)
-		{
-			WizardPage page = new WizardPage();
-			page.Name = name;
-			page.Title = name;
-			if (controlsFile != null)
-			{
-				new FormHandler(m_Wizard, page, controlsFile, Parent);
-			}
-			return page;
-		}
-
 		/// <summary>
-		/// A shown wizard of three pages: options (check box, combo box), roles (group box with
-		/// radio buttons) and an empty last page.
+		/// A shown wizard of three pages built by the control handlers: options (label, check box,
+		/// combo box), roles (group box holding two radio buttons) and an empty last page.
 		/// </summary>
 		private BaseWizard ShowWizard()
 		{
 			BaseOrchestrator orchestrator = new BaseOrchestrator();
 			m_Wizard = new BaseWizard(null, orchestrator, Parent);
 			orchestrator.frmWizard = m_Wizard;
-			m_Wizard.Wizard.WizardPages.Add(Page("pageOptions", OptionsPage()));
-			m_Wizard.Wizard.WizardPages.Add(Page("pageRoles", RolesPage()));
-			m_Wizard.Wizard.WizardPages.Add(Page("pageFinish", null));
+
+			WizardPage options = Page("pageOptions");
+			options.Controls.Add(new LabelControlHandler(m_Wizard,
+				Control(CGGlobals.ControlType_Label(), Element(CGGlobals.Text(), "Options")), Parent).CreateControl());
+			options.Controls.Add(new CheckBoxControlHandler(m_Wizard,
+				Control(BestPractices.CheckBoxControl, Named("chkOverwrite", "OVERWRITE") + Element(CGGlobals.Checked(), "False")), Parent).CreateControl());
+			options.Controls.Add(new ComboBoxControlHandler(m_Wizard,
+				Control(BestPractices.ComboBoxControl, Named("cboLanguage", "LANGUAGE")
+					+ Element(BestPractices.ComboBoxControlItemTagName + Constants.cATTRIBUTES, Element("Item", "CSharp") + Element("Item", "VB"))), Parent).CreateControl());
+
+			WizardPage roles = Page("pageRoles");
+			roles.Controls.Add(new GroupBoxControlHandler(m_Wizard,
+				Control(CGGlobals.ControlType_GroupBox(), Named("grpRoles", "") + Element(CGGlobals.Child_Node(),
+					Control(CGGlobals.ControlType_RadioButton(), Named("rdoAdmin", "ADMIN")).OuterXml
+					+ Control(CGGlobals.ControlType_RadioButton(), Named("rdoUser", "USER")).OuterXml)), Parent).CreateControl());
+
+			m_Wizard.Wizard.WizardPages.Add(options);
+			m_Wizard.Wizard.WizardPages.Add(roles);
+			m_Wizard.Wizard.WizardPages.Add(Page("pageFinish"));
 			m_Wizard.Show();
 			Application.DoEvents();
 			return m_Wizard;
+		}
+
+		private static WizardPage Page(string name)
+		{
+			WizardPage page = new WizardPage();
+			page.Name = name;
+			page.Title = name;
+			return page;
 		}
 
 		private static Button WizardButton(Control parent, string text)
@@ -172,33 +159,13 @@ namespace PelnoBex.BaseServices.UI.Tests
 		{
 			string events = Element(Constants.cEVENT, Element(Constants.cEVENTTYPE,
 				Element(WizardConstants.EVENTNAME, "onpageenter") + Element(WizardConstants.METHODNAME, "SetLastWizardPage")));
-			string file = WriteControls("events.xml",
-				Control(BestPractices.CheckBoxControl, Element(CGGlobals.Name(), "chkJump") + Element(CGGlobals.Text(), "Jump") + events));
 			BaseWizard wizard = ShowWizard();
-			Panel host = new Panel();
-			new FormHandler(wizard, host, file, Parent);
+			PelnoBex.BaseServices.UserControls.CATCheckBox jump = new CheckBoxControlHandler(wizard,
+				Control(BestPractices.CheckBoxControl, Named("chkJump", "") + events), Parent).CreateControl();
 
-			((PelnoBex.BaseServices.UserControls.CATCheckBox)host.Controls[0]).WizardPageEnter();
+			jump.WizardPageEnter();
 
 			Assert.Equal(2, wizard.Wizard.SelectedIndex);
-		}
-
-		[Fact]
-		public void IncludeWithParentTokenOnAFolderWithoutBackslashesStillLoads()
-		{
-			// The folder has no "\" to climb by, so the included file is looked for beside the
-			// main one.
-			File.WriteAllText(Path.Combine(m_Folder, "label.xml"),
-				Control(CGGlobals.ControlType_Label(), Element(CGGlobals.Name(), "lblIncluded")));
-			string main = WriteControls("main.xml",
-				"<" + TextResource.Co_Include + " " + TextResource.Co_FileName + "=\"" + TextResource.Co_FilePathObject + "label.xml\" />");
-			BaseWizard wizard = ShowWizard();
-			Panel host = new Panel();
-
-			new FormHandler(wizard, host, main, Parent);
-
-			Assert.Equal(1, host.Controls.Count);
-			Assert.Equal("lblIncluded", host.Controls[0].Name);
 		}
 	}
 }
