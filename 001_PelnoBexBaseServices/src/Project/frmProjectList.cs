@@ -238,8 +238,9 @@ namespace PelnoBex.BaseServices.Project
 					//----------------------------------------------
 					DataGridTableStyle DGTS=new DataGridTableStyle();
 					// The grid style and column formatting are applied only when Search produced a
-					// bound view.
-					DGTS.MappingName="t_wizard_bcache";
+					// bound view. The style is mapped to the loaded table, so the grid fills in its
+					// column styles.
+					DGTS.MappingName=((DataView)dgProjects.DataSource).Table.TableName;
 					// Adding a second style with the same mapping name throws, so this path must
 					// run only once per form; it runs from Load, which fires once.
 					dgProjects.TableStyles.Add(DGTS);
@@ -258,10 +259,7 @@ namespace PelnoBex.BaseServices.Project
 		private void FormatGridColumns()
 		{
 			DataGridColumnStyle TS;
-			// The style is created empty and GridColumnStyles is never filled, so these column
-			// lookups return null and the property sets that follow throw, which ends in the catch
-			// of GetScreenData.
-			DataGridTableStyle dGTStyle=dgProjects.TableStyles["t_wizard_bcache"];
+			DataGridTableStyle dGTStyle=dgProjects.TableStyles[((DataView)dgProjects.DataSource).Table.TableName];
 
 			//----------------------------------------------
 			// Column 1 : content_name

@@ -125,6 +125,7 @@ namespace PelnoBex.BaseServices.UnregisteredVersion
 			this.button2.Size = new System.Drawing.Size(170, 23);
 			this.button2.TabIndex = 6;
 			this.button2.Text = GlobalStatics.UnregisteredVersionForm_button2_Text;
+			this.button2.Click += new System.EventHandler(this.button2_Click);
 			// 
 			// UnregisteredVersionForm
 			// 

@@ -267,7 +267,7 @@ namespace PelnoBex.BaseServices.UserControls
 					LoadCurrentSchemaNodeSelectionState(trvAllTables);
 					CreateFilteredTreeView();
 
-					m_FirstTime = true;
+					m_FirstTime = false;
 
 					chkCheckAll.Checked = true;
 					chkCheckAll.Visible = false;
