@@ -5,7 +5,7 @@ namespace PelnoBex.BaseServices.UserControls
   /// <summary>
   /// Reads a theme from its image key, e.g. "0x001E-PowerPointBlue.png": the name after the
   /// number is the description, its prefix gives the palette (the theme selector's palette list,
-  /// by position) and the group.
+  /// by position) and the rest of the name the group.
   /// </summary>
   partial class ThemControl
   {
@@ -34,10 +34,12 @@ namespace PelnoBex.BaseServices.UserControls
       }
       strPal = Palettes[IndexPal].ToLower();
 
+      // The group is read from the name after the palette prefix, e.g. "PowerPointDarkBlue" -> dark.
+      string sRest = strDesc.Substring(PalettePrefixes[IndexPal].Length);
       strGrp = IndexPal == 0 ? "0" : "color";
       foreach (string sGroup in Groups)
       {
-        if (strDesc.StartsWith(sGroup))
+        if (sRest.StartsWith(sGroup))
         {
           strGrp = sGroup.ToLower();
         }
