@@ -35,7 +35,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 		public const string ConnectionItemEdit_butRunAppConnect = "butRunAppConnect";
 		public const string ConnectionItemEdit_butRunAppSetup = "butRunAppSetup";
 		public const string ConnectionItemEdit_butRuntimeAccessorSetup = "butRuntimeAccessorSetup";
-		public const string ConnectionStringAccessor_MODE_RUNTIME = "Runtime";
+		public const string ConnectionStringAccessor_MODE_RUNTIME = "RUNTIME";
 		public const string ConnectionTypes_AccessorSetup = "AccessorSetup";
 		public const string ConnectionTypes_AccessorSetupLabel = "AccessorSetupLabel";
 		public const string ConnectionTypes_AdditionalArguments = "AdditionalArguments";

@@ -48,7 +48,7 @@ namespace PelnoBex.BaseServices.UserControls
 		public const string params_Progress_Generate_Security_DBAccess_Files = "Generate Security DBAccess Files...";
 		public const string params_Progress_Generate_Settings_Table = "Generate Settings Table...";
 		public const string params_Progress_Grant_DBAccessUser_Personalization_Rights = "Grant DBAccess User Personalization Rights...";
-		public const string params_RuntimeMode_Execute = "Execute";
+		public const string params_RuntimeMode_Execute = "EXECUTE";
 		public const string params_Schema_ConnectionDataSet_ConnectionCanConnect = "ConnectionCanConnect";
 		public const string params_Schema_ConnectionDataSet_ConnectionID = "ConnectionID";
 		public const string params_Schema_ConnectionDataSet_ConnectionReadOnly = "ConnectionReadOnly";
