@@ -4,9 +4,8 @@ namespace b
 
     /// <summary>
     /// Builds the registration signature: the machine code, the signature over product code, key
-    /// and machine code, and the value sent beside them. The way these are made belongs to the
-    /// licence library, which is not part of the sources, so each call refuses and no signature
-    /// or key that could pass a check is ever made.
+    /// and machine code, and the value sent beside them. How they are made is not part of the
+    /// sources, so each call refuses and no signature or key that could pass a check is made.
     /// </summary>
     internal sealed class ag
     {
