@@ -1,12 +1,13 @@
 using System;
 using System.IO;
-using System.Windows.Forms;
 using System.Xml;
+using System.Windows.Forms;
 using PelnoBex.BaseServices.Orchestration;
 using PelnoBex.BaseServices.Parameters;
 using PelnoBex.BaseServices.UserControls;
 using PelnoBex.BaseServices.WizardForm;
 using Xunit;
+using TextResource = PelnoBex.MagicLibrary.TextResource;
 
 namespace PelnoBex.BaseServices.UI.Tests
 {
@@ -28,11 +29,12 @@ namespace PelnoBex.BaseServices.UI.Tests
 		private readonly RecordingOrchestrator m_Orchestrator = new RecordingOrchestrator();
 		private readonly BaseWizard m_Wizard;
 		private readonly Form m_Host = new Form();
+		private const string Parent = "WizardTest";
 
 		public ControlActionTests()
 		{
 			ParamCache.GlobalWizardParams.Init();
-			m_Wizard = new BaseWizard(null, m_Orchestrator, "WizardTest");
+			m_Wizard = new BaseWizard(null, m_Orchestrator, Parent);
 			m_Orchestrator.frmWizard = m_Wizard;
 		}
 
@@ -42,16 +44,23 @@ namespace PelnoBex.BaseServices.UI.Tests
 			m_Wizard.Dispose();
 		}
 
-		private static XmlNode Node(string body)
+		/// <summary>
+		/// One control node as the wizard XML holds it. (FormHandler's own file load stops at the
+		/// hidden pool in XMLXSDWrapper, so the controls are built by their handlers.)
+		/// </summary>
+		private static XmlNode Node(string controlType, string body)
 		{
 			XmlDocument doc = new XmlDocument();
-			doc.LoadXml("<Control><Text>Go</Text><Width>120</Width><Height>23</Height>" + body + "</Control>");
+			doc.LoadXml("<" + TextResource.Co_ControlXMLNode + "><" + Constants.cCONTROLTYPE + ">" + controlType + "</" + Constants.cCONTROLTYPE + ">"
+				+ "<Text>Go</Text><Width>120</Width><Height>23</Height>" + body + "</" + TextResource.Co_ControlXMLNode + ">");
 			return doc.DocumentElement;
 		}
 
-		private T Place<T>(T control) where T : CATBaseUserControl
+		/// <summary>
+		/// Puts a control the handler created on a shown form, as a wizard page holds it.
+		/// </summary>
+		private T Place<T>(T control) where T : Control
 		{
-			control.InWorkBench = false;
 			m_Host.Controls.Add(control);
 			m_Host.Show();
 			Application.DoEvents();
@@ -97,7 +106,7 @@ namespace PelnoBex.BaseServices.UI.Tests
 			// The About text is read from the assembly by a name built from these two settings.
 			ParamCache.GlobalWizardParams.AddCustomParam("SetupExecutablePath", "");
 			ParamCache.GlobalWizardParams.AddCustomParam("PelnoBex-Namespace", "Resources" + Path.DirectorySeparatorChar);
-			CATAboutUsButton button = Place(new CATAboutUsButton(Node("<Name>btnAbout</Name>"), m_Wizard));
+			CATAboutUsButton button = Place(new CATAboutUsButtonControlHandler(m_Wizard, Node(Constants.cCATABOUTUSBUTTON, "<Name>btnAbout</Name>"), Parent).CreateControl());
 			Assert.Equal("btnAbout", button.Name);
 			Assert.Equal("Go", ButtonOf(button).Text);
 
@@ -107,7 +116,7 @@ namespace PelnoBex.BaseServices.UI.Tests
 		[Fact]
 		public void ErrorListButtonAsksTheWizardForTheErrorList()
 		{
-			CATErrorListButton button = Place(new CATErrorListButton(Node(""), m_Wizard));
+			CATErrorListButton button = Place(new CATErrorListButtonControlHandler(m_Wizard, Node(Constants.cCATERRORLISTBUTTON, ""), Parent).CreateControl());
 
 			ButtonOf(button).PerformClick();
 
@@ -117,7 +126,7 @@ namespace PelnoBex.BaseServices.UI.Tests
 		[Fact]
 		public void RegisterButtonOpensTheRegistrationScreen()
 		{
-			CATRegisterButton button = Place(new CATRegisterButton(Node(""), m_Wizard));
+			CATRegisterButton button = Place(new CATRegisterButtonControlHandler(m_Wizard, Node(Constants.cCATREGISTERBUTTON, ""), Parent).CreateControl());
 
 			Assert.NotNull(ClickAndCloseDialog<PelnoBex.BaseServices.Security.Unregistered>(ButtonOf(button)));
 		}
@@ -125,8 +134,8 @@ namespace PelnoBex.BaseServices.UI.Tests
 		[Fact]
 		public void BalloonHelpButtonShowsCaptionContentAndLink()
 		{
-			CATBalloonHelpButton button = Place(new CATBalloonHelpButton(
-				Node("<Caption>Tables</Caption><Content>Pick the tables to generate.</Content><HelpLink>help/tables.html</HelpLink>"), m_Wizard));
+			CATBalloonHelpButton button = Place(new CATBalloonHelpButtonControlHandler(m_Wizard, Node(Constants.cCATBALLOONHELPBUTTON,
+				"<Caption>Tables</Caption><Content>Pick the tables to generate.</Content><HelpLink>help/tables.html</HelpLink>"), Parent).CreateControl());
 
 			ButtonOf(button).PerformClick();
 
@@ -140,7 +149,9 @@ namespace PelnoBex.BaseServices.UI.Tests
 		[Fact]
 		public void ButtonsDoNothingInTheWorkbench()
 		{
-			CATErrorListButton button = new CATErrorListButton(Node(""), m_Wizard);
+			XmlDocument doc = new XmlDocument();
+			doc.LoadXml("<Control />");
+			CATErrorListButton button = new CATErrorListButton(doc.DocumentElement, m_Wizard);
 			button.InWorkBench = true;
 
 			ButtonOf(button).PerformClick();
@@ -154,7 +165,7 @@ namespace PelnoBex.BaseServices.UI.Tests
 			ParamCache.GlobalWizardParams.AddCustomParam("EditRoles", "TRUE|Admin");
 			ParamCache.GlobalWizardParams.AddCustomParam("ViewRoles", "FALSE|");
 			ParamCache.GlobalWizardParams.AddCustomParam("Language", "VB|CS");
-			CATUserRoleDataGrid grid = Place(new CATUserRoleDataGrid(Node(""), m_Wizard));
+			CATUserRoleDataGrid grid = Place(new CATUserRoleDataGridControlHandler(m_Wizard, Node(CGGlobals.ControlType_UserRoleDataGrid(), ""), Parent).CreateControl());
 
 			grid.WizardPageEnter();
 			DataGrid dg = (DataGrid)grid.Controls[0];

@@ -11,7 +11,8 @@ namespace PelnoBex.BaseServices.UI.Tests
 {
 	/// <summary>
 	/// The table tree page: loading the schema tree on the first page entry and the Filters
-	/// dialog narrowing the shown tables.
+	/// dialog narrowing the shown tables. The tree is made as its handler's CreateControl makes it
+	/// (the handler itself reads its control type from the hidden pool Constants.my).
 	/// </summary>
 	public class TableTreeTests : System.IDisposable
 	{

@@ -5,6 +5,7 @@ using PelnoBex.BaseServices.Parameters;
 using PelnoBex.BaseServices.UserControls;
 using PelnoBex.BaseServices.WizardForm;
 using Xunit;
+using TextResource = PelnoBex.MagicLibrary.TextResource;
 
 namespace PelnoBex.BaseServices.UI.Tests
 {
@@ -25,9 +26,9 @@ namespace PelnoBex.BaseServices.UI.Tests
 			m_Wizard = new BaseWizard(null, orchestrator, "WizardTest");
 			orchestrator.frmWizard = m_Wizard;
 			XmlDocument doc = new XmlDocument();
-			doc.LoadXml("<Control><Width>637</Width><Height>257</Height></Control>");
-			m_Selector = new CATThemeSelector(doc.DocumentElement, m_Wizard);
-			m_Selector.InWorkBench = false;
+			doc.LoadXml("<" + TextResource.Co_ControlXMLNode + "><" + Constants.cCONTROLTYPE + ">" + Constants.cTHEMESELECTORCONTROL + "</" + Constants.cCONTROLTYPE + ">"
+				+ "<Width>637</Width><Height>257</Height></" + TextResource.Co_ControlXMLNode + ">");
+			m_Selector = new CATThemeSelectorControlHandler(m_Wizard, doc.DocumentElement, "WizardTest").CreateControl();
 			m_Host.Controls.Add(m_Selector);
 			m_Host.Show();
 			Application.DoEvents();
