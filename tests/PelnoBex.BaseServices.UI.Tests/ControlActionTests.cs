@@ -2,6 +2,7 @@ using System;
 using System.IO;
 using System.Xml;
 using System.Windows.Forms;
+using PelnoBex.BaseServices.BaseClasses;
 using PelnoBex.BaseServices.Orchestration;
 using PelnoBex.BaseServices.Parameters;
 using PelnoBex.BaseServices.UserControls;
@@ -144,6 +145,35 @@ namespace PelnoBex.BaseServices.UI.Tests
 			Assert.True(balloon.IsBalloon);
 			Assert.Equal("Tables", balloon.ToolTipTitle);
 			Assert.Equal("Pick the tables to generate." + Environment.NewLine + "help/tables.html", balloon.GetToolTip(ButtonOf(button)));
+		}
+
+		[Fact]
+		public void GlobalSettingsButtonEditsTheSettingsInItsDialog()
+		{
+			ParamCache.GlobalWizardParams.AddCustomParam("MaxProperties", "10");
+			CATGlobalSettingsButton button = Place(new CATGlobalSettingsButtonControlHandler(m_Wizard,
+				Node(BestPractices.CATGlobalSettingsButtonControl, ""), Parent).CreateControl());
+
+			// The value is changed in the dialog's grid, then OK.
+			Timer timer = new Timer();
+			timer.Interval = 200;
+			timer.Tick += delegate
+			{
+				foreach (Form form in Application.OpenForms)
+				{
+					if (!(form is PelnoBex.BaseServices.Dialogs.GlobalSettingsForm)) continue;
+					timer.Stop();
+					System.Data.DataTable settings = (System.Data.DataTable)((DataGrid)form.Controls["dgSettings"]).DataSource;
+					settings.Select("Name = 'MAXPROPERTIES'")[0]["Value"] = "25";
+					((Button)form.AcceptButton).PerformClick();
+					return;
+				}
+			};
+			timer.Start();
+			ButtonOf(button).PerformClick();
+			timer.Dispose();
+
+			Assert.Equal("25", ParamCache.GlobalWizardParams.FindCustomParam("MaxProperties"));
 		}
 
 		[Fact]
