@@ -3,6 +3,7 @@ using System;
 using System.Collections.Generic;
 using System.IO;
 using System.Reflection;
+using System.Windows.Forms;
 using Microsoft.VisualStudio.TemplateWizard;
 
 namespace VisualStudioHost
@@ -21,10 +22,20 @@ namespace VisualStudioHost
                 Console.Error.WriteLine("usage: Host.exe <project folder> [<new item name>]");
                 return 2;
             }
-            if (args.Length > 1)
-                AddNewItem(args[0], args[1]);
-            else
-                NewProject(args[0]);
+            // Visual Studio reports an exception from a wizard's window or call and goes on running.
+            Application.ThreadException += (s, e) => Console.Error.WriteLine(e.Exception);
+            try
+            {
+                if (args.Length > 1)
+                    AddNewItem(args[0], args[1]);
+                else
+                    NewProject(args[0]);
+            }
+            catch (Exception e)
+            {
+                Console.Error.WriteLine(e);
+                return 1;
+            }
             return 0;
         }
 
