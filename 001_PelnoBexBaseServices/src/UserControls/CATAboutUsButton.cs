@@ -7,118 +7,24 @@ namespace PelnoBex.BaseServices.UserControls
 	/// <summary>
 	/// A button that opens the About box.
 	/// </summary>
-	public class CATAboutUsButton : PelnoBex.BaseServices.UserControls.CATBaseUserControl
+	public class CATAboutUsButton : PelnoBex.BaseServices.UserControls.CATButtonUserControl
 	{
-		#region "Sub Controls"
-		private System.Windows.Forms.Button btnAboutUs;
-		#endregion "Sub Controls"
-
 		#region "Constructors/Destructors"
 		public CATAboutUsButton(PelnoBex.BaseServices.WizardForm.BaseWizard objRootForm) : base(objRootForm)
 		{
-			InitializeComponent();
-			SetDefaultParams(null);
 		}
 
-		public CATAboutUsButton(XmlNode XmlControlNode, PelnoBex.BaseServices.WizardForm.BaseWizard objRootForm) : base(objRootForm)
+		public CATAboutUsButton(XmlNode XmlControlNode, PelnoBex.BaseServices.WizardForm.BaseWizard objRootForm) : base(XmlControlNode, objRootForm)
 		{
-			InitializeComponent();
-			SetDefaultParams(XmlControlNode);
-		}
-
-		private void SetDefaultParams(XmlNode XmlControlNode)
-		{
-			SetWizardParametersToDefaults();
-
-			if (XmlControlNode != null)
-			{
-				SetCATBaseUserControlParams(XmlControlNode);
-				UpdateControlDisplay();
-			}
 		}
 		#endregion "Constructors/Destructors"
 
-		#region "Default initialisation of wizard control"
-		private void SetWizardParametersToDefaults()
-		{
-			this.Enabled = true;
-			this.Left = 0;
-			this.Top = 0;
-			this.Name = "";
-			this.Width = 0;
-			this.Height = 0;
-			if (!InWorkBench)
-				this.Tag = "";
-			this.Visible = true;
-			btnAboutUs.Text = "";
-		}
-
-		private void UpdateControlDisplay()
-		{
-			if (ControlTagExists(Constants.TagText()))
-				btnAboutUs.Text = GetControlTagValueString(Constants.TagText());
-			if (ControlTagExists(Constants.TagEnabled()))
-				this.Enabled = GetControlTagValueBool(Constants.TagEnabled());
-			if (ControlTagExists(Constants.TagLeft()))
-				this.Left = GetControlTagValueInt(Constants.TagLeft());
-			if (ControlTagExists(Constants.TagTop()))
-				this.Top = GetControlTagValueInt(Constants.TagTop());
-			if (ControlTagExists(Constants.TagName()))
-				this.Name = GetControlTagValueString(Constants.TagName());
-			if (ControlTagExists(Constants.TagWidth()))
-				this.Width = GetControlTagValueInt(Constants.TagWidth());
-			if (ControlTagExists(Constants.TagHeight()))
-				this.Height = GetControlTagValueInt(Constants.TagHeight());
-			if (ControlTagExists(Constants.TagParameterTag()))
-				if (!InWorkBench)
-					this.Tag = GetControlTagValueString(Constants.TagParameterTag());
-			if (ControlTagExists(Constants.TagVisible()))
-				this.Visible = GetControlTagValueBool(Constants.TagVisible());
-		}
-		#endregion
-
-		#region "Internal Initialisation of all display components for this control"
-		private void InitializeComponent()
-		{
-			this.btnAboutUs = new System.Windows.Forms.Button();
-			this.SuspendLayout();
-			// 
-			// btnAboutUs
-			// 
-			this.btnAboutUs.Dock = System.Windows.Forms.DockStyle.Fill;
-			this.btnAboutUs.Location = new System.Drawing.Point(0, 0);
-			this.btnAboutUs.Name = "btnAboutUs";
-			this.btnAboutUs.Size = new System.Drawing.Size(192, 23);
-			this.btnAboutUs.TabIndex = 0;
-			this.btnAboutUs.UseVisualStyleBackColor = true;
-			this.btnAboutUs.Click += new System.EventHandler(this.btnAboutUs_Click);
-			// 
-			// CATAboutUsButton
-			// 
-			this.Controls.Add(this.btnAboutUs);
-			this.Name = "CATAboutUsButton";
-			this.Size = new System.Drawing.Size(192, 23);
-			this.ResumeLayout(false);
-		}
-		#endregion "Internal Initialisation of all display components for this control"
-
 		#region "Event handlers for internal sub controls"
-		private void btnAboutUs_Click(object sender, System.EventArgs e)
+		protected override void ButtonClickAction()
 		{
-			try
-			{
-				//exit if in the wizard workbench
-				if (InWorkBench)
-					return;
-
-				// Opened modally, so the wizard waits until the About box closes.
-				PelnoBex.BaseServices.AboutUs.AboutUsForm frmAboutUs = new PelnoBex.BaseServices.AboutUs.AboutUsForm();
-				frmAboutUs.ShowDialog();
-			}
-			catch (System.Exception ex)
-			{
-				ExceptionHandler.ExceptionLogger.PublishCATException(ex);
-			}
+			// Opened modally, so the wizard waits until the About box closes.
+			PelnoBex.BaseServices.AboutUs.AboutUsForm frmAboutUs = new PelnoBex.BaseServices.AboutUs.AboutUsForm();
+			frmAboutUs.ShowDialog();
 		}
 		#endregion "Event handlers for internal sub controls"
 	}

@@ -7,117 +7,23 @@ namespace PelnoBex.BaseServices.UserControls
 	/// <summary>
 	/// A button that opens the registration screen of the licence check.
 	/// </summary>
-	public class CATRegisterButton : PelnoBex.BaseServices.UserControls.CATBaseUserControl
+	public class CATRegisterButton : PelnoBex.BaseServices.UserControls.CATButtonUserControl
 	{
-		#region "Sub Controls"
-		private System.Windows.Forms.Button btnRegister;
-		#endregion "Sub Controls"
-
 		#region "Constructors/Destructors"
 		public CATRegisterButton(PelnoBex.BaseServices.WizardForm.BaseWizard objRootForm) : base(objRootForm)
 		{
-			InitializeComponent();
-			SetDefaultParams(null);
 		}
 
-		public CATRegisterButton(XmlNode XmlControlNode, PelnoBex.BaseServices.WizardForm.BaseWizard objRootForm) : base(objRootForm)
+		public CATRegisterButton(XmlNode XmlControlNode, PelnoBex.BaseServices.WizardForm.BaseWizard objRootForm) : base(XmlControlNode, objRootForm)
 		{
-			InitializeComponent();
-			SetDefaultParams(XmlControlNode);
-		}
-
-		private void SetDefaultParams(XmlNode XmlControlNode)
-		{
-			SetWizardParametersToDefaults();
-
-			if (XmlControlNode != null)
-			{
-				SetCATBaseUserControlParams(XmlControlNode);
-				UpdateControlDisplay();
-			}
 		}
 		#endregion "Constructors/Destructors"
 
-		#region "Default initialisation of wizard control"
-		private void SetWizardParametersToDefaults()
-		{
-			this.Enabled = true;
-			this.Left = 0;
-			this.Top = 0;
-			this.Name = "";
-			this.Width = 0;
-			this.Height = 0;
-			if (!InWorkBench)
-				this.Tag = "";
-			this.Visible = true;
-			btnRegister.Text = "";
-		}
-
-		private void UpdateControlDisplay()
-		{
-			if (ControlTagExists(Constants.TagText()))
-				btnRegister.Text = GetControlTagValueString(Constants.TagText());
-			if (ControlTagExists(Constants.TagEnabled()))
-				this.Enabled = GetControlTagValueBool(Constants.TagEnabled());
-			if (ControlTagExists(Constants.TagLeft()))
-				this.Left = GetControlTagValueInt(Constants.TagLeft());
-			if (ControlTagExists(Constants.TagTop()))
-				this.Top = GetControlTagValueInt(Constants.TagTop());
-			if (ControlTagExists(Constants.TagName()))
-				this.Name = GetControlTagValueString(Constants.TagName());
-			if (ControlTagExists(Constants.TagWidth()))
-				this.Width = GetControlTagValueInt(Constants.TagWidth());
-			if (ControlTagExists(Constants.TagHeight()))
-				this.Height = GetControlTagValueInt(Constants.TagHeight());
-			if (ControlTagExists(Constants.TagParameterTag()))
-				if (!InWorkBench)
-					this.Tag = GetControlTagValueString(Constants.TagParameterTag());
-			if (ControlTagExists(Constants.TagVisible()))
-				this.Visible = GetControlTagValueBool(Constants.TagVisible());
-		}
-		#endregion
-
-		#region "Internal Initialisation of all display components for this control"
-		private void InitializeComponent()
-		{
-			this.btnRegister = new System.Windows.Forms.Button();
-			this.SuspendLayout();
-			// 
-			// btnRegister
-			// 
-			this.btnRegister.Dock = System.Windows.Forms.DockStyle.Fill;
-			this.btnRegister.Location = new System.Drawing.Point(0, 0);
-			this.btnRegister.Name = "btnRegister";
-			this.btnRegister.Size = new System.Drawing.Size(192, 23);
-			this.btnRegister.TabIndex = 0;
-			this.btnRegister.UseVisualStyleBackColor = true;
-			this.btnRegister.Click += new System.EventHandler(this.btnRegister_Click);
-			// 
-			// CATRegisterButton
-			// 
-			this.Controls.Add(this.btnRegister);
-			this.Name = "CATRegisterButton";
-			this.Size = new System.Drawing.Size(192, 23);
-			this.ResumeLayout(false);
-		}
-		#endregion "Internal Initialisation of all display components for this control"
-
 		#region "Event handlers for internal sub controls"
-		private void btnRegister_Click(object sender, System.EventArgs e)
+		protected override void ButtonClickAction()
 		{
-			try
-			{
-				//exit if in the wizard workbench
-				if (InWorkBench)
-					return;
-
-				// The registration dialog decides alone; a key entered there is checked by the licence flow.
-				PelnoBex.BaseServices.Security.SecurityHelper.DisplayRegistrationScreen();
-			}
-			catch (System.Exception ex)
-			{
-				ExceptionHandler.ExceptionLogger.PublishCATException(ex);
-			}
+			// The registration dialog decides alone; a key entered there is checked by the licence flow.
+			PelnoBex.BaseServices.Security.SecurityHelper.DisplayRegistrationScreen();
 		}
 		#endregion "Event handlers for internal sub controls"
 	}
