@@ -124,7 +124,7 @@ namespace PelnoBex2005.Properties {
         }
         
         /// <summary>
-        ///   Looks up a localized string similar to Exception.
+        ///   Looks up a localized string similar to Registration failed:.
         /// </summary>
         internal static string CAT7_REGISTRATION_TICKET_START {
             get {
