@@ -82,8 +82,6 @@ namespace PelnoBex.BaseServices.UserControls
 		#region "Internal Initialisation of all display components for this control"
 		private void InitializeComponent()
 		{
-			// The inner button is named after the control: CATAboutUsButton holds btnAboutUs.
-			string strControlName = this.GetType().Name;
 			this.btnAction = new System.Windows.Forms.Button();
 			this.SuspendLayout();
 			// 
@@ -91,7 +89,7 @@ namespace PelnoBex.BaseServices.UserControls
 			// 
 			this.btnAction.Dock = System.Windows.Forms.DockStyle.Fill;
 			this.btnAction.Location = new System.Drawing.Point(0, 0);
-			this.btnAction.Name = "btn" + strControlName.Substring("CAT".Length, strControlName.Length - "CAT".Length - "Button".Length);
+			this.btnAction.Name = "btnAction";
 			this.btnAction.Size = new System.Drawing.Size(192, 23);
 			this.btnAction.TabIndex = 0;
 			this.btnAction.UseVisualStyleBackColor = true;
@@ -100,7 +98,7 @@ namespace PelnoBex.BaseServices.UserControls
 			// CATButtonUserControl
 			// 
 			this.Controls.Add(this.btnAction);
-			this.Name = strControlName;
+			this.Name = this.GetType().Name;
 			this.Size = new System.Drawing.Size(192, 23);
 			this.ResumeLayout(false);
 		}
