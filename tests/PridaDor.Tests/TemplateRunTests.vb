@@ -1,3 +1,4 @@
+Imports System.Collections.Generic
 Imports System.IO
 Imports System.Reflection
 Imports PelnoBex.BaseServices
@@ -85,6 +86,28 @@ Public Class TemplateRunTests
         ' The table was read without a connection row, so its default connection name is empty.
         Assert.Contains(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "g_Conn = new SqlCeConnection(Settings.ConnectionString);", lines)
         Assert.Equal("}", lines(lines.Length - 1))
+    End Sub
+
+    <Fact>
+    Public Sub Regenerating_KeepsTheTextWrittenInAPreservedRegion()
+        ParamCache.GlobalWizardParams.AddCustomParam("Namespace", "Acme.Orders")
+        Dim generator As SchemaGenerator = NewGenerator()
+        Dim outputPath As String = Path.Combine(OutputDir, "Login.aspx.cs")
+        Run(generator, "PridaDor212", outputPath)
+        ' A hand-written line between the markers of the template's click-handler region.
+        Dim lines As New List(Of String)(File.ReadAllLines(outputPath))
+        Dim regionStart As Integer = lines.FindIndex(Function(line) line.Contains("cmdLogin_ClickCustomProcessing"))
+        lines.Insert(regionStart + 1, vbTab & vbTab & vbTab & "AuditLogin();")
+        File.WriteAllLines(outputPath, lines.ToArray())
+
+        ParamCache.GlobalWizardParams.AddCustomParam("Namespace", "Acme.Sales")
+        Run(generator, "PridaDor212", outputPath)
+
+        Dim regenerated As String() = File.ReadAllLines(outputPath)
+        Assert.Contains("namespace Acme.Sales", regenerated)
+        Dim newStart As Integer = Array.FindIndex(regenerated, Function(line) line.Contains("cmdLogin_ClickCustomProcessing"))
+        Assert.Equal(vbTab & vbTab & vbTab & "AuditLogin();", regenerated(newStart + 1))
+        Assert.Contains("cmdLogin_ClickCustomProcessing", regenerated(newStart + 2))
     End Sub
 
     <Fact>
