@@ -383,15 +383,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         }
 
         /// <summary>
-        /// number of characters shown for the column
+        /// number of characters shown for the column, as text (written into markup as it is)
         /// </summary>
-        public int DefaultDisplayLength
+        public string DefaultDisplayLength
         {
             get
             {
-                if (ClrType == typeof(string) && ColumnSize > 0 && ColumnSize < 1000000000) return ColumnSize;
-                if (IsNumeric && NumericPrecision > 0) return NumericPrecision + (NumericScale > 0 ? 2 : 1);
-                return ColumnSize > 0 && ColumnSize < 1000000000 ? ColumnSize : 10;
+                if (ClrType == typeof(string) && ColumnSize > 0 && ColumnSize < 1000000000) return ColumnSize.ToString();
+                if (IsNumeric && NumericPrecision > 0) return (NumericPrecision + (NumericScale > 0 ? 2 : 1)).ToString();
+                return (ColumnSize > 0 && ColumnSize < 1000000000 ? ColumnSize : 10).ToString();
             }
         }
 

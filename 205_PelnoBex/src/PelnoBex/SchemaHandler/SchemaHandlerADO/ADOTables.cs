@@ -5,6 +5,7 @@ using System.Data.OleDb;
 
 using PelnoBex.BaseServices.ExceptionHandler;
 using PelnoBex.BaseServices.SchemaReader;
+using SchemaDialogs;
 
 namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 {
@@ -68,7 +69,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 DataRow row = Reader.FindDataRowByName(connectionName);
                 if (row != null)
                 {
-                    ADOTables tables = new ADOTables(row, new ADOTable(row).ConnectionString1, ReadColumns, ReadRelationships, TableList, Reader);
+                    ADOTables tables = new ADOTables(row, row[StringTable.ReadStringAt36442Len34()].ToString(), ReadColumns, ReadRelationships, TableList, Reader);
                     tables.CopyTo(this);
                 }
             }
