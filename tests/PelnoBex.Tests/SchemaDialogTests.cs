@@ -83,16 +83,54 @@ namespace PelnoBex.Tests
             }
         }
 
+        /// <summary>
+        /// Opens a modal dialog through its caller and closes it from a timer once it shows;
+        /// returns the dialog that was shown.
+        /// </summary>
+        private static Form ShowModal<T>(Action open) where T : Form
+        {
+            Form shown = null;
+            using (Timer timer = new Timer())
+            {
+                timer.Interval = 100;
+                timer.Tick += delegate
+                {
+                    foreach (Form form in Application.OpenForms)
+                    {
+                        if (form is T && form.Visible)
+                        {
+                            shown = form;
+                            form.Close();
+                            timer.Stop();
+                            return;
+                        }
+                    }
+                };
+                timer.Start();
+                open();
+            }
+            return shown;
+        }
+
         [Fact]
-        public void ErrorListShowsTheValidationRows()
+        public void AttributeEditorOpensFromTheOrchestrator()
+        {
+            SchemaModelTests.LoadModel();
+            TreeView wizardTree = new TreeView();
+            wizardTree.Nodes.Add("").Nodes.Add("Tables").Nodes.Add(new ADOTableTreeNode("", "", "Orders", "TABLE", true));
+            Orchestrator orchestrator = new Orchestrator();
+            Form shown = ShowModal<SchemaBrowserForm>(() => orchestrator.ShowAttributeEditor(wizardTree.Nodes));
+            Assert.NotNull(shown);
+        }
+
+        [Fact]
+        public void ErrorListOpensFromTheOrchestratorWithTheValidationRows()
         {
             SchemaModelTests.LoadModel();
             SchemaCache.ADOSchemaReader.AnalyzeMetaData();
-            using (TableErrorForm form = new TableErrorForm())
-            {
-                form.Show();
-                Assert.True(form.Visible);
-            }
+            Orchestrator orchestrator = new Orchestrator();
+            Form shown = ShowModal<TableErrorForm>(() => orchestrator.ShowErrorList());
+            Assert.NotNull(shown);
         }
     }
 }
