@@ -22,7 +22,7 @@ RUNNER=$(ls ~/.nuget/packages/xunit.runner.console/2.9.3/tools/net48/xunit.conso
 OUT=$(mktemp -d)
 for dll in tests/*/bin/Debug/net48/*.Tests.dll; do
   name=$(basename "$dll" .dll)
-  xvfb-run -a mono "$RUNNER" "$dll" -xml "$OUT/$name.xml" -noshadow || true
+  timeout 900 xvfb-run -a mono "$RUNNER" "$dll" -xml "$OUT/$name.xml" -noshadow || true
   [ -f "$OUT/$name.xml" ] || echo "<assemblies><assembly name=\"$name\" passed=\"0\" failed=\"1\"/></assemblies>" > "$OUT/$name.xml"
 done
 python3 - "$OUT" <<'PY'
