@@ -1,6 +1,8 @@
-// AdobeCATEnvironmentSettings: texts and markers of the registration dialog (Unregistered). None lets an unregistered copy count as registered.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Texts and markers of the registration dialog (Unregistered). None lets an unregistered copy count as registered.
+	/// </summary>
 	public class AdobeCATEnvironmentSettings
 	{
 		private AdobeCATEnvironmentSettings()

@@ -1,6 +1,8 @@
-// CommandStrings: SQL pieces of the project property table (ProjectPropertyData).
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// SQL pieces of the project property table (ProjectPropertyData).
+	/// </summary>
 	public class CommandStrings
 	{
 		private CommandStrings()

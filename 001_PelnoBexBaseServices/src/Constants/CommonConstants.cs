@@ -1,6 +1,8 @@
-// CommonConstants: SQL pieces and type names of the sub-system scripts (SubSystems).
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// SQL pieces and type names of the sub-system scripts (SubSystems).
+	/// </summary>
 	public class CommonConstants
 	{
 		private CommonConstants()

@@ -1,6 +1,8 @@
-// ConnectionTags: column names of a connection item row.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Column names of a connection item row.
+	/// </summary>
 	public class ConnectionTags
 	{
 		private ConnectionTags()

@@ -1,6 +1,8 @@
-// ConstantTexts: characters and window names used by the generator.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Characters and window names used by the generator.
+	/// </summary>
 	public class ConstantTexts
 	{
 		private ConstantTexts()

@@ -1,7 +1,9 @@
-// Constants: the shared names and values of the wizard (parameter names, registry values, XML tags,
-// SQL pieces). Values are worked out from how the callers use them.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// The shared names and values of the wizard (parameter names, registry values, XML tags,
+	/// SQL pieces). Values are worked out from how the callers use them.
+	/// </summary>
 	public class Constants
 	{
 		private Constants()

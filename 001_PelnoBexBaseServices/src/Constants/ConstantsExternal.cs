@@ -1,6 +1,8 @@
-// ConstantsExternal: wizard parameter names and characters the security set-up shares with the rest of the wizard.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Wizard parameter names and characters the security set-up shares with the rest of the wizard.
+	/// </summary>
 	public class ConstantsExternal
 	{
 		private ConstantsExternal()

@@ -1,6 +1,8 @@
-// ConstantsInternal: names, SQL pieces and settings of the security set-up (SecurityHelper). The licence values let no key pass.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Names, SQL pieces and settings of the security set-up (SecurityHelper). The licence values let no key pass.
+	/// </summary>
 	public class ConstantsInternal
 	{
 		private ConstantsInternal()

@@ -1,6 +1,8 @@
-// ConstantsRuntime: SQL pieces, formats and resource names of the security set-up (SecurityHelper).
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// SQL pieces, formats and resource names of the security set-up (SecurityHelper).
+	/// </summary>
 	public class ConstantsRuntime
 	{
 		private ConstantsRuntime()

@@ -1,6 +1,8 @@
-// DatabaseTypes: the database type names a connection item carries.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// The database type names a connection item carries.
+	/// </summary>
 	public class DatabaseTypes
 	{
 		private DatabaseTypes()

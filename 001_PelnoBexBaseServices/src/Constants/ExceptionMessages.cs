@@ -1,6 +1,8 @@
-// ExceptionMessages: messages of the parameter store.
 namespace PelnoBex.BaseServices.ExceptionHandler
 {
+	/// <summary>
+	/// Messages of the parameter store.
+	/// </summary>
 	public class ExceptionMessages
 	{
 		private ExceptionMessages()

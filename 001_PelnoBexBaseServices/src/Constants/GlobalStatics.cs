@@ -1,6 +1,8 @@
-// GlobalStatics: column names of the project property table, and names and texts of the unregistered-version form.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Column names of the project property table, and names and texts of the unregistered-version form.
+	/// </summary>
 	public class GlobalStatics
 	{
 		private GlobalStatics()

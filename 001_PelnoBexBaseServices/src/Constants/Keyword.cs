@@ -1,7 +1,9 @@
-// Keyword: element names of the wizard build-options XML (GeneratorController) and the names of its
-// variable wrap markers and parameter operators.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Element names of the wizard build-options XML (GeneratorController) and the names of its
+	/// variable wrap markers and parameter operators.
+	/// </summary>
 	public class Keyword
 	{
 		private Keyword()

@@ -1,6 +1,8 @@
-// MagicConstants: database type names of the SQL cache table (SQLCacheHelper).
 namespace PelnoBex.BaseServices.MagicDB
 {
+	/// <summary>
+	/// Database type names of the SQL cache table (SQLCacheHelper).
+	/// </summary>
 	public class MagicConstants
 	{
 		private MagicConstants()

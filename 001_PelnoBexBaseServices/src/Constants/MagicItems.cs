@@ -1,6 +1,8 @@
-// MagicItems: SQL Server column types and clauses of the sub-system packs (SubSystemPackTable, SubSystemPack).
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// SQL Server column types and clauses of the sub-system packs (SubSystemPackTable, SubSystemPack).
+	/// </summary>
 	public class MagicItems
 	{
 		private MagicItems()

@@ -1,6 +1,8 @@
-// ProjectDataA: SQL pieces of the project table (ProjectData).
 namespace PelnoBex.BaseServices.GeneratedTemplates
 {
+	/// <summary>
+	/// SQL pieces of the project table (ProjectData).
+	/// </summary>
 	public class ProjectDataA
 	{
 		private ProjectDataA()

@@ -1,6 +1,8 @@
-// ReferenceData: characters and names used by the text helpers and the registration settings.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Characters and names used by the text helpers and the registration settings.
+	/// </summary>
 	public class ReferenceData
 	{
 		private ReferenceData()

@@ -1,6 +1,8 @@
-// ResourceTemplate: names of the resource tables (ResourcesHelper); the Lower names are compared with lower-cased schema names.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Names of the resource tables (ResourcesHelper); the Lower names are compared with lower-cased schema names.
+	/// </summary>
 	public class ResourceTemplate
 	{
 		private ResourceTemplate()

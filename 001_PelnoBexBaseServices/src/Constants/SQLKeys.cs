@@ -1,6 +1,8 @@
-// SQLKeys: registry node names and data dictionary column names.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Registry node names and data dictionary column names.
+	/// </summary>
 	public class SQLKeys
 	{
 		private SQLKeys()

@@ -1,6 +1,8 @@
-// SQLStatements: SQL pieces of the data dictionary table (DataDictionaryData).
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// SQL pieces of the data dictionary table (DataDictionaryData).
+	/// </summary>
 	public class SQLStatements
 	{
 		private SQLStatements()

@@ -1,11 +1,13 @@
-// TextPreservation: the preserved regions of generated files. A region is written between a start and an
-// end marker line in the comment form of the output file's language; text a user put between the markers
-// of an existing file is read back and written again when the file is generated anew.
 using System;
 using System.Collections;
 
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// The preserved regions of generated files. A region is written between a start and an
+	/// end marker line in the comment form of the output file's language; text a user put between the markers
+	/// of an existing file is read back and written again when the file is generated anew.
+	/// </summary>
 	public class TextPreservation
 	{
 		private const string RegionStart = "PelnoBex preserved region begin: ";

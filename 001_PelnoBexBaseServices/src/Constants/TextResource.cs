@@ -1,6 +1,8 @@
-// TextResource: wizard XML node and control type names, and data dictionary names.
 namespace PelnoBex.MagicLibrary
 {
+	/// <summary>
+	/// Wizard XML node and control type names, and data dictionary names.
+	/// </summary>
 	public class TextResource
 	{
 		private TextResource()

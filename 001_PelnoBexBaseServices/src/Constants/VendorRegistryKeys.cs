@@ -1,6 +1,8 @@
-// VendorRegistryKeys: registry value names of the registration (user, company, key).
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Registry value names of the registration (user, company, key).
+	/// </summary>
 	public class VendorRegistryKeys
 	{
 		private VendorRegistryKeys()

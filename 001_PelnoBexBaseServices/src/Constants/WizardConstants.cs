@@ -1,6 +1,8 @@
-// WizardConstants: wizard XML element names and registry value names of the SQL cache.
 namespace PelnoBex.BaseServices
 {
+	/// <summary>
+	/// Wizard XML element names and registry value names of the SQL cache.
+	/// </summary>
 	public class WizardConstants
 	{
 		private WizardConstants()

@@ -1,8 +1,10 @@
-// Thrown to stop the whole wizard run (the user cancelled generation).
 namespace PelnoBex.BaseServices.Generator
 {
 	using System;
 
+	/// <summary>
+	/// Thrown to stop the whole wizard run (the user cancelled generation).
+	/// </summary>
 	[Serializable]
 	public class CancelWizardException : System.Exception 
 	{

@@ -1,8 +1,10 @@
-// Thrown by a template to stop its own generation.
 namespace PelnoBex.BaseServices.Generator
 {
 	using System;
 
+	/// <summary>
+	/// Thrown by a template to stop its own generation.
+	/// </summary>
 	[Serializable]
 	public class GenerateAbortException : System.Exception 
 	{

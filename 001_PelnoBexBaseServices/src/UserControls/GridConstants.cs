@@ -43,13 +43,13 @@ namespace MagicLibrary
 namespace PelnoBex.BaseServices.Validation
 {
 	/// <summary>
-	/// Column types of the grid: the check box column holds booleans; its type text is compared
-	/// lower-cased.
+	/// Column types of the grid: the check box column holds booleans; its type text is the lower-cased type
+	/// name the grid builds the column with.
 	/// </summary>
 	public class TypeHelper
 	{
 		public const string DataGridCheckBoxType = "System.Boolean";
-		public const string DataGridCheckBoxTypeText = "checkbox";
+		public const string DataGridCheckBoxTypeText = "system.boolean";
 	}
 
 	/// <summary>
