@@ -1,5 +1,7 @@
 using System;
+using System.Linq;
 using System.Windows.Forms;
+using PelnoBex.BaseServices.Parameters;
 using PelnoBex.BaseServices.SchemaReader;
 using PelnoBex.SchemaHandler.SchemaHandlerADO;
 using SchemaDialogs;
@@ -84,10 +86,10 @@ namespace PelnoBex.Tests
         }
 
         /// <summary>
-        /// Opens a modal dialog through its caller and closes it from a timer once it shows;
-        /// returns the dialog that was shown.
+        /// Opens a modal dialog through its caller and, from a timer once it shows, answers it
+        /// (or closes it when no answer is given); returns the dialog that was shown.
         /// </summary>
-        private static Form ShowModal<T>(Action open) where T : Form
+        private static Form ShowModal<T>(Action open, Action<T> answer = null) where T : Form
         {
             Form shown = null;
             using (Timer timer = new Timer())
@@ -100,8 +102,9 @@ namespace PelnoBex.Tests
                         if (form is T && form.Visible)
                         {
                             shown = form;
-                            form.Close();
                             timer.Stop();
+                            if (answer != null) answer((T)form);
+                            else form.Close();
                             return;
                         }
                     }
@@ -121,6 +124,22 @@ namespace PelnoBex.Tests
             Orchestrator orchestrator = new Orchestrator();
             Form shown = ShowModal<SchemaBrowserForm>(() => orchestrator.ShowAttributeEditor(wizardTree.Nodes));
             Assert.NotNull(shown);
+        }
+
+        [Fact]
+        public void NameTypedInEntityNameFormIsStoredOnTheTable()
+        {
+            using (SchemaBrowserForm browser = OpenBrowser())
+            {
+                browser.Tree.SelectedNode = browser.Tree.Nodes[0].Nodes[0].Nodes[0];
+                browser.Controls.OfType<ComboBox>().Single().SelectedItem = "EntityNameForm";
+                ShowModal<EntityNameForm>(() => browser.AcceptButton.PerformClick(), names =>
+                {
+                    names.nameTextBox.Text = "Purchase";
+                    names.AcceptButton.PerformClick();
+                });
+            }
+            Assert.Equal("Purchase", ParamCache.GlobalWizardParams.FindCustomParam("", "", "Orders", SchemaBrowserForm.EntityNameAttribute));
         }
 
         [Fact]

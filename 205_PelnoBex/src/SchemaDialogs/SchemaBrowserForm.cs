@@ -204,13 +204,14 @@ namespace SchemaDialogs
 			if (editor == null) return;
 			using (editor)
 			{
-				DialogResult result = editor.ShowDialog(this);
+				editor.ShowDialog(this);
 				ADOTable table = item as ADOTable;
-				if (result == DialogResult.OK && editor is EntityNameForm)
+				// Neither dialog returns OK; each leaves its text empty on Cancel, so a text left is the answer.
+				if (editor is EntityNameForm && ((EntityNameForm)editor).nameTextBox.Text.Length > 0)
 				{
 					table.AddCustomParam(EntityNameAttribute, ((EntityNameForm)editor).nameTextBox.Text);
 				}
-				if (result == DialogResult.OK && editor is EntityRoleForm)
+				if (editor is EntityRoleForm && ((EntityRoleForm)editor).roleTextBox.Text.Length > 0)
 				{
 					table.AddCustomParam(EntityRolesAttribute, ((EntityRoleForm)editor).roleTextBox.Text);
 				}
