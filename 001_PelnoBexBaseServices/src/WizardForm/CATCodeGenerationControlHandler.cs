@@ -156,11 +156,11 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public PelnoBex.BaseServices.UserControls.CATCodeGeneration CreateControl() 
 		{
-            // Only the control name and the wizard reach the control; position, size and the rest
-            // stay on the handler.
+            // The control reads its position, size and the rest from the XML node itself; the values
+            // read above stay on the handler.
             PelnoBex.BaseServices.UserControls.CATCodeGeneration CATCodeGenerationControl = new PelnoBex.BaseServices.UserControls.CATCodeGeneration(controlNode, TALDARIAWizardBaseX);
 
-            // In a workbench the Tag is replaced with the control name, whatever Tag the XML gave.
+            // In a workbench the Tag is replaced with the XML node, whatever Tag the XML gave.
             if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Control is being created inside a Workbench

@@ -191,11 +191,11 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public PelnoBex.BaseServices.UserControls.CATConnectionDataGrid CreateControl() 
 		{
-            // Only the control name and root form reach the grid; the settings above stay on the
+            // The grid reads its settings from the XML node itself; the settings above stay on the
             // handler, and no columns are read.
             PelnoBex.BaseServices.UserControls.CATConnectionDataGrid CATConnectionDataGridControl = new PelnoBex.BaseServices.UserControls.CATConnectionDataGrid(controlNode, rootForm);
 
-            // In a workbench the Tag is replaced with the control name.
+            // In a workbench the Tag is replaced with the XML node.
             if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Grid is being created inside a Workbench

@@ -206,11 +206,11 @@ private BaseWizard rootForm;
 		/// </summary>
 		public PelnoBex.BaseServices.UserControls.CATDataGrid CreateControl() 
 		{
-            // The grid gets only the control name and the root form; the settings and ColumnsList
-            // are not applied here.
+            // The grid reads its settings and columns from the XML node itself; the settings and
+            // ColumnsList read above are not applied here.
             PelnoBex.BaseServices.UserControls.CATDataGrid CATDataGridControl = new PelnoBex.BaseServices.UserControls.CATDataGrid(controlNode, rootForm);
 
-            // In a workbench the Tag is replaced with the control name.
+            // In a workbench the Tag is replaced with the XML node.
             if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Grid is being created inside a Workbench

@@ -173,12 +173,12 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public PelnoBex.BaseServices.UserControls.CATGlobalSettingsButton CreateControl() 
 		{
-            // Only the control name and the wizard are passed to the button; the position, size
-            // and text read above are not applied here.
+            // The button reads its position, size and text from the XML node itself; the values
+            // read above are not applied here.
             PelnoBex.BaseServices.UserControls.CATGlobalSettingsButton CATGlobalSettingsButtonControl = new PelnoBex.BaseServices.UserControls.CATGlobalSettingsButton(controlNode, TALDARIAWizardBaseX);
 
-            // Inside a workbench the control's Tag is overwritten with the control name, replacing
-            // any Tag given in the XML.
+            // Inside a workbench the control's Tag is overwritten with the XML node, replacing any
+            // Tag given in the XML.
             if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Button is being created inside a Workbench

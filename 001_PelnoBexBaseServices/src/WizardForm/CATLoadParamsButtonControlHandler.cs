@@ -168,11 +168,11 @@ namespace PelnoBex.BaseServices.WizardForm
 		/// </summary>
 		public PelnoBex.BaseServices.UserControls.CATLoadParamsButton CreateControl() 
 		{
-            // The button receives only the control name and the wizard; the other settings read
-            // above are not copied onto it.
+            // The button reads its settings from the XML node itself; the settings read above are
+            // not copied onto it.
             PelnoBex.BaseServices.UserControls.CATLoadParamsButton CATLoadParamsButtonControl = new PelnoBex.BaseServices.UserControls.CATLoadParamsButton(controlNode, TALDARIAWizardBaseX);
 
-            // In a workbench the Tag becomes the control name, overriding any Tag from the XML.
+            // In a workbench the Tag becomes the XML node, overriding any Tag from the XML.
             if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Button is being created inside a Workbench

@@ -231,12 +231,12 @@ namespace PelnoBex.BaseServices.WizardForm
     /// <returns>The Built Object</returns>
     public CATTreeView CreateControl()
     {
-      // The tree view is built only from the control name and the root form; the location, size,
-      // visibility and other values parsed by this handler are not applied to it.
+      // The tree view reads its location, size, visibility and the rest from the XML node itself;
+      // the values parsed by this handler are not applied to it.
       CATTreeView retTreeView = new CATTreeView(controlNode, objRootForm);
 
-      // Under the workbench parent the tree is flagged InWorkBench and tagged with its control
-      // name; under any other parent the flag is cleared and the Tag is left alone.
+      // Under the workbench parent the tree is flagged InWorkBench and tagged with its XML node;
+      // under any other parent the flag is cleared and the Tag is left alone.
       if (parentName == Constants.my.cur())
       {
         retTreeView.InWorkBench = true;

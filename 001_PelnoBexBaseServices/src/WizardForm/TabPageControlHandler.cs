@@ -264,7 +264,7 @@ namespace PelnoBex.BaseServices.WizardForm
       //apply .NET attribute event handling
       if (parentName == Constants.my.cur())
       {
-        // Inside the workbench the control name replaces the Tag set above.
+        // Inside the workbench the XML node replaces the Tag set above.
         retTabPage.Tag = controlNode;
       }
       return (retTabPage);

@@ -145,7 +145,7 @@ namespace PelnoBex.BaseServices.WizardForm
     /// <param name="XmlControlNode">the control node</param>
     public TextBoxControlHandler(BaseWizard objRootForm, XmlNode XmlControlNode, string ParentName)
     {
-      // strParentName is stored before anything else because CreateControl compares it with the
+      // The parent name is stored before anything else because CreateControl compares it with the
       // workbench parent name to decide what ends up in Tag.
       parentName = ParentName;
 
@@ -272,7 +272,7 @@ namespace PelnoBex.BaseServices.WizardForm
       //apply .NET attribute event handling
       if (parentName == Constants.my.cur())
       {
-        // Inside the workbench the Tag from the XML is replaced with the control name, so any Tag
+        // Inside the workbench the Tag from the XML is replaced with the XML node, so any Tag
         // value read from the node is lost there.
         retTextBox.Tag = controlNode;
       }

@@ -358,7 +358,7 @@ namespace PelnoBex.BaseServices.WizardForm
       //apply .NET attribute event handling
       if (parentName == Constants.my.cur())
       {
-        // Inside the workbench the control name replaces any Tag read from the XML.
+        // Inside the workbench the XML node replaces any Tag read from the XML.
         retWizardPage.Tag = controlNode;
       }
       return (retWizardPage);
