@@ -776,7 +776,7 @@ Public Class Template
                     Generator.Write("						lb")
                     Generator.Write(PascalTableName)
                     Generator.Write(column.PascalCaseName)
-                    Generator.WriteLine(".ConnectionString = ""ConnectionString"" ")
+                    Generator.WriteLine(".ConnectionName = """ & LookupConnectionDefault & "ConnectionString"" ")
                     If Generator.Parameters("ADONETDatabaseClient") = "OleDb" Then
                       Generator.Write("       			lb")
                       Generator.Write(PascalTableName)
@@ -1183,9 +1183,9 @@ Public Class Template
             Generator.WriteLine(" ")
             Generator.Write("				lb")
             Generator.Write(column.PascalCaseName)
-            Generator.Write(".ConnectionString = Settings.")
+            Generator.Write(".ConnectionName = """)
             Generator.Write(LookupConnectionDefault)
-            Generator.WriteLine("ConnectionString ")
+            Generator.WriteLine("ConnectionString"" ")
             If Generator.Parameters("ADONETDatabaseClient") = "OleDb" Then
               Generator.Write("				lb")
               Generator.Write(column.PascalCaseName)

@@ -200,7 +200,7 @@ Partial Public Class Template
                 Case "ListBox"
 
                     If Me.FixedList = "True" Then
-                        returnValue &= vbTab & vbTab & vbTab & "UISupport.LoadListBox(ref " & Me.DisplayTypeName(Me.ColumnDisplayType) & ",@" & """" & Me.FixedListItems & """" & "," & Me.DefaultControlValue & ");" & Environment.NewLine
+                        returnValue &= vbTab & vbTab & vbTab & "UISupport.PopulateListBox(ref " & Me.DisplayTypeName(Me.ColumnDisplayType) & ",@" & """" & Me.FixedListItems & """" & "," & Me.DefaultControlValue & ");" & Environment.NewLine
                     Else
                         returnValue &= vbTab & vbTab & vbTab & "// set up " & Me.DisplayTypeName(Me.ColumnDisplayType) & " ListBoxBuilder" & Environment.NewLine
                         returnValue &= vbTab & vbTab & vbTab & "ListBoxBuilder " & Me.DisplayTypeName("ListBoxBuilder") & " = new ListBoxBuilder();" & Environment.NewLine

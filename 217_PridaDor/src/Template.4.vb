@@ -288,7 +288,7 @@ Partial Public Class Template
 				Case "ListBox"					'Format field as a ListBox 
 					If FixedList = "True" Then
 						' The list box mirrors the dropdown case but has no cascade handling.
-						strOutput += "				UISupport.LoadListBox(ref " + DisplayTypeName(ColumnDisplayType) + ",@""" & FixedListItems & """, TypeConversion.ConvertToString(obj." & PascalCaseName & "));" + Environment.NewLine
+						strOutput += "				UISupport.PopulateListBox(ref " + DisplayTypeName(ColumnDisplayType) + ",@""" & FixedListItems & """, TypeConversion.ConvertToString(obj." & PascalCaseName & "));" + Environment.NewLine
 					Else
 						strOutput += "				// set up " + DisplayTypeName(ColumnDisplayType) + " ListBoxBuilder" + Environment.NewLine
 						strOutput += "				ListBoxBuilder " + DisplayTypeName("ListBoxBuilder") + " = new ListBoxBuilder();" + Environment.NewLine
