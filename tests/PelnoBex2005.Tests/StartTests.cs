@@ -10,7 +10,8 @@ namespace PelnoBex2005.Tests
     /// <summary>
     /// The start as Visual Studio makes it (the host's new-project run), with the product's registry
     /// settings loaded into a private Mono registry. A timer plays the user: on the registration
-    /// screen it presses Close (going on unregistered), every other window it closes.
+    /// screen it presses Close (going on unregistered), every other window it closes, noting first
+    /// which of the wizard form's buttons lie wholly inside the form.
     /// </summary>
     public class StartTests
     {
@@ -23,6 +24,7 @@ namespace PelnoBex2005.Tests
             Assert.Equal(0, RegistryLoader.Program.Main(new[] { reg, Path.Combine(root, "deploy") }));
 
             List<string> windows = new List<string>();
+            List<string> buttonsInside = new List<string>();
             StringWriter reported = new StringWriter();
             int exitCode = -1;
             Thread ui = new Thread(() =>
@@ -39,7 +41,10 @@ namespace PelnoBex2005.Tests
                         if (form.GetType().Name == "Unregistered")
                             ((Button)form.CancelButton).PerformClick();
                         else
+                        {
+                            AddButtonsInside(form, form, buttonsInside);
                             form.Close();
+                        }
                     }
                 };
                 timer.Start();
@@ -57,6 +62,20 @@ namespace PelnoBex2005.Tests
             Assert.Equal(new[] { "Unregistered", "BaseWizard" }, windows);
             // The form's layout is read through a hidden string: its loader fails there and reports it.
             Assert.Contains("FormHandler.ReadXMLConfigFile", reported.ToString());
+            Assert.Equal(new[] { "< Back", "Next >", "Finish", "Cancel" }, buttonsInside);
+        }
+
+        /// <summary>
+        /// Adds the text of each button under control that lies wholly inside the form's client area.
+        /// </summary>
+        private static void AddButtonsInside(Form form, Control control, List<string> inside)
+        {
+            foreach (Control child in control.Controls)
+            {
+                if (child is Button && form.ClientRectangle.Contains(form.RectangleToClient(child.RectangleToScreen(child.ClientRectangle))))
+                    inside.Add(child.Text);
+                AddButtonsInside(form, child, inside);
+            }
         }
     }
 }

@@ -65,11 +65,10 @@ namespace Crownwood.Magic.Controls
             Button[] row = { _back, _next, _finish, _cancel };
             for (int i = 0; i < row.Length; i++)
             {
-                row[i].Anchor = AnchorStyles.Top | AnchorStyles.Right;
                 row[i].Size = new Size(80, 24);
                 _buttons.Controls.Add(row[i]);
             }
-            _buttons.Resize += delegate { LayoutButtons(); };
+            _buttons.Layout += delegate { LayoutButtons(); };
             _back.Click += delegate { DoBack(); };
             _next.Click += delegate { DoNext(); };
             _finish.Click += delegate { if (FinishClick != null) FinishClick(this, EventArgs.Empty); };
