@@ -1,5 +1,7 @@
 using System;
+using System.Data;
 using System.IO;
+using System.Linq;
 using System.Windows.Forms;
 using System.Xml;
 using PelnoBex.BaseServices.ConnectionItem;
@@ -59,6 +61,36 @@ namespace PelnoBex.BaseServices.UI.Tests
 			Assert.False(ParamCache.GlobalWizardParams.CustomParamExists("ConnectionItem"));
 			grid.Dispose();
 			wizard.Dispose();
+		}
+
+		/// <summary>
+		/// The dialog stops before it shows, so its save and load are taken where they meet: the
+		/// row its Save writes (SaveToDataSet, given the fields in butSaveConnection_Click's order)
+		/// into the list built from the shipped ConnectionItem.xsd is read by the names
+		/// LoadDataInConnectionObject reads each field back by.
+		/// </summary>
+		[Fact]
+		public void ASavedEntryIsReadBackByTheNamesTheEditorLoadsItsFieldsBy()
+		{
+			ParamCache.GlobalWizardParams.Init();
+			DataSet items = new DataSet();
+			items.ReadXmlSchema(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../001_PelnoBexBaseServices/src/ConnectionItem/ConnectionItem.xsd"));
+
+			ConnectionItemHelper.SaveToDataSet("", "ADO", "SQL Server", true, true, false, true, false, true, false, true, items,
+				"port", "server", "Shop", "Initial Catalog=shop", "connect", "arguments", "accessor", "runtime", "computer", "user", "database", "password");
+
+			DataRow row = items.Tables[0].Rows[0];
+			string[] read = { International.ConnectionTypes_ConnectionName, International.ConnectionTypes_CatalogConnection,
+				International.ConnectionTypes_TypeName, International.ConnectionTypes_DatabaseName, International.ConnectionTypes_ApplicationName,
+				International.ConnectionTypes_RunAppConnect, International.ConnectionTypes_AdditionalArguments, International.ConnectionTypes_AccessorSetup,
+				International.ConnectionTypes_RuntimeAccessor, International.ConnectionTypes_InformTableChanges, International.DataConfigFieldDatabaseTypeName,
+				International.ConnectionTypes_UserAndNumberID, International.ConnectionTypes_ComputerName, International.ConnectionTypes_PasswordAndNumber,
+				International.ConnectionTypes_ServerName, International.ConnectionTypes_PortNumber, International.ConnectionTypes_UseMetaDataErrorMessage,
+				International.ConnectionTypes_UsedRowArray, International.ConnectionTypes_PrepareStatement, International.ConnectionTypes_GetRowCount,
+				International.ConnectionTypes_FetchRows, International.ConnectionTypes_AdditionalBehaviour };
+			object[] saved = { "Shop", true, "ADO", "database", "Initial Catalog=shop", "connect", "arguments", "accessor", "runtime", true,
+				"SQL Server", "user", "computer", "password", "server", "port", true, false, true, false, true, false };
+			Assert.Equal(saved, read.Select(name => row[name]).ToArray());
 		}
 	}
 }
