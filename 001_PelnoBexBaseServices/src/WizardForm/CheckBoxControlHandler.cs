@@ -208,8 +208,8 @@ namespace PelnoBex.BaseServices.WizardForm
 			objCheckBoxControl.Visible = _Visible;
             objCheckBoxControl.ControlEvents = _Events;
 
-            // This check runs after Tag was assigned, so inside a workbench the control name
-            // replaces the Tag from the XML.
+            // This check runs after Tag was assigned, so inside a workbench the XML node
+            // replaces the Tag set above.
             if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Control is being created inside a Workbench

@@ -222,8 +222,8 @@ namespace PelnoBex.BaseServices.WizardForm
                 cb.SelectedIndexChanged += new System.EventHandler(rootForm.GenericEvent_SelectedIndexChanged);
             }
 
-            // In a workbench the Tag becomes the control name; unlike the other handlers there is
-            // no InWorkBench flag here.
+            // Inside the workbench the XML node replaces the Tag set above; unlike the other handlers
+            // there is no InWorkBench flag here.
             if (parentName == BestPractices.WorkbenchControlName)
             {
                 // This Control is being created inside a Workbench
