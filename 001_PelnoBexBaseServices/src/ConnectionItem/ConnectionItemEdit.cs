@@ -806,6 +806,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 					{
 						butDeleteConnection.Visible = false;
 						txtConnectionName.Enabled = true;
+						combineerConnectionType.Enabled = true;
 					}
 					else
 					{
