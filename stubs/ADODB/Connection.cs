@@ -9,6 +9,7 @@ namespace ADODB
 		string ConnectionString { get; set; }
 		int State { get; }
 		void Open(string ConnectionString, string UserID, string Password, int Options);
+		void Close();
 	}
 
 	public enum ObjectStateEnum

@@ -501,7 +501,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 					// before the string is taken.
 					if (adocnn.State == (int) ObjectStateEnum.adStateOpen)
 					{
-						// The connection is not closed here.
+						// The connection is closed once the string is taken.
 						ADOConnectionString=adocnn.ConnectionString;
 					}
 					else
@@ -514,6 +514,14 @@ namespace PelnoBex.BaseServices.ConnectionItem
 				{
 					MessageBox.Show(ConnectionItemConstants.ConnectionErrorMessage+ exp.Message) ;
 		
+				}
+				finally
+				{
+					if (adocnn.State == (int) ObjectStateEnum.adStateOpen)
+					{
+						adocnn.Close();
+					}
+					System.Runtime.InteropServices.Marshal.ReleaseComObject(adocnn);
 				}
 			}
 			return ADOConnectionString;
