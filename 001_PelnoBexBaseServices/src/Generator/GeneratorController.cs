@@ -643,10 +643,10 @@ namespace PelnoBex.BaseServices.Generator
 			{
 				string strVariableValue = ParamCache.GlobalWizardParams.FindCustomParam(strParamName);
 				
-				// This removes the start tag, name and end tag sequence. An unknown name gets
-				// whatever FindCustomParam returns for it.
+				// This removes the whole marker GetVarWrapName found: start tag, node type, end tag,
+				// name and end tag. An unknown name gets whatever FindCustomParam returns for it.
 				strNewLoadedXMLDoc = strNewLoadedXMLDoc.Replace(
-					bak.XMLFileLayout.bVarWrap_Node_Start_Tag + strParamName + bak.XMLFileLayout.bVarWrap_Node_End_Tag,
+					bak.XMLFileLayout.bVarWrap_Node_Start_Tag + bak.XMLFileLayout.bVarWrap_Node_Value + bak.XMLFileLayout.bVarWrap_Node_End_Tag + strParamName + bak.XMLFileLayout.bVarWrap_Node_End_Tag,
 					strVariableValue);
 
 				strParamName = GetVarWrapName(strNewLoadedXMLDoc, bak.XMLFileLayout.bVarWrap_Node_Value);
