@@ -273,6 +273,7 @@ namespace PelnoBex.BaseServices.MetaData
 				sqlOut.Append("CATPAGETAB");
 				sqlOut.Append(" WHERE PAGEGROUPID = " + CatPageGroupId + " AND PROJECTNAME = " + SqlString(ProjectName) + " AND CONNECTIONNAME = " + SqlString(ConnectionName) + "; ");
 				sqlOut.Append("INSERT INTO CATPAGETAB (  ");
+				sqlOut.Append(" PAGEGROUPID, ");
 				sqlOut.Append(" LABEL, ");
 				sqlOut.Append(" PROJECTNAME, ");
 				sqlOut.Append(" CONNECTIONNAME, ");
@@ -281,6 +282,7 @@ namespace PelnoBex.BaseServices.MetaData
 				sqlOut.Append(" REQUIREDFIELDS, ");
 				sqlOut.Append(" LISTSEQ ");
 				sqlOut.Append(") VALUES (");
+				sqlOut.Append(CatPageGroupId + ", ");
 				sqlOut.Append(SqlString(Label) + ", ");
 				sqlOut.Append(SqlString(ProjectName) + ", ");
 				sqlOut.Append(SqlString(ConnectionName) + ", ");
@@ -909,10 +911,13 @@ namespace PelnoBex.BaseServices.MetaData
                 OleDbHelper.ExecuteNonQuery(ConnectionString, CommandType.Text, sqlOut.ToString());
 
                 sqlOut = new StringBuilder();
-                // DROP uses the name without the Access prefix. Both statements are sent as one
-                // batch.
+                // DROP uses the name without the Access prefix. On Oracle, PURGE follows in the
+                // same batch.
                 sqlOut.Append("DROP TABLE " + tableName.Replace("Tables\\", "") + ";");
-                sqlOut.Append("PURGE TABLE " + tableName + ";");
+                if (DatabaseType == "Oracle")
+                {
+                    sqlOut.Append("PURGE TABLE " + tableName + ";");
+                }
                 OleDbHelper.ExecuteNonQuery(ConnectionString, CommandType.Text, sqlOut.ToString());
             }
             catch (Exception)
@@ -1502,7 +1507,7 @@ namespace PelnoBex.BaseServices.MetaData
                 sbrSelect.Append("DISPLAY = '" + ConvertBoolToString(Display) + "', ");
                 sbrSelect.Append("TYPE = " + SqlString(Type) + ", ");
                 sbrSelect.Append("REQUIREDFIELDS = " + SqlString(RequiredFields) + ", ");
-                sbrSelect.Append("PARENTMENUID = '" + ParentMenuId.ToString() + "', ");
+                sbrSelect.Append("PARENTMENUID = " + (ParentMenuId != 0 ? "'" + ParentMenuId.ToString() + "'" : "NULL") + ", ");
                 sbrSelect.Append("LISTSEQ = '" + Seq.ToString() + "', ");
                 sbrSelect.Append("ROLE = " + SqlString(Roles) + ", ");
                 sbrSelect.Append("ENTITYID = '" + EntityId.ToString() + "'");
