@@ -190,10 +190,18 @@ namespace PelnoBex.BaseServices.SQLRepository
 		public static System.Data.OleDb.OleDbDataReader LoadReader(string ConnectionString, object ProjectGUID) { 
             try
             {
-                using (System.Data.OleDb.OleDbConnection conn = new System.Data.OleDb.OleDbConnection(ConnectionString))
-				{
-					conn.Open();
-                    return LoadReader(conn, null, ProjectGUID);
+                System.Data.OleDb.OleDbConnection conn = new System.Data.OleDb.OleDbConnection(ConnectionString);
+                try
+                {
+                    conn.Open();
+                    string strSql = PelnoBex.BaseServices.GeneratedTemplates.ProjectDataA.GetSqlSelect();
+                    strSql += PelnoBex.BaseServices.GeneratedTemplates.ProjectDataA.GetSqlSelectWhere() + ProjectData.SqlEncode(ProjectGUID) + PelnoBex.BaseServices.GeneratedTemplates.ProjectDataA.GetSqlEncodeSource();
+                    return new System.Data.OleDb.OleDbCommand(strSql, conn).ExecuteReader(System.Data.CommandBehavior.CloseConnection);
+                }
+                catch
+                {
+                    conn.Dispose();
+                    throw;
                 }
             }
             catch(System.Exception ex)
@@ -293,10 +301,21 @@ namespace PelnoBex.BaseServices.SQLRepository
         public static System.Data.OleDb.OleDbDataReader LoadAllReader(string ConnectionString, string WhereClause) { 
             try
             {
-				using (System.Data.OleDb.OleDbConnection conn = new System.Data.OleDb.OleDbConnection(ConnectionString))
-				{
-					conn.Open();
-                    return LoadAllReader(conn, WhereClause);
+                System.Data.OleDb.OleDbConnection conn = new System.Data.OleDb.OleDbConnection(ConnectionString);
+                try
+                {
+                    conn.Open();
+                    string strSql = PelnoBex.BaseServices.GeneratedTemplates.ProjectDataA.GetSqlSelect();
+                    if (WhereClause != "")
+                    {
+                        strSql = strSql + PelnoBex.BaseServices.GeneratedTemplates.ProjectDataA.GetSqlWhere() + WhereClause;
+                    }
+                    return new System.Data.OleDb.OleDbCommand(strSql, conn).ExecuteReader(System.Data.CommandBehavior.CloseConnection);
+                }
+                catch
+                {
+                    conn.Dispose();
+                    throw;
                 }
             }
             catch(System.Exception ex)
