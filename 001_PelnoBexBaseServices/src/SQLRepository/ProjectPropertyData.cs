@@ -166,9 +166,17 @@ namespace PelnoBex.BaseServices.SQLRepository {
 
         public static OleDbDataReader LoadReader (string ConnectionString, object ProjectGUID, object PropertyName) {
             try {
-                using (OleDbConnection conn = new OleDbConnection (ConnectionString)) {
+                OleDbConnection conn = new OleDbConnection (ConnectionString);
+                try {
                     conn.Open ();
-                    return LoadReader (conn, null, ProjectGUID, PropertyName);
+                    string SQL = CommandStrings.Select;
+                    SQL += " WHERE [ProjectGUID]='" + ProjectPropertyData.SqlEncode (ProjectGUID) + "'";
+                    SQL += " AND [PropertyName]='" + ProjectPropertyData.SqlEncode (PropertyName) + "'";
+                    return new OleDbCommand (SQL, conn).ExecuteReader (CommandBehavior.CloseConnection);
+                }
+                catch {
+                    conn.Dispose ();
+                    throw;
                 }
             }
             catch (Exception ex) {
@@ -257,9 +265,17 @@ namespace PelnoBex.BaseServices.SQLRepository {
 
         public static OleDbDataReader LoadAllReader (string ConnectionString, string WhereClause) {
             try {
-                using (OleDbConnection conn = new OleDbConnection (ConnectionString)) {
+                OleDbConnection conn = new OleDbConnection (ConnectionString);
+                try {
                     conn.Open ();
-                    return LoadAllReader (conn, WhereClause);
+                    string SQL = CommandStrings.Select;
+                    if (WhereClause != "")
+                        SQL += " WHERE " + WhereClause;
+                    return new OleDbCommand (SQL, conn).ExecuteReader (CommandBehavior.CloseConnection);
+                }
+                catch {
+                    conn.Dispose ();
+                    throw;
                 }
             }
             catch (Exception ex) {
