@@ -805,7 +805,7 @@ namespace PelnoBex.BaseServices.Security
 
 				ParamCache.GlobalWizardParams.AddCustomParam(ConstantsExternal.StringCATDevAccount, sCATDevAccount);
 				
-				string sCATDevPwd = ConstantsExternal.DefaultDevPassword;
+				string sCATDevPwd = GetGUID().TrimEnd('=');
 
 				ParamCache.GlobalWizardParams.AddCustomParam(ConstantsExternal.StringCATDevPwd, sCATDevPwd);
 
