@@ -540,6 +540,7 @@ namespace PelnoBex.BaseServices.UserControls {
                 }
             } catch (Exception ex) {
                 ExceptionLogger.PublishCATException(ex);
+                returnValue = false;
                 SetUIForSavingCustom(false);
                 MessageBox.Show(GlobalResource.params_ErrorMessage_General_Error + ex.Message, GlobalResource.params_DialogBox_Title_Error);
             }
