@@ -461,9 +461,8 @@ namespace PelnoBex.BaseServices.UserControls
                         foreach (String strColumn in arrBoolColumns)
                         {
                             // The break leaves only the inner loop; later rows are still scanned,
-                            // but the result stays true. A DBNull cell makes the cast throw, and
-                            // then the exception is logged and the value found so far is returned.
-                            if ((bool)objRow[strColumn])
+                            // but the result stays true. A DBNull cell counts as not ticked.
+                            if (objRow[strColumn] is bool && (bool)objRow[strColumn])
                             {
                                 blnItemsSelected = true;
                                 break;
@@ -979,14 +978,15 @@ namespace PelnoBex.BaseServices.UserControls
                             // This runs on CurrentCellChanged, so moving onto a checkbox cell by
                             // mouse or keyboard flips it. A DBNull cell makes the cast throw, and
                             // the empty catch leaves the cell as it is.
-                            blnChecked = (bool)objTable.Rows[intRow][intCol];
-                            objTable.Rows[intRow].BeginEdit();
-                            objTable.Rows[intRow][intCol] = !blnChecked;
+                            DataRow objDataRow = ((DataRowView)((CurrencyManager)objGrid.BindingContext[objGrid.DataSource, objGrid.DataMember]).List[intRow]).Row;
+                            blnChecked = (bool)objDataRow[intCol];
+                            objDataRow.BeginEdit();
+                            objDataRow[intCol] = !blnChecked;
                             // EndEdit raises RowChanged, which saves the row to the table
                             // settings. AcceptChanges then marks the row unchanged and raises
                             // RowChanged again with the Commit action.
-                            objTable.Rows[intRow].EndEdit();
-                            objTable.Rows[intRow].AcceptChanges();
+                            objDataRow.EndEdit();
+                            objDataRow.AcceptChanges();
                         }
                         catch
                         {
