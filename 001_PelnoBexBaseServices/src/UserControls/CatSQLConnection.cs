@@ -814,15 +814,16 @@ namespace PelnoBex.BaseServices.UserControls
 							}
 						}
 					}
-					// When the catch below runs, this line is skipped. The wizard buttons then
-					// stay disabled and the cursor stays busy, because only FormIsBusy(false)
-					// restores them.
+					// When the catch below runs, this line is skipped. The catch then calls
+					// FormIsBusy(false) itself, because only FormIsBusy(false) restores the
+					// wizard buttons and the cursor.
 					FormIsBusy(false);
 				}
 			}
 			catch (Exception ex)
 			{
 				ExceptionHandler.ExceptionLogger.PublishCATException(ex);
+				FormIsBusy(false);
 				MessageBox.Show("Severe error occured during Gest-up:" + ex.Message, Constants.INSUFFICIENT_PRIVILEGES_THROUGH_CONFIG_TOOL_CAPTION);
 			}
 
