@@ -24,7 +24,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		private string _Tag;
 		private string _Text;
 		private bool _Visible;
-        private ArrayList _Items;
+        private ArrayList _Items = new ArrayList();
         private System.Windows.Forms.ComboBoxStyle _Style;
 
 		#region "Properties Definition"
