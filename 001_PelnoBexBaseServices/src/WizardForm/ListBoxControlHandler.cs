@@ -102,6 +102,7 @@ namespace PelnoBex.BaseServices.WizardForm
 			Tag = "";
 			Text = "";
 			Visible = true;
+			_xmlItemList = new System.Collections.ArrayList();
 		}//end function InitClass
 
 		/// <summary>
