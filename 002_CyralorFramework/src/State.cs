@@ -2,6 +2,7 @@ using System.Web;
 using System.Diagnostics;
 using System.Reflection;
 using System.Collections;
+using System.Runtime.CompilerServices;
 
 namespace Cyralor.Framework
 {
@@ -44,6 +45,7 @@ namespace Cyralor.Framework
             content = new Hashtable();
         }
 
+        [MethodImpl(MethodImplOptions.NoInlining)]
         private static string GetCurrentClass()
         {
             StackTrace st = new StackTrace(2);
@@ -52,6 +54,7 @@ namespace Cyralor.Framework
             return mb.DeclaringType.FullName;
         }
 
+        [MethodImpl(MethodImplOptions.NoInlining)]
         private static string GetCurrentKey()
         {
             StackTrace st = new StackTrace(2);
@@ -65,21 +68,25 @@ namespace Cyralor.Framework
             }
         }
 
+        [MethodImpl(MethodImplOptions.NoInlining)]
         public static void set(object value)
         {    
             set(GetCurrentClass(), GetCurrentKey(), value);
         }
 
+        [MethodImpl(MethodImplOptions.NoInlining)]
         public static object get()
         {
             return get(GetCurrentClass(), GetCurrentKey());    
         }
 
+        [MethodImpl(MethodImplOptions.NoInlining)]
         public static void set(string key, object value)
         {
             set(GetCurrentClass(), key, value);
         }
 
+        [MethodImpl(MethodImplOptions.NoInlining)]
         public static object get(string key)
         {
             return get(GetCurrentClass(), key);    
