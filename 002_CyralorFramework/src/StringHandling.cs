@@ -360,10 +360,10 @@ namespace Cyralor.Framework
                     break;
 
                 case "N Number Format":
-                    float NumberValue = 0;
+                    double NumberValue = 0;
                     try
                     {
-                        NumberValue = float.Parse(ValueString);
+                        NumberValue = double.Parse(ValueString);
                     }
                     catch
                     {
