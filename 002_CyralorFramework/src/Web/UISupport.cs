@@ -77,7 +77,7 @@ namespace Cyralor.Framework.Web
                 catch { }
 
                 label.Text = "";
-                if (cbo.SelectedItem != null)
+                if (items.FindByValue(SelectedItem) != null)
                 {
                     String theLabelText = cbo.SelectedItem.ToString();
                     TruncateLabel(label, theLabelText, MaxLength);
