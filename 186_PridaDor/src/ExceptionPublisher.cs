@@ -70,7 +70,7 @@ namespace PridaDor {
 				"     Catch ",
 				"     End Try ",
 				"     ' Using ",
-				"     Dim fs As FileStream = File.Open(m_LogName, FileMode.Create, FileAccess.ReadWrite) ",
+				"     Dim fs As FileStream = File.Open(m_LogName, FileMode.Append, FileAccess.Write) ",
 				"     Try ",
 				"       ' Using ",
 				"       Dim sw As StreamWriter = New StreamWriter(fs) ",
