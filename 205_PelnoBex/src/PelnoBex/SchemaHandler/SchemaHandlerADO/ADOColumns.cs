@@ -145,11 +145,16 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                     {
                         try
                         {
-                            // Pairs each provider column with the reader's schema row by position
-                            // alone, on the assumption that both lists come back in the same
-                            // column order. If the index runs past the list, the exception is
-                            // swallowed and the column falls back to the defaults below.
-                            schemaInfo = (ColumnSchemaInfo)schemaInfos[ordinal - 1];
+                            // Pairs each provider column with the reader's schema row of the same
+                            // name. If none matches, the column falls back to the defaults below.
+                            foreach (ColumnSchemaInfo candidate in schemaInfos)
+                            {
+                                if (candidate.ColumnName == row[StringTable.bob()].ToString())
+                                {
+                                    schemaInfo = candidate;
+                                    break;
+                                }
+                            }
                         }
                         catch
                         {
@@ -425,7 +430,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             DataTable schemaTable;
             OleDbCommand command;
-            OleDbDataReader reader;
+            OleDbDataReader reader = null;
             string sql;
 
             ArrayList infos;
@@ -502,14 +507,14 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                     }
                 }
 
-                // The reader is closed only on success; after an exception it stays open on the
-                // connection.
+                // The reader is closed here on success, and in the catch below after an exception.
                 reader.Close();
 
                 result = infos;
             }
             catch (Exception exc)
             {
+                if (reader != null) reader.Close();
                 ExceptionLogger.PublishCATException(exc);
                 result = null;
             }
