@@ -23,6 +23,8 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             DataRow ConnectionItem)
 		{
             mConnectionItem = ConnectionItem;
+            mRelationshipItemsCol = new SortedList();
+            mNextIndex = new SortedList();
 		}
 
         /// <summary>
