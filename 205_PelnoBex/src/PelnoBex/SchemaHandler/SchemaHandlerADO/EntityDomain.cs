@@ -195,7 +195,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 					this._allowDelete = this.ParseBool(this.GetSection(ParamString, StringTable.ReadStringAt28864Len22()));
 					this._parentEntityId = this.ParseInt(this.GetSection(ParamString, StringTable.ReadStringAt12336Len28()));
 					this._parentSequence = this.ParseInt(this.GetSection(ParamString, StringTable.ReadStringAt14762Len28()));
-					string AttributesSection = this.GetSection(ParamString, StringTable.Text3410L32());
+					string AttributesSection = this.GetRawSection(ParamString, StringTable.Text3410L32());
 					// The attribute section holds nested tagged pairs, so it is read as a whole
 					// here and split by ParseSections.
 					this.LoadAttributes(AttributesSection);
@@ -483,6 +483,25 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 			return ReturnVal;
 		}
 
+		private string GetRawSection(string szString, string szSection)
+		{
+			string ReturnVal = "";
+			if (szSection != null && szSection != "")
+			{
+				int startSection = szString.IndexOf(StringTable.ReadStringAt3406Len2() + szSection + StringTable.ReadStringAt3442Len2());
+				int endSection = szString.IndexOf(StringTable.ReadStringAt3406Len4() + szSection + StringTable.ReadStringAt3442Len2());
+				if (startSection > -1 && endSection > -1)
+				{
+					int length = endSection - startSection - szSection.Length - 2;
+					if (length > 0)
+					{
+						ReturnVal = szString.Substring(startSection + szSection.Length + 2, length);
+					}
+				}
+			}
+			return ReturnVal;
+		}
+
 		private string GetSection(string szString, string szSection)
 		{
 			string ReturnVal = "";
@@ -600,7 +619,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 		private string DecodeValue(string szString)
 		{
 			// Text written by EncodeValue is restored here before it is returned.
-			string ReturnString = szString.Replace(StringTable.ReadStringAt32778Len8(), StringTable.ReadStringAt3442Len2());
+			string ReturnString = szString.Replace(StringTable.ReadStringAt32778Len8(), StringTable.ReadStringAt3406Len2());
 			ReturnString = ReturnString.Replace(StringTable.ReadStringAt32608Len8(), StringTable.ReadStringAt3442Len2());
 			ReturnString = ReturnString.Replace(StringTable.Text2830L12(), StringTable.Text26694L2());
 			return ReturnString;
