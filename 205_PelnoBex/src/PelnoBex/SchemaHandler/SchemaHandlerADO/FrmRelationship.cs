@@ -731,8 +731,8 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 		{
 			bool isValid = true;
 			// SelectedItem is null when the user typed text rather than picking an item, in which
-			// case this line throws before any validation message is shown.
-			string listType = cboListType.SelectedItem.ToString().ToLower();
+			// case the list type is treated as empty and the validation message is shown.
+			string listType = cboListType.SelectedItem == null ? "" : cboListType.SelectedItem.ToString().ToLower();
 			
 			if (listType.Length == 0)
 			{
