@@ -62,7 +62,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 			Reader.PopulateAllColumnComboBoxes(ConnectionName, SchemaName, TableName, new ComboBox[] { DatabaseList, ConnectionList, TableList, cbAttributeDataType, AttributeList, SchemaList });
 			// The whole form is then walked so that every control whose Tag names a parameter
 			// picks up its saved value.
-			string TagValue = PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(ConnectionName, SchemaName, TableName, StringTable.Text29178L22());
+			string TagValue = PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(ConnectionName, SchemaName, TableName, AttributeName);
 			for (int i = 0; i < Controls.Count; i++)
 				ReplaceTagValue(TagValue, Controls[i]);
 		}
