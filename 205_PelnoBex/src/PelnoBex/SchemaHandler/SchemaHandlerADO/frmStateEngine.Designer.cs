@@ -495,7 +495,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 						ComboBox cboTemp = (ComboBox)t;
 						if (t.Tag.ToString()==StringTable.Text14244L32() )
 						{
-							int i = procList.IndexOf(dataFromFile);
+							int i = procList == null ? -1 : procList.IndexOf(dataFromFile);
 							if (i>-1)
 							{
 								cboProcedureName.SelectedIndex = i;
@@ -571,7 +571,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 					
 				if (t is ComboBox)
 				{	
-					if( KeyName == StringTable.Text14244L32())
+					if( KeyName == StringTable.Text14244L32() && ((ComboBox)t).SelectedIndex > -1)
 						ReturnData += buildSetting(KeyName, procList, ((ComboBox)t).SelectedIndex);
 					else
 						ReturnData += buildSetting(KeyName, t.Text);
