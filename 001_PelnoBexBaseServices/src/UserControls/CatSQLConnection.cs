@@ -702,8 +702,8 @@ namespace PelnoBex.BaseServices.UserControls
 		/// The menu table and default users come before the page group, settings, image upload,
 		/// access user and cache tables. Granting personalisation rights comes last in that group,
 		/// after the access user exists. It returns false, which keeps the wizard on this page,
-		/// when there is no connection row, the string is not a valid ADO SQL string, or the user
-		/// lacks table-creation rights.
+		/// when there is no connection row, the string is not a valid ADO SQL string, the user
+		/// lacks table-creation rights, or a step throws.
 		/// </summary>
 		public override bool OnNextClick()
 		{
@@ -823,6 +823,7 @@ namespace PelnoBex.BaseServices.UserControls
 			catch (Exception ex)
 			{
 				ExceptionHandler.ExceptionLogger.PublishCATException(ex);
+				ShowNextPage = false;
 				FormIsBusy(false);
 				MessageBox.Show("Severe error occured during Gest-up:" + ex.Message, Constants.INSUFFICIENT_PRIVILEGES_THROUGH_CONFIG_TOOL_CAPTION);
 			}
