@@ -1059,6 +1059,12 @@ namespace PelnoBex.BaseServices.ConnectionItem
 							System.Windows.Forms.MessageBox.Show( International.ConnectionItemEdit_MessageWindow_ConnectionProblemsHeader+objException.Message );
 							strFilePath = "";
 						}
+						finally
+						{
+							if ( objConnection.State == (int)ADODB.ObjectStateEnum.adStateOpen )
+								objConnection.Close();
+							System.Runtime.InteropServices.Marshal.ReleaseComObject( objConnection );
+						}
 					}
 
 					// The database type is inferred from markers in the connection string. The

@@ -923,6 +923,14 @@ namespace PelnoBex.BaseServices.UserControls
 						{
 							MessageBox.Show(Common.ERROR_EXCEPTION + exOpen.Message);
 						}
+						finally
+						{
+							if (pCon.State == ((int) ADODB.ObjectStateEnum.adStateOpen))
+							{
+								pCon.Close();
+							}
+							System.Runtime.InteropServices.Marshal.ReleaseComObject(pCon);
+						}
 					}
 				}
 			}
