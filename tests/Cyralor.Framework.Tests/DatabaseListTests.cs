@@ -94,6 +94,15 @@ namespace Cyralor.Framework.Tests
 		}
 
 		[Fact]
+		public void PopulateLabel_stays_empty_when_no_row_has_the_selected_value()
+		{
+			Label label = new Label();
+			UISupport.PopulateLabel(PgDatabase.ConnectionName, label, "cyralor_tests.people", "first_name,last_name", "id", "99", "", 20);
+
+			Assert.Equal("", label.Text);
+		}
+
+		[Fact]
 		public void PopulateItemsHierarchy_indents_each_level()
 		{
 			ListItemCollection list = new ListItemCollection();

@@ -35,6 +35,7 @@ namespace Cyralor.Framework.Tests
 		public void FormatString_applies_the_named_number_formats()
 		{
 			Assert.Equal("2.50", StringHandling.FormatString("F Fixed-point Format", "2.5"));
+			Assert.Equal("12,345,678.90", StringHandling.FormatString("N Number Format", "12345678.9"));
 			Assert.Equal("ff", StringHandling.FormatString("X Hexadecimal Format", "255"));
 			Assert.Equal("unchanged", StringHandling.FormatString("Unknown", "unchanged"));
 		}

@@ -62,5 +62,35 @@ namespace PelnoBex.BaseServices.UI.Tests
 			}
 			wizard.Dispose();
 		}
+
+		[Fact]
+		public void ASavedTableMissingFromTheSchemaDoesNotBlockTheTemplateCheck()
+		{
+			ParamCache.GlobalWizardParams.Init();
+			DataSet settings = new DataSet();
+			DataTable saved = settings.Tables.Add("Table");
+			saved.Columns.Add("ConnectionName");
+			saved.Columns.Add("Schema");
+			saved.Columns.Add("TableName");
+			saved.Rows.Add("Shop", "dbo", "Gone");
+			saved.Rows.Add("Shop", "dbo", "Orders");
+			ParamCache.GlobalWizardParams.AddCustomParam("TableSettings", (object)settings);
+			XmlDocument doc = new XmlDocument();
+			doc.LoadXml("<Control><NAME>dgOptions</NAME><SizeX>400</SizeX><SizeY>200</SizeY><Columns><Column><NAME>Generate</NAME>"
+				+ "<Tag>Generate</Tag><HeaderText>Generate</HeaderText><ColumnType>System.Boolean</ColumnType>"
+				+ "<DefaultValue>True</DefaultValue><SizeX>80</SizeX></Column></Columns></Control>");
+			BaseWizard wizard = new BaseWizard(null, new OneTableOrchestrator(), "WizardTest");
+			using (Form host = new Form())
+			{
+				CATDataGrid grid = new CATDataGridControlHandler(wizard, doc.DocumentElement, "WizardTest").CreateControl();
+				host.Controls.Add(grid);
+				host.Show();
+				grid.WizardPageEnter();
+
+				// "Gone" is not in the schema, so its cell is empty; the ticked "Orders" still counts.
+				Assert.True(grid.CheckTemplatesAreSelected());
+			}
+			wizard.Dispose();
+		}
 	}
 }
