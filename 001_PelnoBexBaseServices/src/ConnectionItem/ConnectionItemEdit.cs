@@ -806,6 +806,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 					{
 						butDeleteConnection.Visible = false;
 						txtConnectionName.Enabled = true;
+						combineerConnectionType.Enabled = true;
 					}
 					else
 					{
@@ -1057,6 +1058,12 @@ namespace PelnoBex.BaseServices.ConnectionItem
 						{
 							System.Windows.Forms.MessageBox.Show( International.ConnectionItemEdit_MessageWindow_ConnectionProblemsHeader+objException.Message );
 							strFilePath = "";
+						}
+						finally
+						{
+							if ( objConnection.State == (int)ADODB.ObjectStateEnum.adStateOpen )
+								objConnection.Close();
+							System.Runtime.InteropServices.Marshal.ReleaseComObject( objConnection );
 						}
 					}
 
