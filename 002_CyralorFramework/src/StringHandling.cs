@@ -389,7 +389,7 @@ namespace Cyralor.Framework
                     int HexadecimalValue = 0;
                     try
                     {
-                        HexadecimalValue = (int)int.Parse(ValueString);
+                        HexadecimalValue = int.Parse(ValueString);
                     }
                     catch
                     {
