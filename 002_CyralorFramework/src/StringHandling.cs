@@ -71,7 +71,7 @@ namespace Cyralor.Framework
         public static string EncodeSqlBoolean(object ObjectValue)
         {
             string StringValue = ObjectValue.ToString();
-            if (StringValue.ToString().ToUpper() == "TRUE")
+            if (StringValue.ToUpper() == "TRUE")
             {
                 return "1";
             }
@@ -198,9 +198,9 @@ namespace Cyralor.Framework
         {
             string ReturnString = "";
             if (HttpContext.Current.Request[ItemName] != null &&
-                HttpContext.Current.Request[ItemName].ToString() != "")
+                HttpContext.Current.Request[ItemName] != "")
             {
-                ReturnString = HttpContext.Current.Request[ItemName].ToString();
+                ReturnString = HttpContext.Current.Request[ItemName];
             }
             return ReturnString;
         }
@@ -598,7 +598,7 @@ namespace Cyralor.Framework
 		public static string DisplayDateAsString(DateTime pdtmDate)
 		{
 			string strDate;
-			strDate = pdtmDate.Day.ToString() + "-" + MonthName(pdtmDate.Month).ToString() + "-" + pdtmDate.Year.ToString();
+			strDate = pdtmDate.Day.ToString() + "-" + MonthName(pdtmDate.Month) + "-" + pdtmDate.Year.ToString();
 			return strDate;
 		}
 

@@ -149,7 +149,7 @@ namespace Cyralor.Framework.Web
 						{
 							if (this.Page.Request[s] != null)
 							{
-								string checkVal = this.Page.Request[s].ToString();
+								string checkVal = this.Page.Request[s];
 								return (checkVal =="on"?true:false);
 							}
 						}
@@ -246,7 +246,7 @@ namespace Cyralor.Framework.Web
 				{
 					m_lnkExistingFile = new System.Web.UI.WebControls.HyperLink();
 					m_lnkExistingFile.Text = m_strCurrentFile;
-					if (DatabaseAccessUrl.ToString().ToLower().IndexOf("javascript") != -1)
+					if (DatabaseAccessUrl.ToLower().IndexOf("javascript") != -1)
 					{
 						m_lnkExistingFile.Attributes.Add("onclick",DatabaseAccessUrl);
 						m_lnkExistingFile.NavigateUrl = "#";
@@ -300,13 +300,13 @@ namespace Cyralor.Framework.Web
 				{
 					if (this.Page.Request[s] != null)
 					{
-						strDelete = this.Page.Request[s].ToString();
+						strDelete = this.Page.Request[s];
 					}
 				}
 				else if  (s.IndexOf("FileSaver_txtHFile-" + this.ID) >=0)
 				{
 					if (this.Page.Request[s] != null)
-						strHiddenFile = this.Page.Request[s].ToString();
+						strHiddenFile = this.Page.Request[s];
 				}
 			}
 			System.Web.HttpPostedFile PostedFile = UploadedFile;
