@@ -26,8 +26,7 @@ namespace Cyralor.Framework
 			string ret = "";
 			if ((theMonth > 0) && (theMonth < 13)){
 				System.Globalization.DateTimeFormatInfo formatInfo = new System.Globalization.DateTimeFormatInfo();
-				string ResName = formatInfo.MonthNames[theMonth-1];
-				ret = ResName;
+				ret = formatInfo.MonthNames[theMonth-1];
 			}
 			return ret;
 		}

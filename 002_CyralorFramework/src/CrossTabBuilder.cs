@@ -233,14 +233,11 @@ namespace Cyralor.Framework
 		/// <returns>DataSet object containing the data requested</returns>
 		public DataSet Populate()
 		{
-			DataSet dsOutput = null;
-
 			// do a pre-validation of params
 			string sError = ValidateParams();
 			if (sError.Length != 0) 
 			{
-				Exception rEx = new Exception("CrossTabBuilder error(s) have occurred:<br>" + sError + "No further processing can continue.");
-				throw rEx;
+				throw new Exception("CrossTabBuilder error(s) have occurred:<br>" + sError + "No further processing can continue.");
 			}
 
 			// create the database object
@@ -348,9 +345,7 @@ namespace Cyralor.Framework
             sSQL = sSQL + " GROUP BY " + ProcessedFieldName(mRowField);
             sSQL = sSQL + " ORDER BY " + ProcessedFieldName(mRowField);
 
-			dsOutput = objDb.ExecuteDataSet(CommandType.Text, sSQL);
-
-			return dsOutput;
+			return objDb.ExecuteDataSet(CommandType.Text, sSQL);
 
 		}
 

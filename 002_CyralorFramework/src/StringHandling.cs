@@ -141,9 +141,7 @@ namespace Cyralor.Framework
 
         public static string FormatTextToHtml(string TextString)
         {
-            string ReturnString = TextString;
-            ReturnString = ReturnString.Replace("\n", "<br>");
-            return ReturnString;
+            return TextString.Replace("\n", "<br>");
         }
         public static string FormatStringForQueryString(string QueryString, string TextString)
         {
@@ -412,10 +410,7 @@ namespace Cyralor.Framework
                     InputFormatString = InputFormatString.Substring(0, 1);
                 }
             }
-            string ReturnDate = "";
-
-            ReturnDate = DateValue.ToString(InputFormatString);
-            return ReturnDate;
+            return DateValue.ToString(InputFormatString);
         }
 
         public static string FormatString(string InputFormatString, DateTime DateValue, string DateFormat)
@@ -446,9 +441,7 @@ namespace Cyralor.Framework
             }
             else
             {
-                string ReturnDate = "";
-                ReturnDate = DateValue.ToString(InputFormatString);
-                return ReturnDate;
+                return DateValue.ToString(InputFormatString);
             }
         }
 
@@ -460,8 +453,7 @@ namespace Cyralor.Framework
             }
             else
             {
-                DateTime value = DateValue.Value;
-                return FormatString(InputFormatString, value, DateFormat);
+                return FormatString(InputFormatString, DateValue.Value, DateFormat);
             }
         }
 
@@ -475,8 +467,7 @@ namespace Cyralor.Framework
             byte[] UTF8Encoded = new UnicodeEncoding().GetBytes(cleanString);
             byte[] encryptedBytes = ((HashAlgorithm)CryptoConfig.CreateFromName("MD5")).ComputeHash(UTF8Encoded);
             //return the hashed value as a hexadecimal string.
-            string hashedPassword = BitConverter.ToString(encryptedBytes);
-            return hashedPassword;
+            return BitConverter.ToString(encryptedBytes);
         }
 
         public static string RandomPassword(int PasswordLength)
@@ -597,9 +588,7 @@ namespace Cyralor.Framework
 
 		public static string DisplayDateAsString(DateTime pdtmDate)
 		{
-			string strDate;
-			strDate = pdtmDate.Day.ToString() + "-" + MonthName(pdtmDate.Month) + "-" + pdtmDate.Year.ToString();
-			return strDate;
+			return pdtmDate.Day.ToString() + "-" + MonthName(pdtmDate.Month) + "-" + pdtmDate.Year.ToString();
 		}
 
 		public static string MonthName(int theMonth)
@@ -608,8 +597,7 @@ namespace Cyralor.Framework
 			if (theMonth > 0 && theMonth < 13)
 			{
 				System.Globalization.DateTimeFormatInfo dfi = new System.Globalization.DateTimeFormatInfo();
-				string monthName = dfi.MonthNames[theMonth - 1];
-				strMonth = monthName;
+				strMonth = dfi.MonthNames[theMonth - 1];
 			}
 			return strMonth;
 		}

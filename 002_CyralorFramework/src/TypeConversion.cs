@@ -236,8 +236,7 @@ namespace Cyralor.Framework
 			}
 			else
 			{
-				DateTime DateTime = InputValue.Value;
-				if (DateTime == DateTime.MinValue)
+				if (InputValue.Value == DateTime.MinValue)
 				{
 					Result = "NULL";
 				}

@@ -130,7 +130,6 @@ namespace Cyralor.Framework
 
             string ShortDateFormatWithShortDateYear1 = DateFormat.Replace("yyyy", "yy");
 
-            bool boolSuccess = false;
             try
             {
                 DateTime date = DateTime.ParseExact(sdate, DateFormat, null);
@@ -163,7 +162,7 @@ namespace Cyralor.Framework
             catch
             {
             }
-            return boolSuccess;
+            return false;
         }
         #endregion
 

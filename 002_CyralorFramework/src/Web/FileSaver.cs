@@ -312,11 +312,8 @@ namespace Cyralor.Framework.Web
 			System.Web.HttpPostedFile PostedFile = UploadedFile;
 			if (PostedFile!=null)
 			{
-				string strReturn;
-
 				// Get the file name from posted file
 				string strFileName = System.IO.Path.GetFileName(PostedFile.FileName);
-				strReturn = strFileName;
 				string fileExt = System.IO.Path.GetExtension(strFileName).ToUpper();
 
 				// Validate File Extension (file type)

@@ -429,10 +429,9 @@ namespace Cyralor.Framework.Web
 
         public static void TruncateLabel(Label label, String labelText, int maxLength)
         {
-            String origText = labelText;
             label.Text = TruncateText(labelText, maxLength);
 
-            label.ToolTip = origText;
+            label.ToolTip = labelText;
         }
 
         /// <summary>
