@@ -360,18 +360,18 @@ namespace Cyralor.Framework
 
 			// split apart the aliases, if any
 			string sFldName = RawFieldName;
-			string sTempName = "";
+			string sAlias = "";
 			int nPos = RawFieldName.IndexOf(" AS ");
 			if (nPos != -1) 
 			{
 				sFldName = RawFieldName.Substring(0, nPos);
-				sTempName = RawFieldName.Substring((nPos + 4), (RawFieldName.Length - nPos - 4));
+				sAlias = RawFieldName.Substring((nPos + 4), (RawFieldName.Length - nPos - 4));
 			}
 
             sOutput = "MAX(" + ProcessedFieldName(sFldName) + ")";
-			if (sTempName.Length != 0) 
+			if (sAlias.Length != 0) 
 			{
-                sOutput = sOutput + " AS " + sTempName;
+                sOutput = sOutput + " AS " + sAlias;
 			}
 
 			return sOutput;

@@ -258,15 +258,15 @@ namespace Cyralor.Framework
 
         public static string FormatAsPercent(string PercentValue, int NumberOfDecimals)
         {
-            double Percentema = 0;
+            double PercentAmount = 0;
             try
             {
-                Percentema = Convert.ToDouble(PercentValue);
+                PercentAmount = Convert.ToDouble(PercentValue);
             }
             catch
             { 
             }
-            return FormatAsPercent(Percentema, NumberOfDecimals);
+            return FormatAsPercent(PercentAmount, NumberOfDecimals);
         }
 
         public static string FormatAsPercentValue(double PercentValue, int NumberOfDecimals)
@@ -543,8 +543,8 @@ namespace Cyralor.Framework
 
 		public static string DisplayDateTime(DateTime pdtmFieldValue, bool pIllegalChars)
 		{
-			string strIfValue;
-			string strDay;
+			string strDateTime;
+			string strTimePart;
 			string strDelimitChar;
         
 			//--------------------------------------------------------------
@@ -558,32 +558,32 @@ namespace Cyralor.Framework
 			}
 
 			// Get Date
-			strIfValue=StringHandling.DisplayDateAsString(pdtmFieldValue) + " ";
+			strDateTime=StringHandling.DisplayDateAsString(pdtmFieldValue) + " ";
 
 			// Get Hour
-			strDay = pdtmFieldValue.Hour.ToString();
-			if (Int32.Parse(strDay) < 10)
+			strTimePart = pdtmFieldValue.Hour.ToString();
+			if (Int32.Parse(strTimePart) < 10)
             {
-				strIfValue = strIfValue + "0";
+				strDateTime = strDateTime + "0";
 			}
-			strIfValue = strIfValue + strDay + strDelimitChar;
+			strDateTime = strDateTime + strTimePart + strDelimitChar;
 
 			// Get Minute
-			strDay = pdtmFieldValue.Minute.ToString();
-			if (Int32.Parse(strDay) < 10)
+			strTimePart = pdtmFieldValue.Minute.ToString();
+			if (Int32.Parse(strTimePart) < 10)
             {    
-				strIfValue = strIfValue + "0";
+				strDateTime = strDateTime + "0";
 			}
-			strIfValue = strIfValue + strDay + strDelimitChar;
+			strDateTime = strDateTime + strTimePart + strDelimitChar;
 
 			// Get Second
-			strDay = pdtmFieldValue.Second.ToString();
-			if (Int32.Parse(strDay) < 10)
+			strTimePart = pdtmFieldValue.Second.ToString();
+			if (Int32.Parse(strTimePart) < 10)
             {
-				strIfValue = strIfValue + "0";
+				strDateTime = strDateTime + "0";
 			}
-			strIfValue = strIfValue + strDay;
-			return strIfValue;
+			strDateTime = strDateTime + strTimePart;
+			return strDateTime;
 		}
 
 		public static string DisplayDateAsString(DateTime pdtmDate)

@@ -578,7 +578,7 @@ namespace Cyralor.Framework
 			DateTime DefaultResult = DateTime.MinValue;
 			string UnPad = DateFormat.Replace("dd", "d").Replace("MM", "M");
 			string UnPadYear = UnPad.Replace("yyyy", "yy");
-			string FullYear = DateFormat.Replace("yyyy", "yy");
+			string ShortYear = DateFormat.Replace("yyyy", "yy");
 			try
 			{
 				DefaultResult = DateTime.ParseExact(DataRowValue, DateFormat, null);
@@ -602,7 +602,7 @@ namespace Cyralor.Framework
 			catch { }
 			try
 			{
-				DefaultResult = DateTime.ParseExact(DataRowValue, FullYear, null);
+				DefaultResult = DateTime.ParseExact(DataRowValue, ShortYear, null);
 				return DefaultResult;
 
 			}
@@ -625,7 +625,7 @@ namespace Cyralor.Framework
 			DateTime? DefaultResult = new DateTime?();
 			string UnPad = DateFormat.Replace("dd", "d").Replace("MM", "M");
 			string UnPadYear = UnPad.Replace("yyyy", "yy");
-			string FullYear = DateFormat.Replace("yyyy", "yy");
+			string ShortYear = DateFormat.Replace("yyyy", "yy");
 			try
 			{
 				return new DateTime?(DateTime.ParseExact(DataRowValue, DateFormat, null));
@@ -646,7 +646,7 @@ namespace Cyralor.Framework
 			catch { }
 			try
 			{
-				return new DateTime?(DateTime.ParseExact(DataRowValue, FullYear, null));
+				return new DateTime?(DateTime.ParseExact(DataRowValue, ShortYear, null));
 
 			}
 			catch { }

@@ -128,7 +128,7 @@ namespace Cyralor.Framework
             string ShortDateFormat = DateFormat.Replace("dd", "d").Replace("MM", "M");
             string ShortDateFormatWithShortDateYear = ShortDateFormat.Replace("yyyy", "yy");
 
-            string ShortDateFormatWithShortDateYear1 = DateFormat.Replace("yyyy", "yy");
+            string DateFormatWithShortDateYear = DateFormat.Replace("yyyy", "yy");
 
             try
             {
@@ -156,7 +156,7 @@ namespace Cyralor.Framework
             }
             try
             {
-                DateTime date = DateTime.ParseExact(sdate, ShortDateFormatWithShortDateYear1, null);
+                DateTime date = DateTime.ParseExact(sdate, DateFormatWithShortDateYear, null);
                 return true;
             }
             catch

@@ -380,8 +380,8 @@ namespace Cyralor.Framework.Web
 				if (strDelete=="on")
 				{
 					// delete existing file
-					string strCurrentFile = GetPhysicalPath();
-					System.IO.File.Delete(GetPathInFolder(strCurrentFile, strHiddenFile));
+					string strSaveFolder = GetPhysicalPath();
+					System.IO.File.Delete(GetPathInFolder(strSaveFolder, strHiddenFile));
 					return "";
 				}
 				return strHiddenFile;
