@@ -71,7 +71,7 @@ namespace Cyralor.Framework
         public static string EncodeSqlBoolean(object ObjectValue)
         {
             string StringValue = ObjectValue.ToString();
-            if (StringValue.ToString().ToUpper() == "TRUE")
+            if (StringValue.ToUpper() == "TRUE")
             {
                 return "1";
             }
@@ -141,9 +141,7 @@ namespace Cyralor.Framework
 
         public static string FormatTextToHtml(string TextString)
         {
-            string ReturnString = TextString;
-            ReturnString = ReturnString.Replace("\n", "<br>");
-            return ReturnString;
+            return TextString.Replace("\n", "<br>");
         }
         public static string FormatStringForQueryString(string QueryString, string TextString)
         {
@@ -198,9 +196,9 @@ namespace Cyralor.Framework
         {
             string ReturnString = "";
             if (HttpContext.Current.Request[ItemName] != null &&
-                HttpContext.Current.Request[ItemName].ToString() != "")
+                HttpContext.Current.Request[ItemName] != "")
             {
-                ReturnString = HttpContext.Current.Request[ItemName].ToString();
+                ReturnString = HttpContext.Current.Request[ItemName];
             }
             return ReturnString;
         }
@@ -260,15 +258,15 @@ namespace Cyralor.Framework
 
         public static string FormatAsPercent(string PercentValue, int NumberOfDecimals)
         {
-            double Percentema = 0;
+            double PercentAmount = 0;
             try
             {
-                Percentema = Convert.ToDouble(PercentValue);
+                PercentAmount = Convert.ToDouble(PercentValue);
             }
             catch
             { 
             }
-            return FormatAsPercent(Percentema, NumberOfDecimals);
+            return FormatAsPercent(PercentAmount, NumberOfDecimals);
         }
 
         public static string FormatAsPercentValue(double PercentValue, int NumberOfDecimals)
@@ -389,7 +387,7 @@ namespace Cyralor.Framework
                     int HexadecimalValue = 0;
                     try
                     {
-                        HexadecimalValue = (int)int.Parse(ValueString);
+                        HexadecimalValue = int.Parse(ValueString);
                     }
                     catch
                     {
@@ -412,10 +410,7 @@ namespace Cyralor.Framework
                     InputFormatString = InputFormatString.Substring(0, 1);
                 }
             }
-            string ReturnDate = "";
-
-            ReturnDate = DateValue.ToString(InputFormatString);
-            return ReturnDate;
+            return DateValue.ToString(InputFormatString);
         }
 
         public static string FormatString(string InputFormatString, DateTime DateValue, string DateFormat)
@@ -446,9 +441,7 @@ namespace Cyralor.Framework
             }
             else
             {
-                string ReturnDate = "";
-                ReturnDate = DateValue.ToString(InputFormatString);
-                return ReturnDate;
+                return DateValue.ToString(InputFormatString);
             }
         }
 
@@ -460,8 +453,7 @@ namespace Cyralor.Framework
             }
             else
             {
-                DateTime value = DateValue.Value;
-                return FormatString(InputFormatString, value, DateFormat);
+                return FormatString(InputFormatString, DateValue.Value, DateFormat);
             }
         }
 
@@ -475,8 +467,7 @@ namespace Cyralor.Framework
             byte[] UTF8Encoded = new UnicodeEncoding().GetBytes(cleanString);
             byte[] encryptedBytes = ((HashAlgorithm)CryptoConfig.CreateFromName("MD5")).ComputeHash(UTF8Encoded);
             //return the hashed value as a hexadecimal string.
-            string hashedPassword = BitConverter.ToString(encryptedBytes);
-            return hashedPassword;
+            return BitConverter.ToString(encryptedBytes);
         }
 
         public static string RandomPassword(int PasswordLength)
@@ -552,8 +543,8 @@ namespace Cyralor.Framework
 
 		public static string DisplayDateTime(DateTime pdtmFieldValue, bool pIllegalChars)
 		{
-			string strIfValue;
-			string strDay;
+			string strDateTime;
+			string strTimePart;
 			string strDelimitChar;
         
 			//--------------------------------------------------------------
@@ -567,39 +558,37 @@ namespace Cyralor.Framework
 			}
 
 			// Get Date
-			strIfValue=StringHandling.DisplayDateAsString(pdtmFieldValue) + " ";
+			strDateTime=StringHandling.DisplayDateAsString(pdtmFieldValue) + " ";
 
 			// Get Hour
-			strDay = pdtmFieldValue.Hour.ToString();
-			if (Int32.Parse(strDay) < 10)
+			strTimePart = pdtmFieldValue.Hour.ToString();
+			if (Int32.Parse(strTimePart) < 10)
             {
-				strIfValue = strIfValue + "0";
+				strDateTime = strDateTime + "0";
 			}
-			strIfValue = strIfValue + strDay + strDelimitChar;
+			strDateTime = strDateTime + strTimePart + strDelimitChar;
 
 			// Get Minute
-			strDay = pdtmFieldValue.Minute.ToString();
-			if (Int32.Parse(strDay) < 10)
+			strTimePart = pdtmFieldValue.Minute.ToString();
+			if (Int32.Parse(strTimePart) < 10)
             {    
-				strIfValue = strIfValue + "0";
+				strDateTime = strDateTime + "0";
 			}
-			strIfValue = strIfValue + strDay + strDelimitChar;
+			strDateTime = strDateTime + strTimePart + strDelimitChar;
 
 			// Get Second
-			strDay = pdtmFieldValue.Second.ToString();
-			if (Int32.Parse(strDay) < 10)
+			strTimePart = pdtmFieldValue.Second.ToString();
+			if (Int32.Parse(strTimePart) < 10)
             {
-				strIfValue = strIfValue + "0";
+				strDateTime = strDateTime + "0";
 			}
-			strIfValue = strIfValue + strDay;
-			return strIfValue;
+			strDateTime = strDateTime + strTimePart;
+			return strDateTime;
 		}
 
 		public static string DisplayDateAsString(DateTime pdtmDate)
 		{
-			string strDate;
-			strDate = pdtmDate.Day.ToString() + "-" + MonthName(pdtmDate.Month).ToString() + "-" + pdtmDate.Year.ToString();
-			return strDate;
+			return pdtmDate.Day.ToString() + "-" + MonthName(pdtmDate.Month) + "-" + pdtmDate.Year.ToString();
 		}
 
 		public static string MonthName(int theMonth)
@@ -608,8 +597,7 @@ namespace Cyralor.Framework
 			if (theMonth > 0 && theMonth < 13)
 			{
 				System.Globalization.DateTimeFormatInfo dfi = new System.Globalization.DateTimeFormatInfo();
-				string monthName = dfi.MonthNames[theMonth - 1];
-				strMonth = monthName;
+				strMonth = dfi.MonthNames[theMonth - 1];
 			}
 			return strMonth;
 		}

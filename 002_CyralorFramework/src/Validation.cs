@@ -128,9 +128,8 @@ namespace Cyralor.Framework
             string ShortDateFormat = DateFormat.Replace("dd", "d").Replace("MM", "M");
             string ShortDateFormatWithShortDateYear = ShortDateFormat.Replace("yyyy", "yy");
 
-            string ShortDateFormatWithShortDateYear1 = DateFormat.Replace("yyyy", "yy");
+            string DateFormatWithShortDateYear = DateFormat.Replace("yyyy", "yy");
 
-            bool boolSuccess = false;
             try
             {
                 DateTime date = DateTime.ParseExact(sdate, DateFormat, null);
@@ -157,13 +156,13 @@ namespace Cyralor.Framework
             }
             try
             {
-                DateTime date = DateTime.ParseExact(sdate, ShortDateFormatWithShortDateYear1, null);
+                DateTime date = DateTime.ParseExact(sdate, DateFormatWithShortDateYear, null);
                 return true;
             }
             catch
             {
             }
-            return boolSuccess;
+            return false;
         }
         #endregion
 

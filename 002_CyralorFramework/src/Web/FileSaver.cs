@@ -149,7 +149,7 @@ namespace Cyralor.Framework.Web
 						{
 							if (this.Page.Request[s] != null)
 							{
-								string checkVal = this.Page.Request[s].ToString();
+								string checkVal = this.Page.Request[s];
 								return (checkVal =="on"?true:false);
 							}
 						}
@@ -246,7 +246,7 @@ namespace Cyralor.Framework.Web
 				{
 					m_lnkExistingFile = new System.Web.UI.WebControls.HyperLink();
 					m_lnkExistingFile.Text = m_strCurrentFile;
-					if (DatabaseAccessUrl.ToString().ToLower().IndexOf("javascript") != -1)
+					if (DatabaseAccessUrl.ToLower().IndexOf("javascript") != -1)
 					{
 						m_lnkExistingFile.Attributes.Add("onclick",DatabaseAccessUrl);
 						m_lnkExistingFile.NavigateUrl = "#";
@@ -300,23 +300,20 @@ namespace Cyralor.Framework.Web
 				{
 					if (this.Page.Request[s] != null)
 					{
-						strDelete = this.Page.Request[s].ToString();
+						strDelete = this.Page.Request[s];
 					}
 				}
 				else if  (s.IndexOf("FileSaver_txtHFile-" + this.ID) >=0)
 				{
 					if (this.Page.Request[s] != null)
-						strHiddenFile = this.Page.Request[s].ToString();
+						strHiddenFile = this.Page.Request[s];
 				}
 			}
 			System.Web.HttpPostedFile PostedFile = UploadedFile;
 			if (PostedFile!=null)
 			{
-				string strReturn;
-
 				// Get the file name from posted file
 				string strFileName = System.IO.Path.GetFileName(PostedFile.FileName);
-				strReturn = strFileName;
 				string fileExt = System.IO.Path.GetExtension(strFileName).ToUpper();
 
 				// Validate File Extension (file type)
@@ -383,8 +380,8 @@ namespace Cyralor.Framework.Web
 				if (strDelete=="on")
 				{
 					// delete existing file
-					string strCurrentFile = GetPhysicalPath();
-					System.IO.File.Delete(GetPathInFolder(strCurrentFile, strHiddenFile));
+					string strSaveFolder = GetPhysicalPath();
+					System.IO.File.Delete(GetPathInFolder(strSaveFolder, strHiddenFile));
 					return "";
 				}
 				return strHiddenFile;
