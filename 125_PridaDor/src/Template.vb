@@ -572,9 +572,7 @@ Public Class Template
 
         End If
 
-        Dim Catch_Block As String = output.ToString
-
-        Return Catch_Block
+        Return output.ToString
 
 
     End Function

@@ -3,7 +3,6 @@ namespace PridaDor {
         public partial class CascadeItems {
             private System.Collections.ArrayList CascadeItemsArray = new System.Collections.ArrayList();
             public bool IsCascadeFromColumn(string ColumnName) {
-                bool functionReturnValue = false;
                 bool blnTempBatch = false;
                 
                 // The loop does not stop at the first match, so every item is visited. With an
@@ -17,12 +16,10 @@ namespace PridaDor {
                     }
                 }
                 
-                functionReturnValue = blnTempBatch;
-                return functionReturnValue;
+                return blnTempBatch;
             }
             
             public bool IsCascadeToColumn(string ColumnName) {
-                bool functionReturnValue = false;
                 bool blnTempBatch = false;
                 
                 foreach (CascadeItem lclCascadeItem in CascadeItemsArray) {
@@ -31,12 +28,10 @@ namespace PridaDor {
                     }
                 }
                 
-                functionReturnValue = blnTempBatch;
-                return functionReturnValue;
+                return blnTempBatch;
             }
             
             public string CascadeWireUpCode(string ColumnName) {
-                string functionReturnValue = null;
                 string strTempBatch = "";
                 
                 foreach (CascadeItem lclCascadeItem in CascadeItemsArray) {
@@ -47,8 +42,7 @@ namespace PridaDor {
                     }
                 }
                 
-                functionReturnValue = strTempBatch;
-                return functionReturnValue;
+                return strTempBatch;
             }
         }
         
