@@ -37,7 +37,7 @@ Partial Public Class Template
                     returnValue &= vbTab & vbTab & vbTab & vbTab & Me.DisplayTypeName(Me.ColumnDisplayType) & ".Caption = ""Photo for " & Me.adoTable.PascalCaseName & """;" & Environment.NewLine
                     ' This emits a region named "Initialize" + control name + "AdditionalSettings"
                     ' after the generated settings. It depends on DisplayTypeName staying stable.
-                    returnValue &= CType(Me.Generator, BaseGenerator).CodePreservationRegion("Initialize" & Me.DisplayTypeName(Me.ColumnDisplayType) & "AdditionalSettings") & Environment.NewLine
+                    returnValue &= Me.Generator.CodePreservationRegion("Initialize" & Me.DisplayTypeName(Me.ColumnDisplayType) & "AdditionalSettings") & Environment.NewLine
                 ' Binary fields get no initialization code.
                 Case "BinaryField"
 
@@ -129,7 +129,7 @@ Partial Public Class Template
                         ' there take effect before the list is filled. Its name is "Initialize" +
                         ' builder name + "AdditionalSettings", so renaming the control changes the
                         ' region it matches.
-                        returnValue &= CType(Me.Generator, BaseGenerator).CodePreservationRegion("Initialize" & Me.DisplayTypeName("DropDownBuilder") & "AdditionalSettings") & Environment.NewLine
+                        returnValue &= Me.Generator.CodePreservationRegion("Initialize" & Me.DisplayTypeName("DropDownBuilder") & "AdditionalSettings") & Environment.NewLine
                         ' Populate must stay last, after every builder property and the preserved
                         ' region have been set.
                         returnValue &= vbTab & vbTab & vbTab & Me.DisplayTypeName("DropDownBuilder") & ".Populate();" & Environment.NewLine
@@ -165,7 +165,7 @@ Partial Public Class Template
                     ' PopupGridPageSize is inserted unquoted as a number, for example "25" gives
                     ' PageSize = 25;. An empty value leaves the control's own page size in place.
                     If Me.PopupGridPageSize <> "" Then returnValue &= vbTab & vbTab & vbTab & Me.DisplayTypeName(Me.ColumnDisplayType) & ".PageSize = " & Me.PopupGridPageSize & ";" & Environment.NewLine
-                    returnValue &= CType(Me.Generator, BaseGenerator).CodePreservationRegion("Initialize" & Me.DisplayTypeName(Me.ColumnDisplayType) & "AdditionalSettings") & Environment.NewLine
+                    returnValue &= Me.Generator.CodePreservationRegion("Initialize" & Me.DisplayTypeName(Me.ColumnDisplayType) & "AdditionalSettings") & Environment.NewLine
 
                 Case "TreePopupBox"
                     returnValue &= vbTab & vbTab & vbTab & "// set up " & Me.PascalCaseName & " TreePopup" & Environment.NewLine
@@ -185,7 +185,7 @@ Partial Public Class Template
                     ' ParentColumn and ChildColumn are always emitted, even when empty.
                     returnValue &= vbTab & vbTab & vbTab & Me.DisplayTypeName(Me.ColumnDisplayType) & ".ParentColumn = """ & Me.ParentColumn & """;" & Environment.NewLine
                     returnValue &= vbTab & vbTab & vbTab & Me.DisplayTypeName(Me.ColumnDisplayType) & ".ChildColumn = """ & Me.ChildColumn & """;" & Environment.NewLine
-                    returnValue &= CType(Me.Generator, BaseGenerator).CodePreservationRegion("Initialize" & Me.DisplayTypeName(Me.ColumnDisplayType) & "AdditionalSettings") & Environment.NewLine
+                    returnValue &= Me.Generator.CodePreservationRegion("Initialize" & Me.DisplayTypeName(Me.ColumnDisplayType) & "AdditionalSettings") & Environment.NewLine
 
                 ' Checkboxes always start unchecked, whatever DefaultControlValue or metadata say.
                 Case "CheckBox"
@@ -230,7 +230,7 @@ Partial Public Class Template
                         End If
                         returnValue &= vbTab & vbTab & vbTab & Me.DisplayTypeName("ListBoxBuilder") & ".TopRows = 0;" & Environment.NewLine
                         returnValue &= vbTab & vbTab & vbTab & Me.DisplayTypeName("ListBoxBuilder") & ".MaxLength = -1;" & Environment.NewLine
-                        returnValue &= CType(Me.Generator, BaseGenerator).CodePreservationRegion("Initialize" & Me.DisplayTypeName("ListBoxBuilder") & "AdditionalSettings") & Environment.NewLine
+                        returnValue &= Me.Generator.CodePreservationRegion("Initialize" & Me.DisplayTypeName("ListBoxBuilder") & "AdditionalSettings") & Environment.NewLine
 
                         returnValue &= vbTab & vbTab & vbTab & Me.DisplayTypeName("ListBoxBuilder") & ".Populate();" & Environment.NewLine
                     End If
