@@ -246,9 +246,9 @@ Partial Public Class Template
         ''' Fills most of the private settings as a side effect and returns the chosen control type.
         ''' </summary>
         Public Function GetColumnDisplayType() As String
-            ' PTFS#91962 Import app was crashing if not using WS as the web servies dir
+            ' Import app was crashing if not using WS as the web servies dir
             ' Setting default to currently set. 
-            ' PTFS#92881 Templates: Fix hard-coded default WebServicesDir
+            ' Templates: Fix hard-coded default WebServicesDir
             WebServicesDir = Generator.ParametersWithDefault("WebServicesDir", "WS")
             TablePascalCaseName = adoTable.PascalCaseName
             Dim ControlType As String
