@@ -65,7 +65,7 @@ Partial Public Class Template
 
     Private Function RemoveTrailingNewLine(ByVal RawText As String) As String
 
-        Dim High As String = RawText
+        Dim Trimmed As String = RawText
         Dim Pattern As String = Environment.NewLine
 
         ' Only one trailing newline is removed, so the separators between columns survive and just
@@ -73,10 +73,10 @@ Partial Public Class Template
         ' for short strings. For example, "a;\r\n" (length 4) has the match at 2, 2 + 2 = 4, so
         ' the result is "a;".
         If RawText.Length > 1 And RawText.LastIndexOf(Pattern) + Pattern.Length = RawText.Length Then
-            High = RawText.Substring(0, RawText.Length - Pattern.Length)
+            Trimmed = RawText.Substring(0, RawText.Length - Pattern.Length)
         End If
 
-        RemoveTrailingNewLine = High
+        RemoveTrailingNewLine = Trimmed
     End Function
 
     Partial Public Class ColumnExtender
