@@ -287,12 +287,12 @@ Partial Public Class Template
 			' false and still advances ControlTop, so they keep their vertical space.
 			If Visible = True Then
 				'Generate a Label for the input control
-				strRenderedControl = strRenderedControl + RenderLabelCS(DisplayTypeName("HeaderLabel"), 8, ControlTop, HeaderLabelWidth, 19, strFieldLabel, ControlTabIndex, True, True, False, "")
+				strRenderedControl = strRenderedControl + RenderLabelCS(DisplayTypeName("HeaderLabel"), HeaderLabelLeftPosition, ControlTop, HeaderLabelWidth, HeaderLabelHeight, strFieldLabel, ControlTabIndex, True, True, False, "")
 				ControlTabIndex = ControlTabIndex + 1
 
 				If RequiredField = True Then
 					'Generate a Label for the required asterisk
-					strRenderedControl = strRenderedControl + RenderLabelCS(DisplayTypeName("RequiredFieldLabel"), RequiredFieldLeftPosition, ControlTop, 8, 19, "*", ControlTabIndex, True, True, False, "Red")
+					strRenderedControl = strRenderedControl + RenderLabelCS(DisplayTypeName("RequiredFieldLabel"), RequiredFieldLeftPosition, ControlTop, RequiredFieldWidth, RequiredFieldHeight, "*", ControlTabIndex, True, True, False, "Red")
 					ControlTabIndex = ControlTabIndex + 1
 				End If
 			End If
@@ -304,21 +304,21 @@ Partial Public Class Template
 					ControlTabIndex = ControlTabIndex + 1
 					' The CheckBox shares the calendar's top and sits at the data-field position,
 					' to the left of the calendar at 160.
-					strRenderedControl = strRenderedControl + RenderCheckBoxCS(DisplayTypeName("CheckBox"), DataFieldLeftPosition, ControlTop, DataFieldWidth, 19, "", ControlTabIndex, True, Visible, True)
+					strRenderedControl = strRenderedControl + RenderCheckBoxCS(DisplayTypeName("CheckBox"), DataFieldLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
 					' 155 + 9 = 164 pixels, so the next row starts below the calendar.
 					HeightDelta = CalendarLeftHeight + 9
 
 				Case "DateTimePicker"
 					'Generate a DateTimePicker
-					strRenderedControl = strRenderedControl + RenderDateTimePickerCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, 19, "", ControlTabIndex, True, Visible, True)
+					strRenderedControl = strRenderedControl + RenderDateTimePickerCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
 
 				Case "ComboBox"
 					'Generate a ComboBox
-					strRenderedControl = strRenderedControl + RenderComboBoxCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, 19, "", ControlTabIndex, True, Visible, True)
+					strRenderedControl = strRenderedControl + RenderComboBoxCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
 
 				Case "CheckBox"
 					'Generate a CheckBox
-					strRenderedControl = strRenderedControl + RenderCheckBoxCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, 19, "", ControlTabIndex, True, Visible, True)
+					strRenderedControl = strRenderedControl + RenderCheckBoxCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
 
 				Case "ListBox"
 					'Generate a ListBox
@@ -333,15 +333,15 @@ Partial Public Class Template
 
 				Case "MLTextBox"
 					'Generate a TextBox
-					strRenderedControl = strRenderedControl + RenderMLTextBoxCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, 19, "", ControlTabIndex, True, Visible, True)
+					strRenderedControl = strRenderedControl + RenderMLTextBoxCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
 
 				Case "TextBox"
 					'Generate a TextBox
-					strRenderedControl = strRenderedControl + RenderTextBoxCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, 19, "", ControlTabIndex, True, Visible, True)
+					strRenderedControl = strRenderedControl + RenderTextBoxCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
 
 				Case "Label"
 					'Generate a Label
-					strRenderedControl = strRenderedControl + RenderLabelCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, 19, "", ControlTabIndex, True, Visible, True, "")
+					strRenderedControl = strRenderedControl + RenderLabelCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True, "")
 
 			End Select
 
