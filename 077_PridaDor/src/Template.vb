@@ -338,9 +338,7 @@ Public Class Template
             ResultString.Append("			}")
         End If
 
-        Dim s As String = ResultString.ToString
-
-        Return (s)
+        Return ResultString.ToString
     End Function
 
     Public Class CascadeItems
