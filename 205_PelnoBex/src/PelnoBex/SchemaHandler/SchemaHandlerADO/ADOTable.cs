@@ -1184,50 +1184,43 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                             // Boolean properties are rendered by bool.ToString(), which gives
                             // "True" or "False". FindCustomParamBoolean compares these upper-cased
                             // against its stored true text.
-                            bool cnp = this.UseWebService;
-                            cno = cnp.ToString();
+                            cno = this.UseWebService.ToString();
                             break;
                         }
 
                     case 13:
                         {
-                            bool cnq = this.EditForm;
-                            cno = cnq.ToString();
+                            cno = this.EditForm.ToString();
                             break;
                         }
 
                     case 14:
                         {
-                            bool cnr = this.ViewForm;
-                            cno = cnr.ToString();
+                            cno = this.ViewForm.ToString();
                             break;
                         }
 
                     case 15:
                         {
-                            bool cns = this.ListForm;
-                            cno = cns.ToString();
+                            cno = this.ListForm.ToString();
                             break;
                         }
 
                     case 16:
                         {
-                            bool cnt = this.WebService;
-                            cno = cnt.ToString();
+                            cno = this.WebService.ToString();
                             break;
                         }
 
                     case 17:
                         {
-                            bool cnu = this.BusinessLayer;
-                            cno = cnu.ToString();
+                            cno = this.BusinessLayer.ToString();
                             break;
                         }
 
                     case 18:
                         {
-                            bool cnv = this.DataLayer;
-                            cno = cnv.ToString();
+                            cno = this.DataLayer.ToString();
                             break;
                         }
 
@@ -1235,8 +1228,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                         {
                             // This path walks Columns, so it throws if LoadChildren has not set
                             // them.
-                            bool cnw = this.HasIdentityColumn;
-                            cno = cnw.ToString();
+                            cno = this.HasIdentityColumn.ToString();
                             break;
                         }
 
@@ -1260,8 +1252,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
                     case 23:
                         {
-                            bool cnx = this.ConnectionIsFirstConnection;
-                            cno = cnx.ToString();
+                            cno = this.ConnectionIsFirstConnection.ToString();
                             break;
                         }
 
@@ -1311,8 +1302,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
                     case 31:
                         {
-                            bool cny = this.ConnectionInferSchema;
-                            cno = cny.ToString();
+                            cno = this.ConnectionInferSchema.ToString();
                             break;
                         }
 
@@ -1354,43 +1344,37 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
                     case 38:
                         {
-                            bool cnz = this.ConnectionSupportsStoredProcedures;
-                            cno = cnz.ToString();
+                            cno = this.ConnectionSupportsStoredProcedures.ToString();
                             break;
                         }
 
                     case 39:
                         {
-                            bool coa = this.ConnectionSupportsSequences;
-                            cno = coa.ToString();
+                            cno = this.ConnectionSupportsSequences.ToString();
                             break;
                         }
 
                     case 40:
                         {
-                            bool cob = this.ConnectionSupportsAutonumber;
-                            cno = cob.ToString();
+                            cno = this.ConnectionSupportsAutonumber.ToString();
                             break;
                         }
 
                     case 41:
                         {
-                            bool coc = this.ConnectionSupportsBooleanFields;
-                            cno = coc.ToString();
+                            cno = this.ConnectionSupportsBooleanFields.ToString();
                             break;
                         }
 
                     case 42:
                         {
-                            bool cod = this.ConnectionSupportsMultipleConnections;
-                            cno = cod.ToString();
+                            cno = this.ConnectionSupportsMultipleConnections.ToString();
                             break;
                         }
 
                     case 43:
                         {
-                            bool coe = this.ConnectionSupportsAutoCommandBuilder;
-                            cno = coe.ToString();
+                            cno = this.ConnectionSupportsAutoCommandBuilder.ToString();
                             break;
                         }
 
