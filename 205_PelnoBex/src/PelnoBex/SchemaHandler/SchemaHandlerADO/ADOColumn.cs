@@ -17,14 +17,14 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 	/// </summary>
     public class ADOColumn
     {
-        private DataRow cy;
+        private DataRow mConnectionItem;
 
 		/// <summary>
 		/// column constructor
 		/// </summary>
         public ADOColumn(DataRow ConnectionItem)
         {
-            cy = ConnectionItem;
+            mConnectionItem = ConnectionItem;
         }
 
 		/// <summary>
@@ -32,7 +32,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 		/// </summary>
         public ADOColumn(ADOColumn Column)
         {
-            cy = Column.cy;
+            mConnectionItem = Column.mConnectionItem;
             Schema = Column.Schema;
             TableName = Column.TableName;
             OrdinalPosition = Column.OrdinalPosition;
@@ -144,12 +144,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = ConnectionDelimiterStartChar + TableName + ConnectionDelimiterEndChar + StringTable.ReadStringAt272Len2() + SqlEncodedColumnName;
+                string result = ConnectionDelimiterStartChar + TableName + ConnectionDelimiterEndChar + StringTable.ReadStringAt272Len2() + SqlEncodedColumnName;
                 if (Schema != "")
                 {
-                    cno = ConnectionDelimiterStartChar + Schema + ConnectionDelimiterEndChar + StringTable.ReadStringAt272Len2() + cno;
+                    result = ConnectionDelimiterStartChar + Schema + ConnectionDelimiterEndChar + StringTable.ReadStringAt272Len2() + result;
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -206,8 +206,8 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = SqlDbType;
-                return cno == "NChar" || cno == "NVarChar" || cno == "NText";
+                string sqlDbType = SqlDbType;
+                return sqlDbType == "NChar" || sqlDbType == "NVarChar" || sqlDbType == "NText";
             }
         }
 
@@ -281,10 +281,10 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                DbType cno;
+                DbType dbType;
                 if (ClrType == typeof(byte[])) return DbType.Binary;
-                if (!Enum.TryParse(ClrType.Name, out cno)) cno = DbType.Object;
-                return cno;
+                if (!Enum.TryParse(ClrType.Name, out dbType)) dbType = DbType.Object;
+                return dbType;
             }
         }
 
@@ -295,12 +295,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                SqlDbType cno;
-                if (DataType == null || !Enum.TryParse(DataType, true, out cno) || ((int)cno).ToString() == DataType)
+                SqlDbType sqlDbType;
+                if (DataType == null || !Enum.TryParse(DataType, true, out sqlDbType) || ((int)sqlDbType).ToString() == DataType)
                 {
-                    cno = new SqlParameter { DbType = DbTypeValue }.SqlDbType;
+                    sqlDbType = new SqlParameter { DbType = DbTypeValue }.SqlDbType;
                 }
-                return cno.ToString();
+                return sqlDbType.ToString();
             }
         }
 
@@ -417,37 +417,37 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         /// </summary>
         public string ConnectionName
         {
-            get { return cy != null ? cy[StringTable.ReadStringAt5338Len28()].ToString() : ""; }
+            get { return mConnectionItem != null ? mConnectionItem[StringTable.ReadStringAt5338Len28()].ToString() : ""; }
         }
 
         public string ConnectionNameDefault
         {
-            get { return cy != null ? cy[StringTable.ReadStringAt27532Len42()].ToString() : ""; }
+            get { return mConnectionItem != null ? mConnectionItem[StringTable.ReadStringAt27532Len42()].ToString() : ""; }
         }
 
         public string ConnectionDelimiterStartChar
         {
-            get { return cy != null ? cy[StringTable.ConnectionDelimiterStartCharColumn()].ToString() : ""; }
+            get { return mConnectionItem != null ? mConnectionItem[StringTable.ConnectionDelimiterStartCharColumn()].ToString() : ""; }
         }
 
         public string ConnectionDelimiterEndChar
         {
-            get { return cy != null ? cy[StringTable.ConnectionDelimiterEndCharColumn()].ToString() : ""; }
+            get { return mConnectionItem != null ? mConnectionItem[StringTable.ConnectionDelimiterEndCharColumn()].ToString() : ""; }
         }
 
         public string ConnectionStoredProcedureStartChar
         {
-            get { return cy != null ? cy[StringTable.ConnectionStoredProcedureStartCharColumn()].ToString() : ""; }
+            get { return mConnectionItem != null ? mConnectionItem[StringTable.ConnectionStoredProcedureStartCharColumn()].ToString() : ""; }
         }
 
         public string ConnectionBooleanTrueValue
         {
-            get { return cy != null ? cy[StringTable.ConnectionBooleanTrueValueColumn()].ToString() : ""; }
+            get { return mConnectionItem != null ? mConnectionItem[StringTable.ConnectionBooleanTrueValueColumn()].ToString() : ""; }
         }
 
         public string ConnectionBooleanFalseValue
         {
-            get { return cy != null ? cy[StringTable.ConnectionBooleanFalseValueColumn()].ToString() : ""; }
+            get { return mConnectionItem != null ? mConnectionItem[StringTable.ConnectionBooleanFalseValueColumn()].ToString() : ""; }
         }
 
 		/// <summary>
@@ -459,9 +459,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 ParamCache.GlobalWizardParams.AddCustomParam(ConnectionName, Schema, TableName, ColumnName, ParamKey, ParamValue);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
             }
         }
 
@@ -471,9 +471,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 ParamCache.GlobalWizardParams.AddCustomParam(ConnectionName, Schema, TableName, ColumnName, ParamKey, ParamValue);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
             }
         }
 
@@ -483,9 +483,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 return ParamCache.GlobalWizardParams.CustomParamExists(ConnectionName, Schema, TableName, ColumnName, ParamKey);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
                 return false;
             }
         }
@@ -496,9 +496,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 return ParamCache.GlobalWizardParams.FindCustomParam(ConnectionName, Schema, TableName, ColumnName, ParamKey);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
                 return "";
             }
         }
@@ -509,9 +509,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 return ParamCache.GlobalWizardParams.FindCustomParamWithDefault(ConnectionName, Schema, TableName, ColumnName, ParamKey, DefaultValue);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
                 return DefaultValue;
             }
         }
@@ -522,9 +522,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 return ParamCache.GlobalWizardParams.FindCustomParamBooleanWithDefault(ConnectionName, Schema, TableName, ColumnName, ParamKey, DefaultValue);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
                 return DefaultValue;
             }
         }

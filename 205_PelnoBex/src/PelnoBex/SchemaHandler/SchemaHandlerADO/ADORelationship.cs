@@ -17,7 +17,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 	/// </summary>
 	public class ADORelationship
 	{
-        private DataRow cy;
+        private DataRow mConnectionItem;
         private ADOTable mFKTable;
 
         public string FKName = "";
@@ -31,12 +31,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
         public ADORelationship(DataRow ConnectionItem)
         {
-            cy = ConnectionItem;
+            mConnectionItem = ConnectionItem;
         }
 
         public string ConnectionName
         {
-            get { return cy != null ? cy[StringTable.ReadStringAt5338Len28()].ToString() : ""; }
+            get { return mConnectionItem != null ? mConnectionItem[StringTable.ReadStringAt5338Len28()].ToString() : ""; }
         }
 
         /// <summary>
@@ -56,14 +56,14 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string start = cy != null ? cy[StringTable.ConnectionDelimiterStartCharColumn()].ToString() : "";
-                string end = cy != null ? cy[StringTable.ConnectionDelimiterEndCharColumn()].ToString() : "";
-                string cno = start + FKTableName + end;
+                string start = mConnectionItem != null ? mConnectionItem[StringTable.ConnectionDelimiterStartCharColumn()].ToString() : "";
+                string end = mConnectionItem != null ? mConnectionItem[StringTable.ConnectionDelimiterEndCharColumn()].ToString() : "";
+                string result = start + FKTableName + end;
                 if (FKSchema != "")
                 {
-                    cno = start + FKSchema + end + StringTable.ReadStringAt272Len2() + cno;
+                    result = start + FKSchema + end + StringTable.ReadStringAt272Len2() + result;
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -162,9 +162,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 ParamCache.GlobalWizardParams.AddCustomParam(ConnectionName, PKSchema, PKTableName, FKName, ParamKey, ParamValue);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
             }
         }
 
@@ -174,9 +174,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 return ParamCache.GlobalWizardParams.FindCustomParam(ConnectionName, PKSchema, PKTableName, FKName, ParamKey);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
                 return "";
             }
         }
@@ -187,9 +187,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 return ParamCache.GlobalWizardParams.FindCustomParamWithDefault(ConnectionName, PKSchema, PKTableName, FKName, ParamKey, DefaultValue);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
                 return DefaultValue;
             }
         }

@@ -21,9 +21,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 	/// </summary>
     public class ADOTable
     {
-        private string cn;
-        private string cv;
-        private string cw;
+        private string mSchema;
+        private string mTableName;
+        private string mTableType;
 
 		///<summary>ADO.Net Columns List</summary>
         public ADOColumns Columns;
@@ -36,14 +36,14 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
 		///<summary>Parent Relationships to this table.</summary>
         public ADORelationships ParentRelationships;
-        private bool co = true;
-        private bool cp = true;
-        private bool cq = true;
-        private bool cr = true;
-        private bool cs = true;
-        private bool ct = true;
-        private bool cu = true;
-        private DataRow cy;
+        private bool mEditForm = true;
+        private bool mViewForm = true;
+        private bool mListForm = true;
+        private bool mWebService = true;
+        private bool mUseWebService = true;
+        private bool mBusinessLayer = true;
+        private bool mDataLayer = true;
+        private DataRow mConnectionItem;
 
         /// <summary>
         /// upper-cased property keys mapped to their position in the property switches
@@ -57,21 +57,21 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             // The row may be null. Every Connection* getter then falls back to an empty string,
             // false or 0.
-            cy = ConnectionItem;
+            mConnectionItem = ConnectionItem;
         }
 
         public string ViewLinkTable
         {
-            get { return cz; }
-            set { cz = value;}
+            get { return mViewLinkTable; }
+            set { mViewLinkTable = value;}
         }
 
         public string ListLinksTo
         {
-            get { return da; }
-            set { da = value;}
+            get { return mListLinksTo; }
+            set { mListLinksTo = value;}
         }
-        private string cz;
+        private string mViewLinkTable;
 
         /// <summary>
         /// owner/schema of table
@@ -80,14 +80,14 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return cn;
+                return mSchema;
             }
             set
             {
-                cn = value;
+                mSchema = value;
             }
         }
-        private string da;
+        private string mListLinksTo;
 
         /// <summary>
         /// name of table
@@ -96,11 +96,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return cv;
+                return mTableName;
             }
             set
             {
-                cv = value;
+                mTableName = value;
             }
         }
 
@@ -111,19 +111,19 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return cx;
+                return mIsUpdatable;
             }
             set
             {
-                cx = value;
+                mIsUpdatable = value;
             }
         }
-        private bool cx = true;
+        private bool mIsUpdatable = true;
 
 		/// <summary>
 		/// Checks parameter placed on table name dialog for excluded tables.
 		/// </summary>
-        public bool IsExcluded { get { return ParamCache.GlobalWizardParams.FindExcludedTable(cv); } }
+        public bool IsExcluded { get { return ParamCache.GlobalWizardParams.FindExcludedTable(mTableName); } }
 
 		/// <summary>
 		/// name of table w/ schema, each part wrapped in the connection's delimiters
@@ -135,14 +135,14 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 // The table name is always wrapped in the connection's delimiters. The schema is
                 // prefixed, also wrapped, only when it is non-empty. If no connection row was
                 // supplied, both delimiters are empty strings, so the name comes out unwrapped.
-                string cno = ConnectionDelimiterStartChar + cv + ConnectionDelimiterEndChar;
+                string result = ConnectionDelimiterStartChar + mTableName + ConnectionDelimiterEndChar;
                 // This compares against "" only. A null Schema passes this check and yields an
                 // empty delimited schema part.
-                if (cn != "")
+                if (mSchema != "")
                 {
-                    cno = ConnectionDelimiterStartChar + cn + ConnectionDelimiterEndChar + StringTable.ReadStringAt272Len2() + cno;
+                    result = ConnectionDelimiterStartChar + mSchema + ConnectionDelimiterEndChar + StringTable.ReadStringAt272Len2() + result;
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -175,15 +175,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno;
-                cno = cv;
+                string result;
+                result = mTableName;
                 // A null Schema is not equal to "", so it still produces the separator with
                 // nothing before it.
-                if (cn != "")
+                if (mSchema != "")
                 {
-                    cno = cn + StringTable.ReadStringAt272Len2() + cv;
+                    result = mSchema + StringTable.ReadStringAt272Len2() + mTableName;
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -197,7 +197,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 // The delimiters here are fixed strings, not the connection's start and end
                 // characters, so the result can differ from SqlEncodedFullTableName on connections
                 // with other delimiters.
-                return StringTable.ReadStringAt2406Len2() + cv + StringTable.ReadStringAt2438Len2();
+                return StringTable.ReadStringAt2406Len2() + mTableName + StringTable.ReadStringAt2438Len2();
             }
         }
 
@@ -210,7 +210,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return TextManipulator.SafeName(cv);
+                return TextManipulator.SafeName(mTableName);
             }
         }
 
@@ -236,7 +236,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 // and CamelCaseName derives from this value. FindCustomParamWithDefault first asks
                 // PropertyExists for this key; if that key is itself registered as a property, the
                 // lookup resolves back through PascalCaseName.
-                return FindCustomParamWithDefault(StringTable.PascalCaseNameKey(), TextManipulator.PascalCaseName(cv));
+                return FindCustomParamWithDefault(StringTable.PascalCaseNameKey(), TextManipulator.PascalCaseName(mTableName));
             }
         }
 
@@ -247,11 +247,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return cs;
+                return mUseWebService;
             }
             set
             {
-                cs = value;
+                mUseWebService = value;
             }
         }
 
@@ -262,11 +262,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return co;
+                return mEditForm;
             }
             set
             {
-                co = value;
+                mEditForm = value;
             }
         }
 
@@ -277,11 +277,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return cp;
+                return mViewForm;
             }
             set
             {
-                cp = value;
+                mViewForm = value;
             }
         }
 
@@ -292,11 +292,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return cq;
+                return mListForm;
             }
             set
             {
-                cq = value;
+                mListForm = value;
             }
         }
 
@@ -307,11 +307,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return cr;
+                return mWebService;
             }
             set
             {
-                cr = value;
+                mWebService = value;
             }
         }
 
@@ -322,11 +322,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return ct;
+                return mBusinessLayer;
             }
             set
             {
-                ct = value;
+                mBusinessLayer = value;
             }
         }
 
@@ -337,11 +337,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                return cu;
+                return mDataLayer;
             }
             set
             {
-                cu = value;
+                mDataLayer = value;
             }
         }
 
@@ -352,25 +352,25 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                bool cno = false;
+                bool result = false;
                 // The loop does not stop at the first match, so it always walks every column. It
                 // throws if Columns has not been loaded.
-                foreach (ADOColumn cnp in Columns)
+                foreach (ADOColumn column in Columns)
                 {
-                    if (cnp.IsAutoIncrement)
+                    if (column.IsAutoIncrement)
                     {
-                        cno = true;
+                        result = true;
                     }
                 }
-                return cno;
+                return result;
             }
         }
 
 		///<summary>Type of Table: BASE TABLE, VIEW, STORED PROCEDURE</summary>
         public string TableType
         {
-            get { return cw;}
-            set { cw = value;}
+            get { return mTableType;}
+            set { mTableType = value;}
         }
 
         /// <summary>
@@ -407,16 +407,16 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
                     // Every connection getter returns an empty string when the table was built
                     // without a connection row. ConnectionName also forms part of every
                     // custom-parameter and schema-cache key, so a null row files all such entries
                     // under an empty connection name.
-                    cno = cy[StringTable.ReadStringAt5338Len28()].ToString();
+                    result = mConnectionItem[StringTable.ReadStringAt5338Len28()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -427,12 +427,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionTypeColumn()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionTypeColumn()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -443,17 +443,17 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                bool cno = false;
-                if (cy != null)
+                bool result = false;
+                if (mConnectionItem != null)
                 {
                     try
                     {
                         // If the connection field is missing, DBNull or not a bool, the cast fails
                         // and the property reports false instead of throwing.
-                        cno = (bool)cy[StringTable.ConnectionIsFirstConnectionColumn()];
+                        result = (bool)mConnectionItem[StringTable.ConnectionIsFirstConnectionColumn()];
                     } catch {}
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -464,12 +464,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ReadStringAt27532Len42()].ToString();
+                    result = mConnectionItem[StringTable.ReadStringAt27532Len42()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -480,15 +480,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                long cno = 0;
-                if (cy != null)
+                long result = 0;
+                if (mConnectionItem != null)
                 {
                     // Unlike the boolean settings, this cast is not guarded. A DBNull or a
                     // non-Int64 value in the connection row throws to the caller, including
                     // through PropertyToParameter.
-                    cno = (long)cy[StringTable.ConnectionNumberOfConnectionStringsColumn()];
+                    result = (long)mConnectionItem[StringTable.ConnectionNumberOfConnectionStringsColumn()];
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -499,12 +499,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ReadStringAt36442Len34()].ToString();
+                    result = mConnectionItem[StringTable.ReadStringAt36442Len34()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -515,12 +515,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionString2Column()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionString2Column()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -531,12 +531,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionString3Column()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionString3Column()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -547,12 +547,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionString4Column()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionString4Column()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -563,12 +563,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionString5Column()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionString5Column()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -579,15 +579,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                bool cno = false;
-                if (cy != null)
+                bool result = false;
+                if (mConnectionItem != null)
                 {
                     try
                     {
-                        cno = (bool)cy[StringTable.ConnectionInferSchemaColumn()];
+                        result = (bool)mConnectionItem[StringTable.ConnectionInferSchemaColumn()];
                     } catch {}
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -598,12 +598,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionDatabaseTypeColumn()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionDatabaseTypeColumn()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -614,12 +614,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionDelimiterStartCharColumn()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionDelimiterStartCharColumn()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -630,12 +630,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionDelimiterEndCharColumn()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionDelimiterEndCharColumn()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -647,12 +647,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionStoredProcedureStartCharColumn()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionStoredProcedureStartCharColumn()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -663,12 +663,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionBooleanTrueValueColumn()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionBooleanTrueValueColumn()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -679,12 +679,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = "";
-                if (cy != null)
+                string result = "";
+                if (mConnectionItem != null)
                 {
-                    cno = cy[StringTable.ConnectionBooleanFalseValueColumn()].ToString();
+                    result = mConnectionItem[StringTable.ConnectionBooleanFalseValueColumn()].ToString();
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -696,15 +696,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                bool cno = false;
-                if (cy != null)
+                bool result = false;
+                if (mConnectionItem != null)
                 {
                     try
                     {
-                        cno = (bool)cy[StringTable.ConnectionSupportsStoredProceduresColumn()];
+                        result = (bool)mConnectionItem[StringTable.ConnectionSupportsStoredProceduresColumn()];
                     } catch {}
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -717,15 +717,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                bool cno = false;
-                if (cy != null)
+                bool result = false;
+                if (mConnectionItem != null)
                 {
                     try
                     {
-                        cno = (bool)cy[StringTable.ConnectionSupportsSequencesColumn()];
+                        result = (bool)mConnectionItem[StringTable.ConnectionSupportsSequencesColumn()];
                     } catch {}
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -736,15 +736,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                bool cno = false;
-                if (cy != null)
+                bool result = false;
+                if (mConnectionItem != null)
                 {
                     try
                     {
-                        cno = (bool)cy[StringTable.ConnectionSupportsAutonumberColumn()];
+                        result = (bool)mConnectionItem[StringTable.ConnectionSupportsAutonumberColumn()];
                     } catch {}
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -755,15 +755,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                bool cno = false;
-                if (cy != null)
+                bool result = false;
+                if (mConnectionItem != null)
                 {
                     try
                     {
-                        cno = (bool)cy[StringTable.ConnectionSupportsBooleanFieldsColumn()];
+                        result = (bool)mConnectionItem[StringTable.ConnectionSupportsBooleanFieldsColumn()];
                     } catch {}
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -774,15 +774,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                bool cno = false;
-                if (cy != null)
+                bool result = false;
+                if (mConnectionItem != null)
                 {
                     try
                     {
-                        cno = (bool)cy[StringTable.ConnectionSupportsMultipleConnectionsColumn()];
+                        result = (bool)mConnectionItem[StringTable.ConnectionSupportsMultipleConnectionsColumn()];
                     } catch {}
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -794,15 +794,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                bool cno = false;
-                if (cy != null)
+                bool result = false;
+                if (mConnectionItem != null)
                 {
                     try
                     {
-                        cno = (bool)cy[StringTable.ConnectionSupportsAutoCommandBuilderColumn()];
+                        result = (bool)mConnectionItem[StringTable.ConnectionSupportsAutoCommandBuilderColumn()];
                     } catch {}
                 }
-                return cno;
+                return result;
             }
         }
 
@@ -816,11 +816,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 // Custom parameters are keyed by connection name, schema and table name. Changing
                 // Schema or TableName after storing a parameter makes it unreachable through this
                 // instance. Failures are logged, not thrown.
-                ParamCache.GlobalWizardParams.AddCustomParam(ConnectionName, cn, cv, ParamKey, ParamValue);
+                ParamCache.GlobalWizardParams.AddCustomParam(ConnectionName, mSchema, mTableName, ParamKey, ParamValue);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
             }
         }
 
@@ -831,11 +831,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             try
             {
-                ParamCache.GlobalWizardParams.AddCustomParam(ConnectionName, cn, cv, ParamKey, ParamValue);
+                ParamCache.GlobalWizardParams.AddCustomParam(ConnectionName, mSchema, mTableName, ParamKey, ParamValue);
             }
-            catch (Exception wce)
+            catch (Exception ex)
             {
-                ExceptionLogger.PublishCATException(wce);
+                ExceptionLogger.PublishCATException(ex);
             }
         }
 
@@ -848,23 +848,23 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 // Lookup failures in the cache yield an empty string. Outer failures are logged
                 // and also yield an empty string.
-                string cno = "";
+                string result = "";
                 if (PropertyExists(ParamKey))
                 {
-                    cno = PropertyToParameter(ParamKey);
+                    result = PropertyToParameter(ParamKey);
                 }
                 else
                 {
                     try
                     {
-                        cno = ParamCache.GlobalWizardParams.FindCustomParam(ConnectionName, cn, cv, ParamKey);
+                        result = ParamCache.GlobalWizardParams.FindCustomParam(ConnectionName, mSchema, mTableName, ParamKey);
                     } catch {
-                        cno = "";
+                        result = "";
                     }
                 }
-                return cno;
-            } catch (Exception wce) {
-                ExceptionLogger.PublishCATException(wce);
+                return result;
+            } catch (Exception ex) {
+                ExceptionLogger.PublishCATException(ex);
                 return "";
             }
         }
@@ -878,23 +878,23 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 // The default applies only when the key is not a table property. A property key
                 // returns the property's value even when that value is empty.
-                string cno = DefaultValue;
+                string result = DefaultValue;
                 if (PropertyExists(ParamKey))
                 {
-                    cno = PropertyToParameter(ParamKey);
+                    result = PropertyToParameter(ParamKey);
                 }
                 else
                 {
                     try
                     {
-                        cno = ParamCache.GlobalWizardParams.FindCustomParamWithDefault(ConnectionName, cn, cv, ParamKey, DefaultValue);
+                        result = ParamCache.GlobalWizardParams.FindCustomParamWithDefault(ConnectionName, mSchema, mTableName, ParamKey, DefaultValue);
                     } catch {
-                        cno = DefaultValue;
+                        result = DefaultValue;
                     }
                 }
-                return cno;
-            } catch (Exception wce) {
-                ExceptionLogger.PublishCATException(wce);
+                return result;
+            } catch (Exception ex) {
+                ExceptionLogger.PublishCATException(ex);
                 return "";
             }
         }
@@ -908,23 +908,23 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 // A normal miss returns null, but an outer failure returns an empty string, so
                 // callers may receive either for "no value".
-                object cno = null;
+                object result = null;
                 if (PropertyExists(ParamKey))
                 {
-                    cno = PropertyToParameter(ParamKey);
+                    result = PropertyToParameter(ParamKey);
                 }
                 else
                 {
                     try
                     {
-                        cno = ParamCache.GlobalWizardParams.FindCustomParamObject(ConnectionName, cn, cv, ParamKey);
+                        result = ParamCache.GlobalWizardParams.FindCustomParamObject(ConnectionName, mSchema, mTableName, ParamKey);
                     } catch {
-                        cno = null;
+                        result = null;
                     }
                 }
-                return cno;
-            } catch (Exception wce) {
-                ExceptionLogger.PublishCATException(wce);
+                return result;
+            } catch (Exception ex) {
+                ExceptionLogger.PublishCATException(ex);
                 return "";
             }
         }
@@ -936,26 +936,26 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             try
             {
-                bool cno = false;
+                bool result = false;
                 if (PropertyExists(ParamKey))
                 {
                     // Only a value that matches the stored true text after upper-casing counts as
                     // true. Any other text, including bool.ToString() output if it differs from
                     // that text, yields false.
-                    if (PropertyToParameter(ParamKey).ToUpper() == StringTable.ReadStringAt18106Len8()) {cno = true;}
+                    if (PropertyToParameter(ParamKey).ToUpper() == StringTable.ReadStringAt18106Len8()) {result = true;}
                 }
                 else
                 {
                     try
                     {
-                        cno = ParamCache.GlobalWizardParams.FindCustomParamBoolean(ConnectionName, cn, cv, ParamKey);
+                        result = ParamCache.GlobalWizardParams.FindCustomParamBoolean(ConnectionName, mSchema, mTableName, ParamKey);
                     } catch {
-                        cno = false;
+                        result = false;
                     }
                 }
-                return cno;
-            } catch (Exception wce) {
-                ExceptionLogger.PublishCATException(wce);
+                return result;
+            } catch (Exception ex) {
+                ExceptionLogger.PublishCATException(ex);
                 return false;
             }
         }
@@ -967,7 +967,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             try
             {
-                bool cno = DefaultValue;
+                bool result = DefaultValue;
                 if (PropertyExists(ParamKey))
                 {
                     // A value matching the true text sets true and a value matching the false text
@@ -975,21 +975,21 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                     // result is false, not DefaultValue.
                     if (PropertyToParameter(ParamKey).ToUpper() == StringTable.ReadStringAt18106Len8())
                     {
-                        cno = true;
-                    } else if (PropertyToParameter(ParamKey).ToUpper() == StringTable.ReadText30242Len10()) {cno = false;}
+                        result = true;
+                    } else if (PropertyToParameter(ParamKey).ToUpper() == StringTable.ReadText30242Len10()) {result = false;}
                 }
                 else
                 {
                     try
                     {
-                        cno = ParamCache.GlobalWizardParams.FindCustomParamBooleanWithDefault(ConnectionName, cn, cv, ParamKey, DefaultValue);
+                        result = ParamCache.GlobalWizardParams.FindCustomParamBooleanWithDefault(ConnectionName, mSchema, mTableName, ParamKey, DefaultValue);
                     } catch {
-                        cno = DefaultValue;
+                        result = DefaultValue;
                     }
                 }
-                return cno;
-            } catch (Exception wce) {
-                ExceptionLogger.PublishCATException(wce);
+                return result;
+            } catch (Exception ex) {
+                ExceptionLogger.PublishCATException(ex);
                 return false;
             }
         }
@@ -1001,24 +1001,24 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             try
             {
-                bool cno = false;
+                bool result = false;
                 // Property keys always count as existing even if their value is empty.
                 if (PropertyExists(ParamKey))
                 {
-                    cno = true;
+                    result = true;
                 }
                 else
                 {
                     try
                     {
-                        cno = ParamCache.GlobalWizardParams.CustomParamExists(ConnectionName, cn, cv, ParamKey);
+                        result = ParamCache.GlobalWizardParams.CustomParamExists(ConnectionName, mSchema, mTableName, ParamKey);
                     } catch {
-                        cno = false;
+                        result = false;
                     }
                 }
-                return cno;
-            } catch (Exception wce) {
-                ExceptionLogger.PublishCATException(wce);
+                return result;
+            } catch (Exception ex) {
+                ExceptionLogger.PublishCATException(ex);
                 return false;
             }
         }
@@ -1101,7 +1101,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             // parameter cache. Keys are matched case-insensitively because the name is upper-cased
             // before lookup, so the dictionary keys are assumed to be stored upper-case. An
             // unknown key returns an empty string here rather than null.
-            string cno = "";
+            string result = "";
             int index;
             if (PropertyIndexes.TryGetValue(PropertyName.ToUpper(), out index))
             {
@@ -1109,73 +1109,73 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 {
                     case 0:
                         {
-                            cno = this.ViewLinkTable;
+                            result = this.ViewLinkTable;
                             break;
                         }
 
                     case 1:
                         {
-                            cno = this.ListLinksTo;
+                            result = this.ListLinksTo;
                             break;
                         }
 
                     case 2:
                         {
-                            cno = this.Schema;
+                            result = this.Schema;
                             break;
                         }
 
                     case 3:
                         {
-                            cno = this.TableName;
+                            result = this.TableName;
                             break;
                         }
 
                     case 4:
                         {
-                            cno = this.SqlEncodedFullTableName;
+                            result = this.SqlEncodedFullTableName;
                             break;
                         }
 
                     case 5:
                         {
-                            cno = this.SqlEncodedFullTableNameEscapedCS;
+                            result = this.SqlEncodedFullTableNameEscapedCS;
                             break;
                         }
 
                     case 6:
                         {
-                            cno = this.SqlEncodedFullTableNameEscapedVB;
+                            result = this.SqlEncodedFullTableNameEscapedVB;
                             break;
                         }
 
                     case 7:
                         {
-                            cno = this.FullTableName;
+                            result = this.FullTableName;
                             break;
                         }
 
                     case 8:
                         {
-                            cno = this.EncodeSqlTableName;
+                            result = this.EncodeSqlTableName;
                             break;
                         }
 
                     case 9:
                         {
-                            cno = this.SafeTableName;
+                            result = this.SafeTableName;
                             break;
                         }
 
                     case 10:
                         {
-                            cno = this.CamelCaseName;
+                            result = this.CamelCaseName;
                             break;
                         }
 
                     case 11:
                         {
-                            cno = this.PascalCaseName;
+                            result = this.PascalCaseName;
                             break;
                         }
 
@@ -1184,43 +1184,43 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                             // Boolean properties are rendered by bool.ToString(), which gives
                             // "True" or "False". FindCustomParamBoolean compares these upper-cased
                             // against its stored true text.
-                            cno = this.UseWebService.ToString();
+                            result = this.UseWebService.ToString();
                             break;
                         }
 
                     case 13:
                         {
-                            cno = this.EditForm.ToString();
+                            result = this.EditForm.ToString();
                             break;
                         }
 
                     case 14:
                         {
-                            cno = this.ViewForm.ToString();
+                            result = this.ViewForm.ToString();
                             break;
                         }
 
                     case 15:
                         {
-                            cno = this.ListForm.ToString();
+                            result = this.ListForm.ToString();
                             break;
                         }
 
                     case 16:
                         {
-                            cno = this.WebService.ToString();
+                            result = this.WebService.ToString();
                             break;
                         }
 
                     case 17:
                         {
-                            cno = this.BusinessLayer.ToString();
+                            result = this.BusinessLayer.ToString();
                             break;
                         }
 
                     case 18:
                         {
-                            cno = this.DataLayer.ToString();
+                            result = this.DataLayer.ToString();
                             break;
                         }
 
@@ -1228,37 +1228,37 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                         {
                             // This path walks Columns, so it throws if LoadChildren has not set
                             // them.
-                            cno = this.HasIdentityColumn.ToString();
+                            result = this.HasIdentityColumn.ToString();
                             break;
                         }
 
                     case 20:
                         {
-                            cno = this.TableType;
+                            result = this.TableType;
                             break;
                         }
 
                     case 21:
                         {
-                            cno = this.ConnectionName;
+                            result = this.ConnectionName;
                             break;
                         }
 
                     case 22:
                         {
-                            cno = this.ConnectionType;
+                            result = this.ConnectionType;
                             break;
                         }
 
                     case 23:
                         {
-                            cno = this.ConnectionIsFirstConnection.ToString();
+                            result = this.ConnectionIsFirstConnection.ToString();
                             break;
                         }
 
                     case 24:
                         {
-                            cno = this.ConnectionNameDefault;
+                            result = this.ConnectionNameDefault;
                             break;
                         }
 
@@ -1266,121 +1266,121 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                         {
                             // This can throw through the unguarded long cast in
                             // ConnectionNumberOfConnectionStrings.
-                            cno = this.ConnectionNumberOfConnectionStrings.ToString();
+                            result = this.ConnectionNumberOfConnectionStrings.ToString();
                             break;
                         }
 
                     case 26:
                         {
-                            cno = this.ConnectionString1;
+                            result = this.ConnectionString1;
                             break;
                         }
 
                     case 27:
                         {
-                            cno = this.ConnectionString2;
+                            result = this.ConnectionString2;
                             break;
                         }
 
                     case 28:
                         {
-                            cno = this.ConnectionString3;
+                            result = this.ConnectionString3;
                             break;
                         }
 
                     case 29:
                         {
-                            cno = this.ConnectionString4;
+                            result = this.ConnectionString4;
                             break;
                         }
 
                     case 30:
                         {
-                            cno = this.ConnectionString5;
+                            result = this.ConnectionString5;
                             break;
                         }
 
                     case 31:
                         {
-                            cno = this.ConnectionInferSchema.ToString();
+                            result = this.ConnectionInferSchema.ToString();
                             break;
                         }
 
                     case 32:
                         {
-                            cno = this.ConnectionDatabaseType;
+                            result = this.ConnectionDatabaseType;
                             break;
                         }
 
                     case 33:
                         {
-                            cno = this.ConnectionDelimiterStartChar;
+                            result = this.ConnectionDelimiterStartChar;
                             break;
                         }
 
                     case 34:
                         {
-                            cno = this.ConnectionDelimiterEndChar;
+                            result = this.ConnectionDelimiterEndChar;
                             break;
                         }
 
                     case 35:
                         {
-                            cno = this.ConnectionStoredProcedureStartChar;
+                            result = this.ConnectionStoredProcedureStartChar;
                             break;
                         }
 
                     case 36:
                         {
-                            cno = this.ConnectionBooleanTrueValue;
+                            result = this.ConnectionBooleanTrueValue;
                             break;
                         }
 
                     case 37:
                         {
-                            cno = this.ConnectionBooleanFalseValue;
+                            result = this.ConnectionBooleanFalseValue;
                             break;
                         }
 
                     case 38:
                         {
-                            cno = this.ConnectionSupportsStoredProcedures.ToString();
+                            result = this.ConnectionSupportsStoredProcedures.ToString();
                             break;
                         }
 
                     case 39:
                         {
-                            cno = this.ConnectionSupportsSequences.ToString();
+                            result = this.ConnectionSupportsSequences.ToString();
                             break;
                         }
 
                     case 40:
                         {
-                            cno = this.ConnectionSupportsAutonumber.ToString();
+                            result = this.ConnectionSupportsAutonumber.ToString();
                             break;
                         }
 
                     case 41:
                         {
-                            cno = this.ConnectionSupportsBooleanFields.ToString();
+                            result = this.ConnectionSupportsBooleanFields.ToString();
                             break;
                         }
 
                     case 42:
                         {
-                            cno = this.ConnectionSupportsMultipleConnections.ToString();
+                            result = this.ConnectionSupportsMultipleConnections.ToString();
                             break;
                         }
 
                     case 43:
                         {
-                            cno = this.ConnectionSupportsAutoCommandBuilder.ToString();
+                            result = this.ConnectionSupportsAutoCommandBuilder.ToString();
                             break;
                         }
 
                 }
             }
-            return cno;
+            return result;
         }
 
 		/// <summary>
@@ -1388,7 +1388,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 		/// </summary>
         public bool PropertyExists(string PropertyName)
         {
-            bool cno = false;
+            bool result = false;
             int index;
             // This must stay in step with PropertyToParameter: every index registered in
             // PropertyIndexes returns true, so a key counts as a property exactly when it is
@@ -1401,271 +1401,271 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 {
                     case 0:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 1:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 2:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 3:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 4:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 5:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 6:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 7:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 8:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 9:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 10:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 11:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 12:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 13:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 14:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 15:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 16:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 17:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 18:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 19:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 20:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 21:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 22:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 23:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 24:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 25:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 26:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 27:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 28:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 29:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 30:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 31:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 32:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 33:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 34:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 35:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 36:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 37:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 38:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 39:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 40:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 41:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 42:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                     case 43:
                         {
-                            cno = true;
+                            result = true;
                             break;
                         }
 
                 }
             }
-            return cno;
+            return result;
         }
 
 		/// <summary>
@@ -1678,29 +1678,29 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 // Cached columns are used as they are. The primary-key flags are only computed on
                 // the uncached path below, so whatever builds the cache entry must already have
                 // set them.
-                if (SchemaCache.HasKeyCacheColumns(ConnectionName, cn, cv))
+                if (SchemaCache.HasKeyCacheColumns(ConnectionName, mSchema, mTableName))
                 {
-                    Columns = SchemaCache.GetCacheColumns(ConnectionName, cn, cv);
-                    PKColumns = SchemaCache.GetCachePKColumns(ConnectionName, cn, cv);
+                    Columns = SchemaCache.GetCacheColumns(ConnectionName, mSchema, mTableName);
+                    PKColumns = SchemaCache.GetCachePKColumns(ConnectionName, mSchema, mTableName);
                 }
                 else
                 {
                     // Freshly loaded columns are not written back to SchemaCache here, unlike the
                     // relationships below. A later table for the same connection, schema and name
                     // will therefore reload them unless other code fills the cache.
-                    Columns = new ADOColumns(cy, conn, cn, cv, true);
-                    PKColumns = new ADOColumns(cy, conn, cn, cv, true, true);
+                    Columns = new ADOColumns(mConnectionItem, conn, mSchema, mTableName, true);
+                    PKColumns = new ADOColumns(mConnectionItem, conn, mSchema, mTableName, true, true);
                     // The nested loop flags each column whose name equals a primary-key column
                     // name. The comparison is exact and case-sensitive, and it costs PK count
                     // times column count. For example, 2 key columns against 10 columns make 20
                     // comparisons.
                     foreach (ADOColumn AdoPKColumn in PKColumns)
                     {
-                        string cno = AdoPKColumn.ColumnName;
+                        string pkColumnName = AdoPKColumn.ColumnName;
                         foreach (ADOColumn AdoColumn in Columns)
                         {
-                            string cnp = AdoColumn.ColumnName;
-                            if (cno == cnp)
+                            string columnName = AdoColumn.ColumnName;
+                            if (pkColumnName == columnName)
                             {
                                 AdoColumn.IsPrimaryKeyColumn = true;
                             }
@@ -1712,34 +1712,34 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 // their previous values, which may be null.
                 if (LoadRelationships)
                 {
-                    if (SchemaCache.HasKeyCacheChildRelationships(ConnectionName, cn, cv))
+                    if (SchemaCache.HasKeyCacheChildRelationships(ConnectionName, mSchema, mTableName))
                     {
-                        ChildRelationships = SchemaCache.GetCacheChildRelationships(ConnectionName, cn, cv);
+                        ChildRelationships = SchemaCache.GetCacheChildRelationships(ConnectionName, mSchema, mTableName);
                     }
                     else
                     {
                         // The fifth and sixth constructor arguments select child (false) versus
                         // parent (true) relationships. They are cached under separate keys so each
                         // kind can be reused independently.
-                        ChildRelationships = new ADORelationships(cy, conn, cn, cv, true, false);            
+                        ChildRelationships = new ADORelationships(mConnectionItem, conn, mSchema, mTableName, true, false);            
                         // The cache is checked again after loading, so an entry added meanwhile is
                         // not added a second time.
-                        if (!SchemaCache.HasKeyCacheChildRelationships(ConnectionName, cn, cv))
+                        if (!SchemaCache.HasKeyCacheChildRelationships(ConnectionName, mSchema, mTableName))
                         {
-                            SchemaCache.AddCacheChildRelationships(ConnectionName, cn, cv, ChildRelationships);
+                            SchemaCache.AddCacheChildRelationships(ConnectionName, mSchema, mTableName, ChildRelationships);
                         }
                     }
 
-                    if (SchemaCache.HasKeyCacheParentRelationships(ConnectionName, cn, cv))
+                    if (SchemaCache.HasKeyCacheParentRelationships(ConnectionName, mSchema, mTableName))
                     {
-                        ParentRelationships = SchemaCache.GetCacheParentRelationships(ConnectionName, cn, cv);
+                        ParentRelationships = SchemaCache.GetCacheParentRelationships(ConnectionName, mSchema, mTableName);
                     }
                     else
                     {
-                        ParentRelationships = new ADORelationships(cy, conn, cn, cv, true, true);
-                        if (!SchemaCache.HasKeyCacheParentRelationships(ConnectionName, cn, cv))
+                        ParentRelationships = new ADORelationships(mConnectionItem, conn, mSchema, mTableName, true, true);
+                        if (!SchemaCache.HasKeyCacheParentRelationships(ConnectionName, mSchema, mTableName))
                         {
-                            SchemaCache.AddCacheParentRelationships(ConnectionName, cn, cv, ParentRelationships);
+                            SchemaCache.AddCacheParentRelationships(ConnectionName, mSchema, mTableName, ParentRelationships);
                         }
                     }
                 }
@@ -1761,35 +1761,35 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             // This stays null if OleDbHelper returns null or throws. The table is renamed only
             // when at least one table came back.
-            DataSet cno = null;
+            DataSet dataSet = null;
             try
             {
-                string cnp = StringTable.ReadText7710Len14();
+                string sql = StringTable.ReadText7710Len14();
                 // A negative count (the overload passes -1) means no row limit. Zero or more
                 // inserts a limiting clause with the number. The surrounding fragments are
                 // connection-independent text, so the resulting syntax is fixed regardless of
                 // ConnectionDatabaseType.
                 if (NumberOfRecords > -1)
                 {
-                    cnp = cnp + StringTable.ReadText8206Len8() + NumberOfRecords.ToString() + StringTable.ReadStringAt70Len2();
+                    sql = sql + StringTable.ReadText8206Len8() + NumberOfRecords.ToString() + StringTable.ReadStringAt70Len2();
                 }
-                cnp = cnp + StringTable.ReadText8078Len14() + this.SqlEncodedFullTableName;
+                sql = sql + StringTable.ReadText8078Len14() + this.SqlEncodedFullTableName;
                 // Only ConnectionString1 is used for the query. The alternative connection strings
                 // are never consulted here.
-                cno = OleDbHelper.ExecuteDataset(this.ConnectionString1, CommandType.Text, cnp);
-                if (cno != null)
+                dataSet = OleDbHelper.ExecuteDataset(this.ConnectionString1, CommandType.Text, sql);
+                if (dataSet != null)
                 {
-                    if (cno.Tables.Count > 0)
+                    if (dataSet.Tables.Count > 0)
                     {
-                        string cnq = cv;
+                        string resultTableName = mTableName;
                         // The schema is prefixed to the result table's name unless it is empty or
                         // matches one specific name, compared lower-cased. Otherwise the table is
                         // named with the bare table name.
-                        if (cn.Length > 0 && cn.ToLower() != StringTable.ReadText20184Len6())
+                        if (mSchema.Length > 0 && mSchema.ToLower() != StringTable.ReadText20184Len6())
                         {
-                            cnq = cn + StringTable.ReadText1384Len2() + cnq;
+                            resultTableName = mSchema + StringTable.ReadText1384Len2() + resultTableName;
                         }
-                        cno.Tables[0].TableName = cnq;
+                        dataSet.Tables[0].TableName = resultTableName;
                     }
                 }
             }
@@ -1797,122 +1797,122 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             {
                 ExceptionLogger.PublishCATException(ex);
             }
-            return cno;
+            return dataSet;
         }
 
         internal DataSet BuildColumnsDataSet()
         {
-            DataSet cnp = new DataSet();
-            DataTable cnq = new DataTable();
+            DataSet dataSet = new DataSet();
+            DataTable table = new DataTable();
             // The column order here defines the schema of the returned table. The same field names
             // must be used when filling each row below, or the indexer throws for an unknown
             // column. All columns are untyped and default to string, so the values assigned below
             // are stored as their string forms.
-            cnq.Columns.Add(StringTable.SchemaField());
-            cnq.Columns.Add(StringTable.ReadStringAt1986Len18());
-            cnq.Columns.Add(StringTable.Text21752L30());
-            cnq.Columns.Add(StringTable.ColumnNameField());
-            cnq.Columns.Add(StringTable.DataTypeField());
-            cnq.Columns.Add(StringTable.IsFixedField());
-            cnq.Columns.Add(StringTable.AllowDBNullField());
-            cnq.Columns.Add(StringTable.ColumnSizeField());
-            cnq.Columns.Add(StringTable.IsLongField());
-            cnq.Columns.Add(StringTable.IsReadOnlyField());
-            cnq.Columns.Add(StringTable.IsRowVersionField());
-            cnq.Columns.Add(StringTable.IsUniqueField());
-            cnq.Columns.Add(StringTable.IsKeyField());
-            cnq.Columns.Add(StringTable.IsAutoIncrementField());
-            cnq.Columns.Add(StringTable.IsPrimaryKeyColumnField());
-            cnq.Columns.Add(StringTable.CharacterMaximumLengthField());
-            cnq.Columns.Add(StringTable.NumericScaleField());
-            cnq.Columns.Add(StringTable.NumericPrecisionField());
-            cnq.Columns.Add(StringTable.CLRDataTypeField());
-            cnq.Columns.Add(StringTable.CLRFullDataTypeField());
-            cnq.Columns.Add(StringTable.EncodeSqlColumnNameField());
-            cnq.Columns.Add(StringTable.SqlEncodedColumnNameEscapedCSField());
-            cnq.Columns.Add(StringTable.SqlEncodedColumnNameEscapedVBField());
-            cnq.Columns.Add(StringTable.ColumnNameEscapedCSField());
-            cnq.Columns.Add(StringTable.ColumnNameEscapedVBField());
-            cnq.Columns.Add(StringTable.SQLColumnTypeField());
-            cnq.Columns.Add(StringTable.SQLColumnFullNameField());
-            cnq.Columns.Add(StringTable.SafeColumnNameField());
-            cnq.Columns.Add(StringTable.CamelCaseNameField());
-            cnq.Columns.Add(StringTable.PascalCaseNameField());
-            cnq.Columns.Add(StringTable.IsDecimalField());
-            cnq.Columns.Add(StringTable.UpdatableField());
-            cnq.Columns.Add(StringTable.IsNumericField());
-            cnq.Columns.Add(StringTable.CLRVariableTypeField());
-            cnq.Columns.Add(StringTable.CLRNullableVariableTypeField());
-            cnq.Columns.Add(StringTable.IsDecimalColumnField());
-            cnq.Columns.Add(StringTable.IsIdentityColumnField());
-            cnq.Columns.Add(StringTable.Text6976L24());
-            cnq.Columns.Add(StringTable.CLRConvertTypeField());
-            cnq.Columns.Add(StringTable.DefaultDisplayLengthField());
-            cnq.Columns.Add(StringTable.SqlDbTypeField());
-            cnq.Columns.Add(StringTable.OleDbTypeField());
-            cnq.Columns.Add(StringTable.SQLFullDataTypeField());
-            cnq.Columns.Add(StringTable.ReadText40302Len40());
-            cnq.Columns.Add(StringTable.ReadText27150Len44());
-            cnq.Columns.Add(StringTable.ReadText39090Len36());
-            cnq.Columns.Add(StringTable.ReadText38536Len36());
+            table.Columns.Add(StringTable.SchemaField());
+            table.Columns.Add(StringTable.ReadStringAt1986Len18());
+            table.Columns.Add(StringTable.Text21752L30());
+            table.Columns.Add(StringTable.ColumnNameField());
+            table.Columns.Add(StringTable.DataTypeField());
+            table.Columns.Add(StringTable.IsFixedField());
+            table.Columns.Add(StringTable.AllowDBNullField());
+            table.Columns.Add(StringTable.ColumnSizeField());
+            table.Columns.Add(StringTable.IsLongField());
+            table.Columns.Add(StringTable.IsReadOnlyField());
+            table.Columns.Add(StringTable.IsRowVersionField());
+            table.Columns.Add(StringTable.IsUniqueField());
+            table.Columns.Add(StringTable.IsKeyField());
+            table.Columns.Add(StringTable.IsAutoIncrementField());
+            table.Columns.Add(StringTable.IsPrimaryKeyColumnField());
+            table.Columns.Add(StringTable.CharacterMaximumLengthField());
+            table.Columns.Add(StringTable.NumericScaleField());
+            table.Columns.Add(StringTable.NumericPrecisionField());
+            table.Columns.Add(StringTable.CLRDataTypeField());
+            table.Columns.Add(StringTable.CLRFullDataTypeField());
+            table.Columns.Add(StringTable.EncodeSqlColumnNameField());
+            table.Columns.Add(StringTable.SqlEncodedColumnNameEscapedCSField());
+            table.Columns.Add(StringTable.SqlEncodedColumnNameEscapedVBField());
+            table.Columns.Add(StringTable.ColumnNameEscapedCSField());
+            table.Columns.Add(StringTable.ColumnNameEscapedVBField());
+            table.Columns.Add(StringTable.SQLColumnTypeField());
+            table.Columns.Add(StringTable.SQLColumnFullNameField());
+            table.Columns.Add(StringTable.SafeColumnNameField());
+            table.Columns.Add(StringTable.CamelCaseNameField());
+            table.Columns.Add(StringTable.PascalCaseNameField());
+            table.Columns.Add(StringTable.IsDecimalField());
+            table.Columns.Add(StringTable.UpdatableField());
+            table.Columns.Add(StringTable.IsNumericField());
+            table.Columns.Add(StringTable.CLRVariableTypeField());
+            table.Columns.Add(StringTable.CLRNullableVariableTypeField());
+            table.Columns.Add(StringTable.IsDecimalColumnField());
+            table.Columns.Add(StringTable.IsIdentityColumnField());
+            table.Columns.Add(StringTable.Text6976L24());
+            table.Columns.Add(StringTable.CLRConvertTypeField());
+            table.Columns.Add(StringTable.DefaultDisplayLengthField());
+            table.Columns.Add(StringTable.SqlDbTypeField());
+            table.Columns.Add(StringTable.OleDbTypeField());
+            table.Columns.Add(StringTable.SQLFullDataTypeField());
+            table.Columns.Add(StringTable.ReadText40302Len40());
+            table.Columns.Add(StringTable.ReadText27150Len44());
+            table.Columns.Add(StringTable.ReadText39090Len36());
+            table.Columns.Add(StringTable.ReadText38536Len36());
             // One row per loaded column, in Columns order. This throws if Columns is null, for
             // example when LoadChildren was not called or failed.
-            foreach (ADOColumn cnr in Columns)
+            foreach (ADOColumn column in Columns)
             {
-                DataRow cns;
-                cns = cnq.NewRow();
-                cns[StringTable.SchemaField()] = cnr.Schema;
-                cns[StringTable.ReadStringAt1986Len18()] = cnr.TableName;
-                cns[StringTable.Text21752L30()] = cnr.OrdinalPosition;
-                cns[StringTable.ColumnNameField()] = cnr.ColumnName;
-                cns[StringTable.DataTypeField()] = cnr.DataType;
-                cns[StringTable.IsFixedField()] = cnr.IsFixed;
-                cns[StringTable.AllowDBNullField()] = cnr.AllowDBNull;
-                cns[StringTable.ColumnSizeField()] = cnr.ColumnSize;
-                cns[StringTable.IsLongField()] = cnr.IsLong;
-                cns[StringTable.IsReadOnlyField()] = cnr.IsReadOnly;
-                cns[StringTable.IsRowVersionField()] = cnr.IsRowVersion;
-                cns[StringTable.IsUniqueField()] = cnr.IsUnique;
-                cns[StringTable.IsKeyField()] = cnr.IsKey;
-                cns[StringTable.IsAutoIncrementField()] = cnr.IsAutoIncrement;
-                cns[StringTable.IsPrimaryKeyColumnField()] = cnr.IsPrimaryKeyColumn;
-                cns[StringTable.CharacterMaximumLengthField()] = cnr.CharacterMaximumLength;
-                cns[StringTable.NumericScaleField()] = cnr.NumericScale;
-                cns[StringTable.NumericPrecisionField()] = cnr.NumericPrecision;
-                cns[StringTable.CLRDataTypeField()] = cnr.CLRDataType;
-                cns[StringTable.CLRFullDataTypeField()] = cnr.CLRFullDataType;
-                cns[StringTable.EncodeSqlColumnNameField()] = cnr.EncodeSqlColumnName;
-                cns[StringTable.SqlEncodedColumnNameEscapedCSField()] = cnr.SqlEncodedColumnNameEscapedCS;
-                cns[StringTable.SqlEncodedColumnNameEscapedVBField()] = cnr.SqlEncodedColumnNameEscapedVB;
-                cns[StringTable.ColumnNameEscapedCSField()] = cnr.ColumnNameEscapedCS;
-                cns[StringTable.ColumnNameEscapedVBField()] = cnr.ColumnNameEscapedVB;
-                cns[StringTable.SQLColumnTypeField()] = cnr.SQLColumnType;
-                cns[StringTable.SQLColumnFullNameField()] = cnr.SQLColumnFullName;
-                cns[StringTable.SafeColumnNameField()] = cnr.SafeColumnName;
-                cns[StringTable.CamelCaseNameField()] = cnr.CamelCaseName;
-                cns[StringTable.PascalCaseNameField()] = cnr.PascalCaseName;
-                cns[StringTable.IsDecimalField()] = cnr.IsDecimal;
-                cns[StringTable.UpdatableField()] = cnr.Updatable;
-                cns[StringTable.IsNumericField()] = cnr.IsNumeric;
-                cns[StringTable.CLRVariableTypeField()] = cnr.CLRVariableType;
-                cns[StringTable.CLRNullableVariableTypeField()] = cnr.CLRNullableVariableType;
-                cns[StringTable.IsDecimalColumnField()] = cnr.IsDecimalColumn;
-                cns[StringTable.IsIdentityColumnField()] = cnr.IsIdentityColumn;
-                cns[StringTable.Text6976L24()] = cnr.DefaultValue;
-                cns[StringTable.CLRConvertTypeField()] = cnr.CLRConvertType;
-                cns[StringTable.DefaultDisplayLengthField()] = cnr.DefaultDisplayLength;
-                cns[StringTable.SqlDbTypeField()] = cnr.SqlDbType;
-                cns[StringTable.OleDbTypeField()] = cnr.OleDbType;
-                cns[StringTable.SQLFullDataTypeField()] = cnr.SQLFullDataType;
-                cns[StringTable.ReadText40302Len40()] = cnr.SQLParameterDataType;
-                cns[StringTable.ReadText27150Len44()] = cnr.OleDbParameterDataType;
-                cns[StringTable.ReadText39090Len36()] = cnr.DefaultControlType;
-                cns[StringTable.ReadText38536Len36()] = cnr.WinFormControlType;
-                cnq.Rows.Add(cns);
+                DataRow row;
+                row = table.NewRow();
+                row[StringTable.SchemaField()] = column.Schema;
+                row[StringTable.ReadStringAt1986Len18()] = column.TableName;
+                row[StringTable.Text21752L30()] = column.OrdinalPosition;
+                row[StringTable.ColumnNameField()] = column.ColumnName;
+                row[StringTable.DataTypeField()] = column.DataType;
+                row[StringTable.IsFixedField()] = column.IsFixed;
+                row[StringTable.AllowDBNullField()] = column.AllowDBNull;
+                row[StringTable.ColumnSizeField()] = column.ColumnSize;
+                row[StringTable.IsLongField()] = column.IsLong;
+                row[StringTable.IsReadOnlyField()] = column.IsReadOnly;
+                row[StringTable.IsRowVersionField()] = column.IsRowVersion;
+                row[StringTable.IsUniqueField()] = column.IsUnique;
+                row[StringTable.IsKeyField()] = column.IsKey;
+                row[StringTable.IsAutoIncrementField()] = column.IsAutoIncrement;
+                row[StringTable.IsPrimaryKeyColumnField()] = column.IsPrimaryKeyColumn;
+                row[StringTable.CharacterMaximumLengthField()] = column.CharacterMaximumLength;
+                row[StringTable.NumericScaleField()] = column.NumericScale;
+                row[StringTable.NumericPrecisionField()] = column.NumericPrecision;
+                row[StringTable.CLRDataTypeField()] = column.CLRDataType;
+                row[StringTable.CLRFullDataTypeField()] = column.CLRFullDataType;
+                row[StringTable.EncodeSqlColumnNameField()] = column.EncodeSqlColumnName;
+                row[StringTable.SqlEncodedColumnNameEscapedCSField()] = column.SqlEncodedColumnNameEscapedCS;
+                row[StringTable.SqlEncodedColumnNameEscapedVBField()] = column.SqlEncodedColumnNameEscapedVB;
+                row[StringTable.ColumnNameEscapedCSField()] = column.ColumnNameEscapedCS;
+                row[StringTable.ColumnNameEscapedVBField()] = column.ColumnNameEscapedVB;
+                row[StringTable.SQLColumnTypeField()] = column.SQLColumnType;
+                row[StringTable.SQLColumnFullNameField()] = column.SQLColumnFullName;
+                row[StringTable.SafeColumnNameField()] = column.SafeColumnName;
+                row[StringTable.CamelCaseNameField()] = column.CamelCaseName;
+                row[StringTable.PascalCaseNameField()] = column.PascalCaseName;
+                row[StringTable.IsDecimalField()] = column.IsDecimal;
+                row[StringTable.UpdatableField()] = column.Updatable;
+                row[StringTable.IsNumericField()] = column.IsNumeric;
+                row[StringTable.CLRVariableTypeField()] = column.CLRVariableType;
+                row[StringTable.CLRNullableVariableTypeField()] = column.CLRNullableVariableType;
+                row[StringTable.IsDecimalColumnField()] = column.IsDecimalColumn;
+                row[StringTable.IsIdentityColumnField()] = column.IsIdentityColumn;
+                row[StringTable.Text6976L24()] = column.DefaultValue;
+                row[StringTable.CLRConvertTypeField()] = column.CLRConvertType;
+                row[StringTable.DefaultDisplayLengthField()] = column.DefaultDisplayLength;
+                row[StringTable.SqlDbTypeField()] = column.SqlDbType;
+                row[StringTable.OleDbTypeField()] = column.OleDbType;
+                row[StringTable.SQLFullDataTypeField()] = column.SQLFullDataType;
+                row[StringTable.ReadText40302Len40()] = column.SQLParameterDataType;
+                row[StringTable.ReadText27150Len44()] = column.OleDbParameterDataType;
+                row[StringTable.ReadText39090Len36()] = column.DefaultControlType;
+                row[StringTable.ReadText38536Len36()] = column.WinFormControlType;
+                table.Rows.Add(row);
             }
             // The single table is added without a name, so it keeps DataTable's default naming.
-            cnp.Tables.Add(cnq);
-            return cnp;
+            dataSet.Tables.Add(table);
+            return dataSet;
         }
     }
 	#endregion
