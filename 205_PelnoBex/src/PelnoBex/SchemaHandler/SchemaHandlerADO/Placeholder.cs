@@ -22,15 +22,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
         internal static int GenerationContentHash(ADOTable Table, DateTime When)
         {
-            int cno = When.GetHashCode();
+            int hash = When.GetHashCode();
             if (Table.Columns != null)
             {
                 foreach (ADOColumn column in Table.Columns)
                 {
-                    cno = cno * 31 + (column.ColumnName ?? "").GetHashCode();
+                    hash = hash * 31 + (column.ColumnName ?? "").GetHashCode();
                 }
             }
-            return cno;
+            return hash;
         }
 
         /// <summary>

@@ -36,8 +36,8 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             get
             {
-                string cno = Value("CAT_USER_CONSTRAINT_CTRLTYPE").Trim().Trim('[', ']');
-                return cno == "" ? "None" : cno;
+                string matchType = Value("CAT_USER_CONSTRAINT_CTRLTYPE").Trim().Trim('[', ']');
+                return matchType == "" ? "None" : matchType;
             }
         }
 
@@ -74,15 +74,15 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         /// </summary>
         public string RenderXML()
         {
-            string cno = "";
+            string xml = "";
             foreach (string tag in new string[] { "CAT_USER_CONSTRAINT_CTRLTYPE", "CAT_USER_CONSTRAINT_CONDITION", "CAT_USER_CONSTRAINT_OPERATOR", "CAT_USER_CONSTRAINT_FORMAT" })
             {
-                cno += StringResources.XML_ELEMENT_STARTBRACKET + tag + StringResources.XML_ELEMENT_ENDBRACKET + "[None]"
+                xml += StringResources.XML_ELEMENT_STARTBRACKET + tag + StringResources.XML_ELEMENT_ENDBRACKET + "[None]"
                     + StringResources.XML_ENDELEMENT_STARTBRACKET + tag + StringResources.XML_ELEMENT_ENDBRACKET;
             }
-            cno += StringResources.XML_ELEMENT_STARTBRACKET + "CAT_USER_CONSTRAINT_VALUE" + StringResources.XML_ELEMENT_ENDBRACKET + mColumn.DataType
+            xml += StringResources.XML_ELEMENT_STARTBRACKET + "CAT_USER_CONSTRAINT_VALUE" + StringResources.XML_ELEMENT_ENDBRACKET + mColumn.DataType
                 + StringResources.XML_ENDELEMENT_STARTBRACKET + "CAT_USER_CONSTRAINT_VALUE" + StringResources.XML_ELEMENT_ENDBRACKET;
-            return cno;
+            return xml;
         }
 	}
 }
