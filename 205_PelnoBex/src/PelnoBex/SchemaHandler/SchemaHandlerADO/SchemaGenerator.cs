@@ -34,7 +34,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 				string message = "";
 				if (schemaReader != null && Table != null)
 				{
-					foreach (DataRow row in schemaReader.cmd().Tables[Appendix.VALIDATION_TABLE_NAME].Rows)
+					foreach (DataRow row in schemaReader.ValidationResults().Tables[Appendix.VALIDATION_TABLE_NAME].Rows)
 					{
 						if (row[0].ToString() == Table.FullTableName)
 						{

@@ -155,7 +155,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         /// </summary>
         internal void AnalyzeMetaData()
             {
-            DataTable rows = cmd().Tables[Appendix.VALIDATION_TABLE_NAME];
+            DataTable rows = ValidationResults().Tables[Appendix.VALIDATION_TABLE_NAME];
             rows.Clear();
             foreach (ADOTable adotable in Tables)
                 {
@@ -169,7 +169,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         /// <summary>
         /// The validation results: table, description, item and solution
         /// </summary>
-        internal DataSet cmd()
+        internal DataSet ValidationResults()
             {
             if (validation == null)
                 {

@@ -28,7 +28,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             InitializeComponent();
             // The grid binds to the validation table of the data set returned here, so that table
             // must exist before the form is built or the lookup below throws.
-            this._ds = ADOSchemaReader.cmd();
+            this._ds = ADOSchemaReader.ValidationResults();
 
             DataView AnalysisData = _ds.Tables[Appendix.VALIDATION_TABLE_NAME].DefaultView;
             dgTableAnalysis.AllowUserToAddRows = false;
