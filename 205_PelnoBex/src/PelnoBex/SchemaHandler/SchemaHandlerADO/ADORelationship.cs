@@ -143,7 +143,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         /// <summary>
         /// Drops the cached foreign-key table so it is looked up again
         /// </summary>
-        internal void AuthenticateAllActionCats()
+        internal void ResetFKTable()
         {
             mFKTable = null;
         }

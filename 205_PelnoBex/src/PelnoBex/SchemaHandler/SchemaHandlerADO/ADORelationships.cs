@@ -436,7 +436,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         {
             foreach (ADORelationship objItem in mRelationshipItemsCol.Values) 
             {
-                objItem.AuthenticateAllActionCats();
+                objItem.ResetFKTable();
             }
         }
 
