@@ -1192,18 +1192,18 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 using (OleDbConnection cn = new OleDbConnection(strConn))
                 {
                     cn.Open();
-                    DataSet om = null;
+                    DataSet dsCatMenu = null;
                     if (MetaDataHelper.CatMenuExists(cn))
                     {
-                        om = MetaDataHelper.LoadAllCatMenu(cn, strTablePrefix);
+                        dsCatMenu = MetaDataHelper.LoadAllCatMenu(cn, strTablePrefix);
                     }
                     //-- begin adding records to the Entity tree from the XML Database.
-                    if (om != null && om.Tables.Count > 0 && om.Tables[0].Rows.Count > 0)
+                    if (dsCatMenu != null && dsCatMenu.Tables.Count > 0 && dsCatMenu.Tables[0].Rows.Count > 0)
                     {
                         //-- get rid of the generic tables created from the OLEDB database
                         PrepareEntityTreeForXMLTreeExtract();
 
-                        foreach (DataRow oTargetRow in om.Tables[0].Rows)
+                        foreach (DataRow oTargetRow in dsCatMenu.Tables[0].Rows)
                         {
                             // This uses int.Parse directly, unlike the other numeric columns, so a
                             // blank or non-numeric value throws here. That ends the whole loop

@@ -1164,8 +1164,8 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 				{
 				if (childRelationship.FKSchema + StringTable.ReadStringAt272Len2() + childRelationship.FKTableName == customparamstargetentity)
 					{
-					ADORelationshipColumn columnArray = childRelationship.RelationshipColumns[0];
-					if (columnArray.PKColumnName == AttributeName)
+					ADORelationshipColumn firstColumn = childRelationship.RelationshipColumns[0];
+					if (firstColumn.PKColumnName == AttributeName)
 						{
 						functionReturnValue = true;
 						}
