@@ -226,7 +226,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 wc.ButtonNextText = StringTable.ReadStringAt782Len16();
             }
 
-            //2042555 Add custom Namespace option to single Table
+            //Add custom Namespace option to single Table
             if (((Control)wp).Name == StringTable.ReadStringAt4690Len26())
             {
                CheckCustomDefaultNamespace();
