@@ -18,7 +18,7 @@ namespace PelnoBex2005
         #region IWizard Members        
         private _DTE DTE
         {
-            get { return (_DTE)applicationObject; }
+            get { return applicationObject; }
         }
 
         /// <summary>
@@ -108,7 +108,7 @@ namespace PelnoBex2005
                 
                 PelnoBex.BaseServices.Parameters.ParamCache.InitCache();
                 // The cache is initialised before anything is stored in it.
-                PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.ApplicationObject = (_DTE)DTE;
+                PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.ApplicationObject = DTE;
 
                 //
                 //Check for Administrator rights, if not -> display warning!
@@ -244,7 +244,7 @@ namespace PelnoBex2005
                         replacementsDictionary.Add(Properties.Resources.PROJECT_OPEN_FOLDER_PARAM_KEY, RetrieveDestinationDirectory());
 
                     if (!replacementsDictionary.ContainsKey(Properties.Resources.PROJECT_INSTALL_FOLDER_PARAM_KEY))
-                        replacementsDictionary.Add(Properties.Resources.PROJECT_INSTALL_FOLDER_PARAM_KEY, RetrieveProjectDirectoryFromSolution(((_DTE)((_DTE)DTE).Application).FullName));
+                        replacementsDictionary.Add(Properties.Resources.PROJECT_INSTALL_FOLDER_PARAM_KEY, RetrieveProjectDirectoryFromSolution(((_DTE)DTE.Application).FullName));
 
                     if (!replacementsDictionary.ContainsKey(Properties.Resources.WIZARD_SILENT_FLAG_PARAM))
                         replacementsDictionary.Add(Properties.Resources.WIZARD_SILENT_FLAG_PARAM, Properties.Resources.WIZARD_SILENT_FLAG_VALUE);
@@ -612,7 +612,7 @@ namespace PelnoBex2005
 
             // EnvDTE collections are 1-based, so this is the first project. The call throws when
             // the solution has no projects.
-            EnvDTE.Project newProj = (EnvDTE.Project)sol.Projects.Item(1);
+            EnvDTE.Project newProj = sol.Projects.Item(1);
 
             return newProj.FullName.ToString();
         }

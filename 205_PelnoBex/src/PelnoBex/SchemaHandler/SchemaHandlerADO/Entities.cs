@@ -384,7 +384,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
 				if (Eg == EntityGroup && Eid == EntityId && eps > Result)
 				{
-					Result = (int)eps;
+					Result = eps;
 				}
 			}
 			
@@ -411,7 +411,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
 				if (Eg.ToUpper() == EntityGroup.ToUpper() && Eid > Result)
 				{
-					Result = (int)Eid;
+					Result = Eid;
 				}
 			}
 

@@ -792,7 +792,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 			// foreign-key column is configured.
 			if (reader.Tables.Count > 0)
 			{
-				fkTable = (ADOTable)reader.Tables[0];
+				fkTable = reader.Tables[0];
 			}
 			
 			foreach (ADORelationshipColumn relationshipColumn in relationship.RelationshipColumns)
