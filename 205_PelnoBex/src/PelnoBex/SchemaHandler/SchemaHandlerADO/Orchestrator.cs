@@ -1535,15 +1535,13 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         /// <returns></returns>
         private ADOTable GetADOTable(string ConnectionName, string SchemaName, string TableName) {
 
-            ADOTable retVal;
             if(SchemaCache.ADOSchemaReader.Tables != null)
             {
                 foreach(ADOTable item in SchemaCache.ADOSchemaReader.Tables)
                 {
                     if(item.ConnectionName == ConnectionName && item.Schema == SchemaName && item.TableName == TableName)
                     {
-                        retVal = item;
-                        return retVal;
+                        return item;
                     }
                 }
 

@@ -576,8 +576,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 								string strCommand = "";
 								strCommand = StringTable.Text26646L50() + Item.CreateProjectFileName + StringTable.Text26694L2();
 								DTE.ExecuteCommand(strCommand,strCommandArgs);
-								Project proj = GetProjectFromName(soln,Item.CreateProjectNodeName);
-								Item.proj = proj;
+								Item.proj = GetProjectFromName(soln,Item.CreateProjectNodeName);
 							}
 						}
 					}

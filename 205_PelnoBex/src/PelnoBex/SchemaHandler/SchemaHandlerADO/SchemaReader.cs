@@ -1352,9 +1352,8 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
 			try
 				{
-				DataSet ds = Entities;
 				DataView dv = new DataView();
-				dv.Table = ds.Tables[0];
+				dv.Table = Entities.Tables[0];
 				dv.AllowDelete = false;
 				dv.AllowEdit = false;
 				dv.AllowNew = false;
