@@ -399,11 +399,11 @@ namespace PelnoBex2005
                     }
                 } //Load solution and show form
             }
-            catch (Exception exep2)
+            catch (Exception ex)
             {
                 // Any failure in RunStarted is shown with its full exception text and is not
                 // rethrown, so Visual Studio goes on creating the template.
-                MessageBox.Show(exep2.ToString());
+                MessageBox.Show(ex.ToString());
             }
         }
 
@@ -440,9 +440,9 @@ namespace PelnoBex2005
 
                 }
             }
-            catch (Exception escept4)
+            catch (Exception ex)
             {
-                PelnoBex.BaseServices.ExceptionHandler.ExceptionLogger.PublishCATException(escept4);
+                PelnoBex.BaseServices.ExceptionHandler.ExceptionLogger.PublishCATException(ex);
             }
         }
 
