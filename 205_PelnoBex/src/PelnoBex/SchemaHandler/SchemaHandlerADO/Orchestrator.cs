@@ -226,7 +226,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 wc.ButtonNextText = StringTable.ReadStringAt782Len16();
             }
 
-            //2042555 Add custom Namespace option to single Table
+            //Add custom Namespace option to single Table
             if (((Control)wp).Name == StringTable.ReadStringAt4690Len26())
             {
                CheckCustomDefaultNamespace();
@@ -1192,18 +1192,18 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 using (OleDbConnection cn = new OleDbConnection(strConn))
                 {
                     cn.Open();
-                    DataSet om = null;
+                    DataSet dsCatMenu = null;
                     if (MetaDataHelper.CatMenuExists(cn))
                     {
-                        om = MetaDataHelper.LoadAllCatMenu(cn, strTablePrefix);
+                        dsCatMenu = MetaDataHelper.LoadAllCatMenu(cn, strTablePrefix);
                     }
                     //-- begin adding records to the Entity tree from the XML Database.
-                    if (om != null && om.Tables.Count > 0 && om.Tables[0].Rows.Count > 0)
+                    if (dsCatMenu != null && dsCatMenu.Tables.Count > 0 && dsCatMenu.Tables[0].Rows.Count > 0)
                     {
                         //-- get rid of the generic tables created from the OLEDB database
                         PrepareEntityTreeForXMLTreeExtract();
 
-                        foreach (DataRow oTargetRow in om.Tables[0].Rows)
+                        foreach (DataRow oTargetRow in dsCatMenu.Tables[0].Rows)
                         {
                             // This uses int.Parse directly, unlike the other numeric columns, so a
                             // blank or non-numeric value throws here. That ends the whole loop
@@ -1535,15 +1535,13 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
         /// <returns></returns>
         private ADOTable GetADOTable(string ConnectionName, string SchemaName, string TableName) {
 
-            ADOTable retVal;
             if(SchemaCache.ADOSchemaReader.Tables != null)
             {
                 foreach(ADOTable item in SchemaCache.ADOSchemaReader.Tables)
                 {
                     if(item.ConnectionName == ConnectionName && item.Schema == SchemaName && item.TableName == TableName)
                     {
-                        retVal = item;
-                        return retVal;
+                        return item;
                     }
                 }
 

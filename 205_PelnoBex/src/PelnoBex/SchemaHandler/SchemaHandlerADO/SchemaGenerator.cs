@@ -34,7 +34,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 				string message = "";
 				if (schemaReader != null && Table != null)
 				{
-					foreach (DataRow row in schemaReader.cmd().Tables[Appendix.VALIDATION_TABLE_NAME].Rows)
+					foreach (DataRow row in schemaReader.ValidationResults().Tables[Appendix.VALIDATION_TABLE_NAME].Rows)
 					{
 						if (row[0].ToString() == Table.FullTableName)
 						{
@@ -576,8 +576,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 								string strCommand = "";
 								strCommand = StringTable.Text26646L50() + Item.CreateProjectFileName + StringTable.Text26694L2();
 								DTE.ExecuteCommand(strCommand,strCommandArgs);
-								Project proj = GetProjectFromName(soln,Item.CreateProjectNodeName);
-								Item.proj = proj;
+								Item.proj = GetProjectFromName(soln,Item.CreateProjectNodeName);
 							}
 						}
 					}

@@ -1164,8 +1164,8 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 				{
 				if (childRelationship.FKSchema + StringTable.ReadStringAt272Len2() + childRelationship.FKTableName == customparamstargetentity)
 					{
-					ADORelationshipColumn columnArray = childRelationship.RelationshipColumns[0];
-					if (columnArray.PKColumnName == AttributeName)
+					ADORelationshipColumn firstColumn = childRelationship.RelationshipColumns[0];
+					if (firstColumn.PKColumnName == AttributeName)
 						{
 						functionReturnValue = true;
 						}
@@ -1352,9 +1352,8 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
 			try
 				{
-				DataSet ds = Entities;
 				DataView dv = new DataView();
-				dv.Table = ds.Tables[0];
+				dv.Table = Entities.Tables[0];
 				dv.AllowDelete = false;
 				dv.AllowEdit = false;
 				dv.AllowNew = false;
