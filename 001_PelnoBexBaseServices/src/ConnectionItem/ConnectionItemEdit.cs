@@ -20,12 +20,12 @@ namespace PelnoBex.BaseServices.ConnectionItem
 	public class ConnectionItemEdit : System.Windows.Forms.Form
 	{
 		private System.Windows.Forms.Label labConnectionType;
-		private System.Windows.Forms.ComboBox combineerConnectionType;
+		private System.Windows.Forms.ComboBox cboConnectionType;
 		private System.Windows.Forms.TabPage tabConnect;
 		private System.Windows.Forms.TabPage tabOpeningObject;
 		private System.Windows.Forms.Label labConnectionName;
 		private System.Windows.Forms.TextBox txtConnectionName;
-		private System.Windows.Forms.ComboBox combineerDatabaseType;
+		private System.Windows.Forms.ComboBox cboDatabaseType;
 		private System.Windows.Forms.Label labDatabaseType;
 		private System.Data.DataSet dsDatabaseTypes;
 		private System.Data.DataSet dsConnectionTypeGlobalSchema;
@@ -133,7 +133,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 		private void InitializeComponent()
 		{
             this.labConnectionType = new System.Windows.Forms.Label();
-            this.combineerConnectionType = new System.Windows.Forms.ComboBox();
+            this.cboConnectionType = new System.Windows.Forms.ComboBox();
             this.tabControl1 = new System.Windows.Forms.TabControl();
             this.tabSetup = new System.Windows.Forms.TabPage();
             this.ckInformTableChanges = new System.Windows.Forms.CheckBox();
@@ -170,7 +170,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
             this.ckGetRowCountBeforeExecution = new System.Windows.Forms.CheckBox();
             this.ckFetchRowsToIdentifyParameters = new System.Windows.Forms.CheckBox();
             this.ckAdditionalBehaviour = new System.Windows.Forms.CheckBox();
-            this.combineerDatabaseType = new System.Windows.Forms.ComboBox();
+            this.cboDatabaseType = new System.Windows.Forms.ComboBox();
             this.labDatabaseType = new System.Windows.Forms.Label();
             this.labConnectionName = new System.Windows.Forms.Label();
             this.txtConnectionName = new System.Windows.Forms.TextBox();
@@ -203,14 +203,14 @@ namespace PelnoBex.BaseServices.ConnectionItem
             this.labConnectionType.TabIndex = 0;
             this.labConnectionType.Text = "&Connection Type";
             // 
-            // combineerConnectionType
+            // cboConnectionType
             // 
-            this.combineerConnectionType.Enabled = false;
-            this.combineerConnectionType.Location = new System.Drawing.Point(120, 48);
-            this.combineerConnectionType.Name = "combineerConnectionType";
-            this.combineerConnectionType.Size = new System.Drawing.Size(432, 21);
-            this.combineerConnectionType.TabIndex = 1;
-            this.combineerConnectionType.SelectedIndexChanged += new System.EventHandler(this.combineerConnectionType_SelectedIndexChanged);
+            this.cboConnectionType.Enabled = false;
+            this.cboConnectionType.Location = new System.Drawing.Point(120, 48);
+            this.cboConnectionType.Name = "cboConnectionType";
+            this.cboConnectionType.Size = new System.Drawing.Size(432, 21);
+            this.cboConnectionType.TabIndex = 1;
+            this.cboConnectionType.SelectedIndexChanged += new System.EventHandler(this.cboConnectionType_SelectedIndexChanged);
             // 
             // tabControl1
             // 
@@ -381,7 +381,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
             // 
             this.tabOpeningObject.Controls.Add(this.groupBox1);
             this.tabOpeningObject.Controls.Add(this.groupBox2);
-            this.tabOpeningObject.Controls.Add(this.combineerDatabaseType);
+            this.tabOpeningObject.Controls.Add(this.cboDatabaseType);
             this.tabOpeningObject.Controls.Add(this.labDatabaseType);
             this.tabOpeningObject.Location = new System.Drawing.Point(4, 22);
             this.tabOpeningObject.Name = "tabOpeningObject";
@@ -596,20 +596,20 @@ namespace PelnoBex.BaseServices.ConnectionItem
             this.ckAdditionalBehaviour.TabIndex = 29;
             this.ckAdditionalBehaviour.Text = "Additional Behaviour";
             // 
-            // combineerDatabaseType
+            // cboDatabaseType
             // 
-            this.combineerDatabaseType.Items.AddRange(new object[] {
+            this.cboDatabaseType.Items.AddRange(new object[] {
             International.DatabaseType_SQLServerMachine,
             "Text File Path",
             International.DatabaseType_SQLServerConnection,
             International.DatabaseType_ExcelWorkBoookMachine,
             "MQ",
             International.DatabaseType_Other});
-            this.combineerDatabaseType.Location = new System.Drawing.Point(128, 16);
-            this.combineerDatabaseType.Name = "combineerDatabaseType";
-            this.combineerDatabaseType.Size = new System.Drawing.Size(384, 21);
-            this.combineerDatabaseType.TabIndex = 3;
-            this.combineerDatabaseType.SelectedIndexChanged += new System.EventHandler(this.combineerDatabaseType_SelectedIndexChanged);
+            this.cboDatabaseType.Location = new System.Drawing.Point(128, 16);
+            this.cboDatabaseType.Name = "cboDatabaseType";
+            this.cboDatabaseType.Size = new System.Drawing.Size(384, 21);
+            this.cboDatabaseType.TabIndex = 3;
+            this.cboDatabaseType.SelectedIndexChanged += new System.EventHandler(this.cboDatabaseType_SelectedIndexChanged);
             // 
             // labDatabaseType
             // 
@@ -746,7 +746,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
             this.Controls.Add(this.butClose);
             this.Controls.Add(this.labConnectionName);
             this.Controls.Add(this.tabControl1);
-            this.Controls.Add(this.combineerConnectionType);
+            this.Controls.Add(this.cboConnectionType);
             this.Controls.Add(this.labConnectionType);
             this.Name = "ConnectionItemEdit";
             this.StartPosition = System.Windows.Forms.FormStartPosition.CenterScreen;
@@ -799,20 +799,20 @@ namespace PelnoBex.BaseServices.ConnectionItem
 					// first sorted type. This only happens for a new entry. In edit mode the tabs
 					// are built when LoadDataInConnectionObject sets the type text.
 					if ( strConnectionName == "" )
-						combineerConnectionType.SelectedIndex = 0;
+						cboConnectionType.SelectedIndex = 0;
 
 
 					if ( strConnectionName=="" )
 					{
 						butDeleteConnection.Visible = false;
 						txtConnectionName.Enabled = true;
-						combineerConnectionType.Enabled = true;
+						cboConnectionType.Enabled = true;
 					}
 					else
 					{
 						butDeleteConnection.Visible = true;
 						txtConnectionName.Enabled = false;
-						combineerConnectionType.Enabled = false;
+						cboConnectionType.Enabled = false;
 					}
 
 					int intRecords = 0;
@@ -847,9 +847,9 @@ namespace PelnoBex.BaseServices.ConnectionItem
 						txtRunAppSetup.Text = ConnectionStringAccessor.GetConnectionString();
 						txtRunAppSetup.Enabled = false;
 						txtConnectionName.Enabled = false;
-						combineerDatabaseType.SelectedItem = International.DatabaseType_SQLServerMachine;
-						combineerDatabaseType.Enabled = false;
-						combineerConnectionType.Enabled = false;
+						cboDatabaseType.SelectedItem = International.DatabaseType_SQLServerMachine;
+						cboDatabaseType.Enabled = false;
+						cboConnectionType.Enabled = false;
 						butRunAppSetup.Enabled = false;
 					}
 
@@ -943,7 +943,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 			private void UpdateDatabaseTypes()
 			{
 
-				combineerDatabaseType.Items.Clear();
+				cboDatabaseType.Items.Clear();
 				try
 				{
 					DataView dvResult = new DataView();
@@ -956,7 +956,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 
 					foreach( DataRowView drvRow in dvResult)
 					{
-						combineerDatabaseType.Items.Add(drvRow[International.DataConfigFieldDatabaseTypeName].ToString());
+						cboDatabaseType.Items.Add(drvRow[International.DataConfigFieldDatabaseTypeName].ToString());
 					}
 
 				}
@@ -970,7 +970,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 
 			private void UpdateConnectionTypes()
 			{
-				combineerConnectionType.Items.Clear();
+				cboConnectionType.Items.Clear();
 				try
 				{
 					DataView dvResult = new DataView();
@@ -983,7 +983,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 
 					foreach( DataRowView drvRow in dvResult)
 					{
-						combineerConnectionType.Items.Add(drvRow[International.ConnectionTypes_TypeName].ToString());
+						cboConnectionType.Items.Add(drvRow[International.ConnectionTypes_TypeName].ToString());
 					}
 
 				}
@@ -1072,13 +1072,13 @@ namespace PelnoBex.BaseServices.ConnectionItem
 					// anything else counts as "Other". A string holding several markers takes the
 					// first match in this order.
 					if ( strFilePath.IndexOf( International.DBENGINE_MSDASQL_INITIAL_CATALOG ) != -1 )
-						combineerDatabaseType.Text = International.DatabaseType_SQLServerConnection;
+						cboDatabaseType.Text = International.DatabaseType_SQLServerConnection;
 					else if ( strFilePath.IndexOf( International.DBENGINE_SQLOLEDB_INITIAL_CATALOG ) != -1 || strFilePath.IndexOf( International.DBENGINE_SQLOLEDB_DATABASE ) != -1 )
-						combineerDatabaseType.Text = International.DatabaseType_SQLServerMachine;
+						cboDatabaseType.Text = International.DatabaseType_SQLServerMachine;
 					else if ( strFilePath.IndexOf( International.DBENGINE_MICROSOFT_JET_OLEDB ) != -1 )
-						combineerDatabaseType.Text = International.DatabaseType_ExcelWorkBoookMachine;
+						cboDatabaseType.Text = International.DatabaseType_ExcelWorkBoookMachine;
 					else
-						combineerDatabaseType.Text = International.DatabaseType_Other;
+						cboDatabaseType.Text = International.DatabaseType_Other;
 
 
 				}
@@ -1477,7 +1477,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 				}
 
 				if ( this._blnSelectedConnectionTypeEnableOpeningObject == true &&
-					this.combineerDatabaseType.Text == "" )
+					this.cboDatabaseType.Text == "" )
 				{
 					System.Windows.Forms.MessageBox.Show( International.ConnectionItemEdit_MessageWindow_EmptyValueChooseAnAgentType,
 						International.ConnectionItemEdit_MessageWindow_Error, System.Windows.Forms.MessageBoxButtons.OK, System.Windows.Forms.MessageBoxIcon.Error);
@@ -1506,13 +1506,13 @@ namespace PelnoBex.BaseServices.ConnectionItem
 			}
 
 
-			private void combineerConnectionType_SelectedIndexChanged(object sender, System.EventArgs e)
+			private void cboConnectionType_SelectedIndexChanged(object sender, System.EventArgs e)
 			{
 				try
 				{
 					// SelectedItem is null when the text does not match an item. ToString then
 					// throws, and the exception is logged instead of shown.
-					string strConnectionType = combineerConnectionType.SelectedItem.ToString();
+					string strConnectionType = cboConnectionType.SelectedItem.ToString();
 					LoadConnectionItemEditParametersFromSelectedConnectionType( strConnectionType );
 				}
 				catch( System.Exception objException )
@@ -1523,11 +1523,11 @@ namespace PelnoBex.BaseServices.ConnectionItem
 			}
 
 
-			private void combineerDatabaseType_SelectedIndexChanged(object sender, System.EventArgs e)
+			private void cboDatabaseType_SelectedIndexChanged(object sender, System.EventArgs e)
 			{
 				try
 				{
-					string strDatabaseType = combineerDatabaseType.SelectedItem.ToString();
+					string strDatabaseType = cboDatabaseType.SelectedItem.ToString();
 					LoadOpeningObjectAttrributesFromConnection( strDatabaseType );
 				}
 				catch( System.Exception objException )
@@ -1566,7 +1566,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 
 						// Setting Text to an existing item selects it, which raises
 						// SelectedIndexChanged and rebuilds the tabs for the stored type.
-						combineerConnectionType.Text = drvRow[International.ConnectionTypes_TypeName].ToString();
+						cboConnectionType.Text = drvRow[International.ConnectionTypes_TypeName].ToString();
 						txtDatabaseName.Text = drvRow[International.ConnectionTypes_DatabaseName].ToString();
 						txtRunAppSetup.Text = drvRow[International.ConnectionTypes_ApplicationName].ToString();
 						txtRunAppConnect.Text = drvRow[International.ConnectionTypes_RunAppConnect].ToString();
@@ -1582,7 +1582,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 						// Setting the database type here reloads the defaults for that type
 						// through its change handler. The stored values assigned on the following
 						// lines then replace those defaults, so this order must stay.
-						combineerDatabaseType.Text = drvRow[International.DataConfigFieldDatabaseTypeName].ToString();
+						cboDatabaseType.Text = drvRow[International.DataConfigFieldDatabaseTypeName].ToString();
 						txtUserID.Text = drvRow[International.ConnectionTypes_UserAndNumberID].ToString();
 						txtComputerName.Text = drvRow[International.ConnectionTypes_ComputerName].ToString();
 						txtPassword.Text = drvRow[International.ConnectionTypes_PasswordAndNumber].ToString();
@@ -1718,8 +1718,8 @@ namespace PelnoBex.BaseServices.ConnectionItem
 						// edit (non-empty) or a new entry (empty). The shared dataset is passed in
 						// and is changed in place.
 						ConnectionItemHelper.SaveToDataSet(_strConnectionName,
-							combineerConnectionType.Text,
-							combineerDatabaseType.Text, 
+							cboConnectionType.Text,
+							cboDatabaseType.Text, 
 							ckInformTableChanges.Checked, 
 							ckCatalogConnection.Checked, 
 							ckAdditionalBehaviour.Checked, 
