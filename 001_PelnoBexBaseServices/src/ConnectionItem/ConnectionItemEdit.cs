@@ -74,7 +74,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
 		private System.Windows.Forms.TextBox txtComputerName;
 		private System.Windows.Forms.Label labPassword;
 		private System.Windows.Forms.TextBox txtPassword;
-		private System.Windows.Forms.Label labels;
+		private System.Windows.Forms.Label labServerName;
 		private System.Windows.Forms.TextBox txtServerName;
 		private System.Windows.Forms.Label labPortNumber;
 		private System.Windows.Forms.TextBox txtPortNumber;
@@ -159,7 +159,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
             this.txtComputerName = new System.Windows.Forms.TextBox();
             this.labPassword = new System.Windows.Forms.Label();
             this.txtPassword = new System.Windows.Forms.TextBox();
-            this.labels = new System.Windows.Forms.Label();
+            this.labServerName = new System.Windows.Forms.Label();
             this.txtServerName = new System.Windows.Forms.TextBox();
             this.labPortNumber = new System.Windows.Forms.Label();
             this.txtPortNumber = new System.Windows.Forms.TextBox();
@@ -397,7 +397,7 @@ namespace PelnoBex.BaseServices.ConnectionItem
             this.groupBox1.Controls.Add(this.txtComputerName);
             this.groupBox1.Controls.Add(this.labPassword);
             this.groupBox1.Controls.Add(this.txtPassword);
-            this.groupBox1.Controls.Add(this.labels);
+            this.groupBox1.Controls.Add(this.labServerName);
             this.groupBox1.Controls.Add(this.txtServerName);
             this.groupBox1.Controls.Add(this.labPortNumber);
             this.groupBox1.Controls.Add(this.txtPortNumber);
@@ -483,17 +483,17 @@ namespace PelnoBex.BaseServices.ConnectionItem
             this.txtPassword.Size = new System.Drawing.Size(49, 20);
             this.txtPassword.TabIndex = 17;
             // 
-            // labels
+            // labServerName
             // 
-            this.labels.BackColor = System.Drawing.SystemColors.Control;
-            this.labels.Cursor = System.Windows.Forms.Cursors.Default;
-            this.labels.ForeColor = System.Drawing.SystemColors.ControlText;
-            this.labels.Location = new System.Drawing.Point(8, 48);
-            this.labels.Name = "labels";
-            this.labels.RightToLeft = System.Windows.Forms.RightToLeft.No;
-            this.labels.Size = new System.Drawing.Size(152, 17);
-            this.labels.TabIndex = 18;
-            this.labels.Text = "IP Server Name";
+            this.labServerName.BackColor = System.Drawing.SystemColors.Control;
+            this.labServerName.Cursor = System.Windows.Forms.Cursors.Default;
+            this.labServerName.ForeColor = System.Drawing.SystemColors.ControlText;
+            this.labServerName.Location = new System.Drawing.Point(8, 48);
+            this.labServerName.Name = "labServerName";
+            this.labServerName.RightToLeft = System.Windows.Forms.RightToLeft.No;
+            this.labServerName.Size = new System.Drawing.Size(152, 17);
+            this.labServerName.TabIndex = 18;
+            this.labServerName.Text = "IP Server Name";
             // 
             // txtServerName
             // 
