@@ -912,7 +912,7 @@ namespace PelnoBex.BaseServices.UserControls
 							if (pCon.State == ((int) ADODB.ObjectStateEnum.adStateOpen))
 							{
 								textBoxConnectionString.Text = pCon.ConnectionString; 
-								UpdateTextBoxBrig(textBoxConnectionString.Text);
+								StoreConnectionString(textBoxConnectionString.Text);
 							} 
 							else 
 							{								
@@ -946,7 +946,7 @@ namespace PelnoBex.BaseServices.UserControls
 		/// non-empty string. Provider details come from BuildFromSettingsString. It reads
 		/// textBoxConnectionString.Text rather than the argument, so callers set the box first.
 		/// </summary>
-		private void UpdateTextBoxBrig( string SettingsStringFromXMLForm)
+		private void StoreConnectionString( string SettingsStringFromXMLForm)
 		{
 			try
 			{
@@ -1525,7 +1525,7 @@ namespace PelnoBex.BaseServices.UserControls
 			// string that was just generated.
 			bUpdatingFieldsProgrammatically = true;
 			textBoxConnectionString.Text = connectionString;
-			UpdateTextBoxBrig(connectionString); 
+			StoreConnectionString(connectionString); 
 			bUpdatingFieldsProgrammatically = false;
 		}
 
@@ -1537,7 +1537,7 @@ namespace PelnoBex.BaseServices.UserControls
 		private void comboBoxServer_SelectedIndexChanged(object sender, System.EventArgs e)
 		{
 			UpdateConnectionCaptionOnly();
-			UpdateTextBoxBrig(textBoxConnectionString.Text);
+			StoreConnectionString(textBoxConnectionString.Text);
 		}
 
 		private void comboBoxDatabase_SelectedIndexChanged(object sender, System.EventArgs e)
