@@ -159,7 +159,7 @@ namespace PelnoBex.BaseServices.Generator
                 System.Data.DataSet conItems = (System.Data.DataSet)PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParamObject(Constants.METADATA_CONNECTION_ITEMS);
                 this.ConnectionItems = new ConnectionItems(conItems);
 
-                DTE = (_DTE)PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.ApplicationObject;
+                DTE = PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.ApplicationObject;
 
                 // This must run before anything resolves template paths, because it publishes the
                 // source, persistence and deploy paths into the global parameter cache.
@@ -2215,7 +2215,7 @@ namespace PelnoBex.BaseServices.Generator
                                 if (CurMInfo.Name.ToLower() == Constants.PELNOBEX_TEMPLATES_EXECUTIONMETHOD)
                                 {
                                     CurMethodInfo = CurMInfo;
-                                    CurClassInstance = (object)this._CompilationTable[BaseFileName];
+                                    CurClassInstance = this._CompilationTable[BaseFileName];
                                     this._MethodTable.Add(BaseFileName, CurMInfo);
                                 }
                             }

@@ -100,7 +100,7 @@ namespace PelnoBex.BaseServices.Orchestration
         {
             try
             {
-                DTE = ((_DTE)(PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.ApplicationObject));
+                DTE = PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.ApplicationObject;
             }
             catch (System.Exception anyException)
             {

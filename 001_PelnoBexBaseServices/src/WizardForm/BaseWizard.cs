@@ -160,7 +160,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		    if (CancelClick == true)
 		    {
 			    // Fire the original handeler
-                base.OnCancelClick(sender, (System.EventArgs)e);
+                base.OnCancelClick(sender, e);
             }
         }
 
@@ -180,7 +180,7 @@ namespace PelnoBex.BaseServices.WizardForm
             if (isHandeled == false)
             {
                 // Fire the original handeler
-                base.OnBackClick(sender, (System.ComponentModel.CancelEventArgs)e);
+                base.OnBackClick(sender, e);
             }
         }
 
@@ -205,7 +205,7 @@ namespace PelnoBex.BaseServices.WizardForm
 		    if (isHandeled == true)
 		    {
 			    // Fire the original handeler
-			    base.OnNextClick(sender, (System.ComponentModel.CancelEventArgs)e);
+			    base.OnNextClick(sender, e);
             }
             else
             {
@@ -719,7 +719,7 @@ namespace PelnoBex.BaseServices.WizardForm
                     bool BoolValue = (bool)WizClassesForShapeletsTable.Rows[RowNumber][ColumnNumber];
 
                     WizClassesForShapeletsTable.Rows[RowNumber].BeginEdit();
-                    WizClassesForShapeletsTable.Rows[RowNumber][ColumnNumber] = (bool)!BoolValue;
+                    WizClassesForShapeletsTable.Rows[RowNumber][ColumnNumber] = !BoolValue;
                     WizClassesForShapeletsTable.Rows[RowNumber].EndEdit();
                     // AcceptChanges marks the row as unchanged, so the toggle is not reported as a
                     // pending edit.

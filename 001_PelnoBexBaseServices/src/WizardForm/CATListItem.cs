@@ -13,12 +13,12 @@ namespace PelnoBex.BaseServices.WizardForm
     public string Value
     {
       get { return this._Value; }
-      set { this._Value = (string) value; }
+      set { this._Value = value; }
     }
     public string Text
     {
       get { return this._ItemText; }
-      set { this._ItemText = (string) value; }
+      set { this._ItemText = value; }
     }
 		#endregion
 

@@ -39,7 +39,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool CheckBoxes
     {
       get { return this._CheckBoxes; }
-      set { this._CheckBoxes = (bool) value; }
+      set { this._CheckBoxes = value; }
     }
 
     /// <summary>
@@ -48,7 +48,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool Enabled
     {
       get { return this._Enabled; }
-      set { this._Enabled = (bool) value; }
+      set { this._Enabled = value; }
     }
 
     /// <summary>
@@ -57,7 +57,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int LocationX
     {
       get { return this._LocationX; }
-      set { this._LocationX = (int) value; }
+      set { this._LocationX = value; }
     }
 
     /// <summary>
@@ -66,7 +66,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int LocationY
     {
       get { return this._LocationY; }
-      set { this._LocationY = (int) value; }
+      set { this._LocationY = value; }
     }
 
     /// <summary>
@@ -75,7 +75,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string Name
     {
       get { return this._Name; }
-      set { this._Name = (string) value; }
+      set { this._Name = value; }
     }
 
     /// <summary>
@@ -84,7 +84,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int SizeX
     {
       get { return this._SizeX; }
-      set { this._SizeX = (int) value; }
+      set { this._SizeX = value; }
     }
 
     /// <summary>
@@ -93,7 +93,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int SizeY
     {
       get { return this._SizeY; }
-      set { this._SizeY = (int) value; }
+      set { this._SizeY = value; }
     }
 
     /// <summary>
@@ -102,7 +102,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string Tag
     {
       get { return this._Tag; }
-      set { this._Tag = (string) value; }
+      set { this._Tag = value; }
     }
 
     /// <summary>
@@ -111,7 +111,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool Visible
     {
       get { return this._Visible; }
-      set { this._Visible = (bool) value; }
+      set { this._Visible = value; }
     }
 
     #endregion

@@ -45,78 +45,78 @@ namespace PelnoBex.BaseServices.WizardForm
     public string CaptionTitle
     {
       get { return this._CaptionTitle; }
-      set { this._CaptionTitle = (string) value; }
+      set { this._CaptionTitle = value; }
     }
 
     public bool Enabled
     {
       get { return this._Enabled; }
-      set { this._Enabled = (bool) value; }
+      set { this._Enabled = value; }
     }
 
     public bool FullPage
     {
       get { return this._FullPage; }
-      set { this._FullPage = (bool) value; }
+      set { this._FullPage = value; }
     }
 
     public int LocationX
     {
       get { return this._LocationX; }
-      set { this._LocationX = (int) value; }
+      set { this._LocationX = value; }
     }
 
     public int LocationY
     {
       get { return this._LocationY; }
-      set { this._LocationY = (int) value; }
+      set { this._LocationY = value; }
     }
 
     public string Name          {
       get { return this._Name; }
-      set { this._Name = (string) value; }
+      set { this._Name = value; }
     }
 
     public bool Selected
     {
       get { return this._Selected; }
-      set { this._Selected = (bool) value; }
+      set { this._Selected = value; }
     }
 
     public int SizeX
     {
       get { return this._SizeX; }
-      set { this._SizeX = (int) value; }
+      set { this._SizeX = value; }
     }
 
     public int SizeY
     {
       get { return this._SizeY; }
-      set { this._SizeY = (int) value; }
+      set { this._SizeY = value; }
     }
 
     public string SubTitle
     {
       get { return this._SubTitle; }
-      set { this._SubTitle = (string) value; }
+      set { this._SubTitle = value; }
     }
 
     public string Tag
     {
       get { return this._Tag; }
-      set { this._Tag = (string) value; }
+      set { this._Tag = value; }
     }
 
     public string Title
     {
       get { return this._Title; }
-      set { this._Title = (string) value; }
+      set { this._Title = value; }
     }
 
     public bool Visible
     {
       get { return this._Visible; }
-      set { this._Visible = (bool) value; }
+      set { this._Visible = value; }
     }
 
     /// <summary>
@@ -125,7 +125,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool CreateDataGridColumns
     {
       get { return this._CreateDataGridColumns; }
-      set { this._CreateDataGridColumns = (bool) value; }
+      set { this._CreateDataGridColumns = value; }
     }
 
     #endregion

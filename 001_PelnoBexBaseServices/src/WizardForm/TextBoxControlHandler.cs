@@ -40,7 +40,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool Enabled
     {
       get { return this._Enabled; }
-      set { this._Enabled = (bool) value; }
+      set { this._Enabled = value; }
     }
 
     /// <summary>
@@ -49,7 +49,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int LocationX
     {
       get { return this._LocationX; }
-      set { this._LocationX = (int) value; }
+      set { this._LocationX = value; }
     }
 
     /// <summary>
@@ -58,7 +58,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int LocationY
     {
       get { return this._LocationY; }
-      set { this._LocationY = (int) value; }
+      set { this._LocationY = value; }
     }
 
     /// <summary>
@@ -67,7 +67,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool Multiline
     {
       get { return this._Multiline; }
-      set { this._Multiline = (bool) value; }
+      set { this._Multiline = value; }
     }
 
     /// <summary>
@@ -76,7 +76,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string Name
     {
       get { return this._Name; }
-      set { this._Name = (string) value; }
+      set { this._Name = value; }
     }
 
     /// <summary>
@@ -85,7 +85,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int SizeX
     {
       get { return this._SizeX; }
-      set { this._SizeX = (int) value; }
+      set { this._SizeX = value; }
     }
 
     /// <summary>
@@ -94,7 +94,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int SizeY
     {
       get { return this._SizeY; }
-      set { this._SizeY = (int) value; }
+      set { this._SizeY = value; }
     }
 
     /// <summary>
@@ -103,7 +103,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string Tag
     {
       get { return this._Tag; }
-      set { this._Tag = (string) value; }
+      set { this._Tag = value; }
     }
 
     /// <summary>
@@ -112,7 +112,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string Text
     {
       get { return this._Text; }
-      set { this._Text = (string) value; }
+      set { this._Text = value; }
     }
 
     /// <summary>
@@ -121,7 +121,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool Visible
     {
       get { return this._Visible; }
-      set { this._Visible = (bool) value; }
+      set { this._Visible = value; }
     }
 
     #endregion

@@ -51,7 +51,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string CaptionTitle
     {
       get { return this._CaptionTitle; }
-      set { this._CaptionTitle = (string) value; }
+      set { this._CaptionTitle = value; }
     }
 
     /// <summary>
@@ -60,7 +60,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool Enabled
     {
       get { return this._Enabled; }
-      set { this._Enabled = (bool) value; }
+      set { this._Enabled = value; }
     }
 
     /// <summary>
@@ -69,7 +69,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool FullPage
     {
       get { return this._FullPage; }
-      set { this._FullPage = (bool) value; }
+      set { this._FullPage = value; }
     }
 
     /// <summary>
@@ -78,7 +78,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int LocationX
     {
       get { return this._LocationX; }
-      set { this._LocationX = (int) value; }
+      set { this._LocationX = value; }
     }
 
     /// <summary>
@@ -87,7 +87,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int LocationY
     {
       get { return this._LocationY; }
-      set { this._LocationY = (int) value; }
+      set { this._LocationY = value; }
     }
 
     /// <summary>
@@ -96,7 +96,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string Name
     {
       get { return this._Name; }
-      set { this._Name = (string) value; }
+      set { this._Name = value; }
     }
 
     /// <summary>
@@ -105,7 +105,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool Selected
     {
       get { return this._Selected; }
-      set { this._Selected = (bool) value; }
+      set { this._Selected = value; }
     }
 
     /// <summary>
@@ -114,7 +114,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int SizeX
     {
       get { return this._SizeX; }
-      set { this._SizeX = (int) value; }
+      set { this._SizeX = value; }
     }
 
     /// <summary>
@@ -123,7 +123,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public int SizeY
     {
       get { return this._SizeY; }
-      set { this._SizeY = (int) value; }
+      set { this._SizeY = value; }
     }
 
     /// <summary>
@@ -133,7 +133,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string SubTitle
     {
       get { return this._SubTitle; }
-      set { this._SubTitle = (string) value; }
+      set { this._SubTitle = value; }
     }
 
     /// <summary>
@@ -142,7 +142,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string Tag
     {
       get { return this._Tag; }
-      set { this._Tag = (string) value; }
+      set { this._Tag = value; }
     }
 
     /// <summary>
@@ -151,7 +151,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public string Title
     {
       get { return this._Title; }
-      set { this._Title = (string) value; }
+      set { this._Title = value; }
     }
 
     /// <summary>
@@ -160,7 +160,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool Visible
     {
       get { return this._Visible; }
-      set { this._Visible = (bool) value; }
+      set { this._Visible = value; }
     }
 
     /// <summary>
@@ -169,7 +169,7 @@ namespace PelnoBex.BaseServices.WizardForm
     public bool CreateDataGridColumns
     {
       get { return this._CreateDataGridColumns; }
-      set { this._CreateDataGridColumns = (bool) value; }
+      set { this._CreateDataGridColumns = value; }
     }
 
     #endregion
