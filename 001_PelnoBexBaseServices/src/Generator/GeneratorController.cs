@@ -4,7 +4,6 @@ using System.Windows.Forms;
 using PelnoBex.BaseServices.ExceptionHandler;
 using PelnoBex.BaseServices.Orchestration;
 using PelnoBex.BaseServices.Parameters;
-using bak = PelnoBex.BaseServices.Keyword;
 using EnvDTE;
 using System.Xml;
 using System.Xml.Serialization;
@@ -125,7 +124,7 @@ namespace PelnoBex.BaseServices.Generator
 				xnCurrentNode = xnRoot.ChildNodes[i];
 				// Only these four names are handled at this level. Any other node is searched
 				// recursively, so the known sections may sit at any depth under unknown wrappers.
-				if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectEnvironmentOptionsNodeKey)
+				if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectEnvironmentOptionsNodeKey)
 				{
 					// Only populate the GenerateSolutionRequest if it exists
 					if (GenerateSolutionRequestItem != null)
@@ -139,7 +138,7 @@ namespace PelnoBex.BaseServices.Generator
 						GenerateSolutionRequestItem.IsCreateSolutionRequired = true;
 					}
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CloseAllNodesNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CloseAllNodesNodeKey)
 				{
 					// Invalid or empty text reads as false.
 					bool bolTempCloseAllNodes = ParseBoolean(xnCurrentNode.InnerText);
@@ -148,7 +147,7 @@ namespace PelnoBex.BaseServices.Generator
 						GenerateSolutionRequestItem.CloseAllNodes = bolTempCloseAllNodes;
 					}
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.ShowManifestNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ShowManifestNodeKey)
 				{
 					bool bolTempShowManifest = ParseBoolean(xnCurrentNode.InnerText);
 					if (GenerateSolutionRequestItem != null)
@@ -156,7 +155,7 @@ namespace PelnoBex.BaseServices.Generator
 						GenerateSolutionRequestItem.ShowManifest = bolTempShowManifest;
 					}
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectsNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectsNodeKey)
 				{
 					ProcessProjectsNode(xnCurrentNode);
 				}
@@ -186,11 +185,11 @@ namespace PelnoBex.BaseServices.Generator
 			for (int i = 0; i < iChildItemsCount; i++)
 			{
 				xnCurrentNode = xnRoot.ChildNodes[i];
-				if (xnCurrentNode.Name == bak.WizardBuildOptions.CreateTypeNodeKey)
+				if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CreateTypeNodeKey)
 				{
 					CreateDestination = xnCurrentNode.InnerText;
 				}
-				else if (xnCurrentNode.Name == bak.ProjectFileLocationInfo.ConfiguredCreateNameNodeKey)
+				else if (xnCurrentNode.Name == Keyword.ProjectFileLocationInfo.ConfiguredCreateNameNodeKey)
 				{
 					CreateName = xnCurrentNode.InnerText;
 				}
@@ -217,7 +216,7 @@ namespace PelnoBex.BaseServices.Generator
 			for (int i = 0; i < iChildItemsCount; i++)
 			{
 				xnCurrentNode = xnRoot.ChildNodes[i];
-				if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectNodeKey)
+				if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectNodeKey)
 				{
 					// Reset values back to default
 					projectName = "";
@@ -325,25 +324,25 @@ namespace PelnoBex.BaseServices.Generator
 			for (int i = 0; i < iChildItemsCount; i++)
 			{
 				xnCurrentNode = xnRoot.ChildNodes[i];
-				if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectNameNodeKey)
+				if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectNameNodeKey)
 				{
 					projectName = xnCurrentNode.InnerText;
 				}
-				else if (xnCurrentNode.Name == bak.ProjectConfiguration.PrimaryProjectNodeKey)
+				else if (xnCurrentNode.Name == Keyword.ProjectConfiguration.PrimaryProjectNodeKey)
 				{
 					isPrimaryProject = ParseBoolean(xnCurrentNode.InnerText);
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.ReuseProjectNameNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ReuseProjectNameNodeKey)
 				{
 					// Option 2 - Reuse an existing project
 					reuseProjectName = xnCurrentNode.InnerText;
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.ExistingProjectIndex)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ExistingProjectIndex)
 				{
 					// Option 4 - Reuse an existing project by mulitple types accross a single solution
 					reuseProjectNodeIndex = ParseInt(xnCurrentNode.InnerText, -1);
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CreateProjectObjectNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CreateProjectObjectNodeKey)
 				{
 					// Option 1 - Create a new project
 					ProcessCreateProjectObjectNode(xnCurrentNode);
@@ -351,19 +350,19 @@ namespace PelnoBex.BaseServices.Generator
 					// requested with empty paths.
 					isCreateProjectRequired = true;
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.ParentProjectNameNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ParentProjectNameNodeKey)
 				{
 					parentProjectName = xnCurrentNode.InnerText;
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectTemplateGroupsNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectTemplateGroupsNodeKey)
 				{
 					ProcessTemplateGroupsNode(xnCurrentNode);
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectRulesNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectRulesNodeKey)
 				{
 					ProcessProjectRulesNode(xnCurrentNode);
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectReferencesNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectReferencesNodeKey)
 				{
 					ProcessProjectReferencesNode(xnCurrentNode);
 				}
@@ -390,19 +389,19 @@ namespace PelnoBex.BaseServices.Generator
 			for (int i = 0; i < iChildItemsCount; i++)
 			{
 				xnCurrentNode = xnRoot.ChildNodes[i];
-				if (xnCurrentNode.Name == bak.WizardBuildOptions.CreateTemplatePathNodeKey)
+				if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CreateTemplatePathNodeKey)
 				{
 					templatePath = xnCurrentNode.InnerText;
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CreateFullPathNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CreateFullPathNodeKey)
 				{
 					fullPath = xnCurrentNode.InnerText;
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CreateProjectNodeNameNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CreateProjectNodeNameNodeKey)
 				{
 					initialProjectNodeName = xnCurrentNode.InnerText;
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CreateProjectFileNameNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CreateProjectFileNameNodeKey)
 				{
 					initialProjectFile = xnCurrentNode.InnerText;
 				}
@@ -427,12 +426,12 @@ namespace PelnoBex.BaseServices.Generator
 			for (int i = 0; i < iChildItemsCount; i++)
 			{
 				xnCurrentNode = xnRoot.ChildNodes[i];
-				if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectReferenceNodeKey)
+				if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectReferenceNodeKey)
 				{
 					// Entries are added in document order. Duplicates are kept.
 					projectReferences.Add(xnCurrentNode.InnerText);
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectReferenceDLLNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectReferenceDLLNodeKey)
 				{
 					projectReferenceDLLs.Add(xnCurrentNode.InnerText);
 				}
@@ -457,7 +456,7 @@ namespace PelnoBex.BaseServices.Generator
 			for (int i = 0; i < iChildItemsCount; i++)
 			{
 				xnCurrentNode = xnRoot.ChildNodes[i];
-				if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectTemplateGroupNodeKey)
+				if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectTemplateGroupNodeKey)
 				{
 					// Only child nodes with the template group name are collected. Other child
 					// nodes are ignored.
@@ -484,7 +483,7 @@ namespace PelnoBex.BaseServices.Generator
 			for (int i = 0; i < iChildItemsCount; i++)
 			{
 				xnCurrentNode = xnRoot.ChildNodes[i];
-				if (xnCurrentNode.Name == bak.WizardBuildOptions.ProjectRuleNodeKey)
+				if (xnCurrentNode.Name == Keyword.WizardBuildOptions.ProjectRuleNodeKey)
 				{
 					ProcessProjectRuleNode(xnCurrentNode);
 				}
@@ -516,36 +515,36 @@ namespace PelnoBex.BaseServices.Generator
 			for (int i = 0; i < iChildItemsCount; i++)
 			{
 				xnCurrentNode = xnRoot.ChildNodes[i];
-				if (xnCurrentNode.Name == bak.WizardBuildOptions.CustomParamOperatorNodeKey)
+				if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CustomParamOperatorNodeKey)
 				{
 					// The operator is upper-cased. Any value other than the boolean operator
 					// constant, including a missing one, is treated as the string operator.
 					strOperator = xnCurrentNode.InnerText.ToUpper();
-					if (strOperator != bak.CommonNamedConstants.bCustomParamOperatorBoolean)
+					if (strOperator != Keyword.CommonNamedConstants.bCustomParamOperatorBoolean)
 					{
-						strOperator = bak.CommonNamedConstants.bCustomParamOperatorString;
+						strOperator = Keyword.CommonNamedConstants.bCustomParamOperatorString;
 					}
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CustomParamNameNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CustomParamNameNodeKey)
 				{
 					strVariableName = xnCurrentNode.InnerText;
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CustomParamValueNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CustomParamValueNodeKey)
 				{
 					strCompareToValue = xnCurrentNode.InnerText;
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CustomParamContinueOnMatchNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CustomParamContinueOnMatchNodeKey)
 				{
 					// Not Being Used an Not Stored
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CustomParamDefaultValueStrNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CustomParamDefaultValueStrNodeKey)
 				{
 					strCustomParamsDefaultValue = xnCurrentNode.InnerText;
 					// A single default node supplies both defaults. Text that is not "true" or
 					// "false" gives a boolean default of false.
 					bolParamAsBoolDefaultValue = ParseBoolean(xnCurrentNode.InnerText);
 				}
-				else if (xnCurrentNode.Name == bak.WizardBuildOptions.CustomParamContinueOnMatchBoolNodeKey)
+				else if (xnCurrentNode.Name == Keyword.WizardBuildOptions.CustomParamContinueOnMatchBoolNodeKey)
 				{
 					isContinueRequested = ParseBoolean(xnCurrentNode.InnerText);
 				}
@@ -557,7 +556,7 @@ namespace PelnoBex.BaseServices.Generator
 			// For the boolean operator, the compare value is ignored. The rule matches only when
 			// the parameter resolves to true, with the configured default used when the parameter
 			// is absent.
-			if (strOperator == bak.CommonNamedConstants.bCustomParamOperatorBoolean)
+			if (strOperator == Keyword.CommonNamedConstants.bCustomParamOperatorBoolean)
 			{
 				bolParamAsBoolCurrentValue = ParamCache.GlobalWizardParams.
 					FindCustomParamBooleanWithDefault(
@@ -571,7 +570,7 @@ namespace PelnoBex.BaseServices.Generator
 			}
 			
 			bool isVarMatching = true;
-			if (strOperator == bak.CommonNamedConstants.bCustomParamOperatorBoolean)
+			if (strOperator == Keyword.CommonNamedConstants.bCustomParamOperatorBoolean)
 			{
 				if (!bolParamAsBoolCurrentValue)
 				{
@@ -634,7 +633,7 @@ namespace PelnoBex.BaseServices.Generator
 		private string ProcessVarWrapUtil(string strLoadedXMLDoc)
 		{
 			string strNewLoadedXMLDoc = strLoadedXMLDoc;
-			string strParamName = GetVarWrapName(strNewLoadedXMLDoc, bak.XMLFileLayout.bVarWrap_Node_Value);
+			string strParamName = GetVarWrapName(strNewLoadedXMLDoc, Keyword.XMLFileLayout.bVarWrap_Node_Value);
 		
 			// This repeats until no value marker is left in the text. Each pass replaces every
 			// occurrence of the found name at once, so the search restarts on the updated string
@@ -646,10 +645,10 @@ namespace PelnoBex.BaseServices.Generator
 				// This removes the whole marker GetVarWrapName found: start tag, node type, end tag,
 				// name and end tag. An unknown name gets whatever FindCustomParam returns for it.
 				strNewLoadedXMLDoc = strNewLoadedXMLDoc.Replace(
-					bak.XMLFileLayout.bVarWrap_Node_Start_Tag + bak.XMLFileLayout.bVarWrap_Node_Value + bak.XMLFileLayout.bVarWrap_Node_End_Tag + strParamName + bak.XMLFileLayout.bVarWrap_Node_End_Tag,
+					Keyword.XMLFileLayout.bVarWrap_Node_Start_Tag + Keyword.XMLFileLayout.bVarWrap_Node_Value + Keyword.XMLFileLayout.bVarWrap_Node_End_Tag + strParamName + Keyword.XMLFileLayout.bVarWrap_Node_End_Tag,
 					strVariableValue);
 
-				strParamName = GetVarWrapName(strNewLoadedXMLDoc, bak.XMLFileLayout.bVarWrap_Node_Value);
+				strParamName = GetVarWrapName(strNewLoadedXMLDoc, Keyword.XMLFileLayout.bVarWrap_Node_Value);
 			}
 
 			return strNewLoadedXMLDoc;
@@ -661,8 +660,8 @@ namespace PelnoBex.BaseServices.Generator
 			// The marker searched for is the start tag, the node type and the end tag joined
 			// together. The name is whatever text follows it up to the next end tag. If no end tag
 			// follows, the name is empty, and the loop above stops.
-			string strNodeStartTag = bak.XMLFileLayout.bVarWrap_Node_Start_Tag+strNodeType+bak.XMLFileLayout.bVarWrap_Node_End_Tag;
-			string strNodeEndTag = bak.XMLFileLayout.bVarWrap_Node_End_Tag;
+			string strNodeStartTag = Keyword.XMLFileLayout.bVarWrap_Node_Start_Tag+strNodeType+Keyword.XMLFileLayout.bVarWrap_Node_End_Tag;
+			string strNodeEndTag = Keyword.XMLFileLayout.bVarWrap_Node_End_Tag;
 
 			int iVariableStartIndex = strLoadedXMLDoc.IndexOf(strNodeStartTag);
 			if (iVariableStartIndex != -1)
