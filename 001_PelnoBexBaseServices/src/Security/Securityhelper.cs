@@ -1275,13 +1275,13 @@ namespace PelnoBex.BaseServices.Security
 
         private static void SetKeyFile(out byte[] bufKey,out byte[] bufIV)
         {
-            RijndaelManaged Managedijndael = new RijndaelManaged();
+            RijndaelManaged rijndael = new RijndaelManaged();
 
-            Managedijndael.GenerateKey();
-            Managedijndael.GenerateIV();
+            rijndael.GenerateKey();
+            rijndael.GenerateIV();
 
-            bufKey = Managedijndael.Key;
-            bufIV = Managedijndael.IV;
+            bufKey = rijndael.Key;
+            bufIV = rijndael.IV;
         }
 
         public static byte[] ReadKeyFile(string FullPath,string KeyFileName)
