@@ -380,8 +380,8 @@ namespace PelnoBex.BaseServices.UserControls
             // Throws if the connection parameter is missing or not a DataSet, or the set has no
             // tables; this overload has no try/catch, so the exception reaches WizardPageEnter.
             // Only the first row is used; no rows means nothing is saved.
-            System.Data.DataSet dsSind = (System.Data.DataSet)BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParamObject(Constants.DatabaseConnectionParam());
-            System.Data.DataRow row = null; if (dsSind.Tables[0].Rows.Count != 0) { row = dsSind.Tables[0].Rows[0]; SaveDatabaseSettings(row); }
+            System.Data.DataSet dsConnection = (System.Data.DataSet)BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParamObject(Constants.DatabaseConnectionParam());
+            System.Data.DataRow row = null; if (dsConnection.Tables[0].Rows.Count != 0) { row = dsConnection.Tables[0].Rows[0]; SaveDatabaseSettings(row); }
         }
 
         private void SaveDatabaseSettings(System.Data.DataRow row)
