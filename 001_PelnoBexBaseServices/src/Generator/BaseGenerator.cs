@@ -991,7 +991,7 @@ namespace PelnoBex.BaseServices.Generator
                 // wins, because the loop never breaks.
                 foreach (EnvDTE.Project proj in ((EnvDTE._Solution)soln).Projects)
                 {
-                    if (proj.Name.ToString().ToUpper() == strProjectName.ToString().ToUpper())
+                    if (proj.Name.ToUpper() == strProjectName.ToUpper())
                     {
                         projReturn = proj;
                     }

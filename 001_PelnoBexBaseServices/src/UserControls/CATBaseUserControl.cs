@@ -240,8 +240,8 @@ namespace PelnoBex.BaseServices.UserControls
 						// are treated as settings; empty or nested elements are skipped.
 						if (node.ChildNodes.Count == 1)
 						{
-							string strParamName = node.Name.ToString();
-							string strParamValue = node.InnerText.ToString();
+							string strParamName = node.Name;
+							string strParamValue = node.InnerText;
 							if (this.ControlTagExists(strParamName) == false)
 								ControlAttributes.Add(strParamName, strParamValue);
 						}

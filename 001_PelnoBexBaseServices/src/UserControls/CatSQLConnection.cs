@@ -130,12 +130,12 @@ namespace PelnoBex.BaseServices.UserControls
 
 				if (ControlTagExists( ControlNodeAttributes.LEFT ))
 				{
-					Left = Convert.ToInt32( GetControlTagValueInt( ControlNodeAttributes.LEFT ) );
+					Left = GetControlTagValueInt( ControlNodeAttributes.LEFT );
 				}
 
 				if (ControlTagExists( ControlNodeAttributes.TOP ))
 				{
-					Top = Convert.ToInt32( GetControlTagValueInt( ControlNodeAttributes.TOP ) );
+					Top = GetControlTagValueInt( ControlNodeAttributes.TOP );
 				}
 
 				if (ControlTagExists( ControlNodeAttributes.NAME ))
@@ -145,12 +145,12 @@ namespace PelnoBex.BaseServices.UserControls
 
 				if (ControlTagExists( ControlNodeAttributes.WIDTH ))
 				{
-					Width = Convert.ToInt32( GetControlTagValueInt( ControlNodeAttributes.WIDTH ) );
+					Width = GetControlTagValueInt( ControlNodeAttributes.WIDTH );
 				}
 
 				if (ControlTagExists( ControlNodeAttributes.HEIGHT ))
 				{
-					Height = Convert.ToInt32( GetControlTagValueInt( ControlNodeAttributes.HEIGHT ) );
+					Height = GetControlTagValueInt( ControlNodeAttributes.HEIGHT );
 				}
 
 				if (ControlTagExists( ControlNodeAttributes.TAG ))

@@ -55,8 +55,8 @@ namespace PelnoBex.BaseServices.WizardForm
 					///....if there are more than 1, the node can contain a sub tree 
 					if (mychild.ChildNodes.Count == 1) 
 					{
-						sNodeName = mychild.Name.ToString();
-						sNodeValue = mychild.InnerText.ToString();
+						sNodeName = mychild.Name;
+						sNodeValue = mychild.InnerText;
 
 						///....if attribute has not been previously set, add it
 						if (!ControlTagExists(sNodeName))
@@ -95,8 +95,8 @@ namespace PelnoBex.BaseServices.WizardForm
 					///....if there are more than 1, the node can contain a sub tree 
 					if (mychild.ChildNodes.Count == 1) 
 					{
-						string sNodeName = mychild.Name.ToString();
-						string sNodeValue = mychild.InnerText.ToString();
+						string sNodeName = mychild.Name;
+						string sNodeValue = mychild.InnerText;
 
 						if (sNodeName == Constants.cCONTROLTYPE)
 						{
@@ -189,14 +189,14 @@ namespace PelnoBex.BaseServices.WizardForm
 								///....if name exists, set Name
 								if (attrib.Name.ToUpper() == Constants.cNAME)
 								{
-									AttributeName = attrib.Value.ToString();
+									AttributeName = attrib.Value;
 								}
 							}
 						
 						}
 					
-						string AttributeType = mychild.Name.ToString();
-						string sAttributeValue = mychild.InnerText.ToString();
+						string AttributeType = mychild.Name;
+						string sAttributeValue = mychild.InnerText;
 						
 						if (sAttributeValue != "")
 						{

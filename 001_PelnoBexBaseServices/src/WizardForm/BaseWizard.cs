@@ -791,7 +791,7 @@ namespace PelnoBex.BaseServices.WizardForm
             Control FoundControl = null;
 
             // A control matches itself before any of its children are checked.
-            if (SearchObject.Name.ToString().ToUpper() == ControlName)
+            if (SearchObject.Name.ToUpper() == ControlName)
             {
                 FoundControl = SearchObject;
                 return (FoundControl);

@@ -398,7 +398,7 @@ namespace PelnoBex.BaseServices.WizardForm
 							{
 								if (objAttribute.Name.ToLower() == MagicLibrary.TextResource.Co_FileName)
 								{
-									ImportFilePath = objAttribute.Value.ToString();
+									ImportFilePath = objAttribute.Value;
 								}
 							}
 						}
