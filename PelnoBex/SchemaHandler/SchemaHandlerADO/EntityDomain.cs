@@ -483,26 +483,12 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 			return ReturnVal;
 		}
 
-		private string GetRawSection(string szString, string szSection)
+		private string GetSection(string szString, string szSection)
 		{
-			string ReturnVal = "";
-			if (szSection != null && szSection != "")
-			{
-				int startSection = szString.IndexOf(StringTable.ReadStringAt3406Len2() + szSection + StringTable.ReadStringAt3442Len2());
-				int endSection = szString.IndexOf(StringTable.ReadStringAt3406Len4() + szSection + StringTable.ReadStringAt3442Len2());
-				if (startSection > -1 && endSection > -1)
-				{
-					int length = endSection - startSection - szSection.Length - 2;
-					if (length > 0)
-					{
-						ReturnVal = szString.Substring(startSection + szSection.Length + 2, length);
-					}
-				}
-			}
-			return ReturnVal;
+			return DecodeValue(GetRawSection(szString, szSection));
 		}
 
-		private string GetSection(string szString, string szSection)
+		private string GetRawSection(string szString, string szSection)
 		{
 			string ReturnVal = "";
 
@@ -522,7 +508,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 					// empty string.
 					if (length > 0)
 					{
-						ReturnVal = DecodeValue(szString.Substring( startSection + szSection.Length + 2, length));
+						ReturnVal = szString.Substring( startSection + szSection.Length + 2, length);
 					}
 				}
 			}
