@@ -1079,7 +1079,8 @@ Public Class Template
             End If
             sb.Append(vbTab & vbTab & vbTab & "}")
         End If
-        Return sb.ToString()
+        Dim result As String = sb.ToString()
+        Return result
     End Function
 
 End Class

@@ -700,7 +700,9 @@ Public Class Template
 			sb.Append("			}")
 		End If
 
-		Return sb.ToString
+		Dim ReturnValue As String = sb.ToString
+
+		Return ReturnValue
 
 	End Function
 

@@ -1091,6 +1091,7 @@ Public Class Template
             ' As in the other branch, the last line carries no newline; the caller ends it.
             sb.Append(vbTab & vbTab & vbTab & "}")
         End If
-        Return sb.ToString()
+        Dim result As String = sb.ToString()
+        Return result
     End Function
 End Class

@@ -328,6 +328,7 @@ Public Class Template
 
     Public Function StandardCatchBlock(ByVal ProjectNamespace As String, ByVal DbPrefix As String, ByVal FrameworkException As Boolean) As String
         Dim CatchBlock As System.Text.StringBuilder
+        Dim CatchString As String
 
         CatchBlock = New System.Text.StringBuilder
         If DbPrefix = "SqlCe" Then
@@ -348,7 +349,8 @@ Public Class Template
             End If
         End If
         CatchBlock.Append("			End Try" & Environment.NewLine)
-        Return CatchBlock.ToString()
+        CatchString = CatchBlock.ToString()
+        Return CatchString
     End Function
 
 End Class

@@ -338,7 +338,9 @@ Public Class Template
             ResultString.Append("			}")
         End If
 
-        Return ResultString.ToString
+        Dim s As String = ResultString.ToString
+
+        Return (s)
     End Function
 
     Public Class CascadeItems
@@ -376,23 +378,23 @@ Public Class Template
                 Code = Code & "				ColumnValue = cbo" & col.PascalCaseName & ".SelectedItem.Value.ToString();" & System.Environment.NewLine
                 Code = Code & "			}" & System.Environment.NewLine
 
-                Dim WhereClause As String = ""
+                Dim WhereNimbus As String = ""
                 If ControlType = "DropDown" Or ControlType = "Popup" And FixedList <> "True" And CascadeColumn <> "" Then
                     Code = Code & "			UISupport.PopulateDropDown(""" & LookupConnectionDefault & "ConnectionString"", cbo" & col.PascalCaseName & ".Items,""" & LookupTable & """,""" & LookupValue & """,""" & LookupColumn & """,ColumnValue,"
                     If ParameterColumn <> "" Then
-                        WhereClause = WhereClause & ParameterColumn & " " & ParameterCondition & " And "
+                        WhereNimbus = WhereNimbus & ParameterColumn & " " & ParameterCondition & " And "
                     End If
-                    WhereClause = WhereClause & CascadeDBColumn & " = "
+                    WhereNimbus = WhereNimbus & CascadeDBColumn & " = "
                     If Not col.IsNumeric Then
-                        WhereClause = WhereClause & "'"
+                        WhereNimbus = WhereNimbus & "'"
                     End If
-                    WhereClause = """" & WhereClause & """"
+                    WhereNimbus = """" & WhereNimbus & """"
                     If col.IsNumeric Then
-                        WhereClause = WhereClause & " + CascadeColumnValue"
+                        WhereNimbus = WhereNimbus & " + CascadeColumnValue"
                     Else
-                        WhereClause = WhereClause & " + CascadeColumnValue + ""'"""
+                        WhereNimbus = WhereNimbus & " + CascadeColumnValue + ""'"""
                     End If
-                    Code = Code & WhereClause
+                    Code = Code & WhereNimbus
                     If col.AllowDBNull Then
                         Code = Code & ",true,""<none>"");"
                     Else

@@ -1082,7 +1082,9 @@ Public Class Template
                   code.Append("			}")
             End If
 
-            Return code.ToString
+            Dim strCode As String
+            strCode = code.ToString
+            Return strCode
 
       End Function
 

@@ -657,7 +657,8 @@ Public Class Template
    End If
  End If
   StartOfCatchBlock.Append("			End Try" + System.Environment.NewLine)
-  return StartOfCatchBlock.ToString
+  Dim CatchBlock As String = StartOfCatchBlock.ToString
+  return CatchBlock 
  End Function
  
 End Class

@@ -1347,7 +1347,8 @@ Public Class Template
             End If
         End If
 
-        Return Code.ToString()
+        Dim Result As String = Code.ToString()
+        Return Result
 
     End Function
 
@@ -1406,7 +1407,8 @@ Public Class Template
             Code.Append("			}")
         End If
 
-        Return Code.ToString
+        Dim FinalCode As String = Code.ToString
+        Return FinalCode
 
     End Function
 

@@ -971,7 +971,9 @@ Public Class Template
         ''' </summary>
         Public Function DisplayTypeName(ByVal SelectedColumnDisplayType As String) As String
             ' Use the prefix to generate the control's name
-            Return DisplayTypePrefix(SelectedColumnDisplayType) & Me.PascalCaseName
+            Dim strDisplayTypeName As String = DisplayTypePrefix(SelectedColumnDisplayType) & Me.PascalCaseName
+
+            Return strDisplayTypeName
         End Function
 
         Public Function DisplayTypeDefinitionCS() As String

@@ -445,7 +445,11 @@ Public Class Template
             mdl.Append("			}")
         End If
 
-        Return mdl.ToString
+        Dim strcatchblock As String
+
+        strcatchblock = mdl.ToString
+
+        Return strcatchblock
     End Function
 
 End Class

@@ -30,7 +30,9 @@ Partial Public Class Template
 
 	    strCatch.Append("			End Try" + System.Environment.NewLine)
 
-	    Return strCatch.ToString
+	    Dim strCatchText As String = strCatch.ToString
+
+	    Return strCatchText
 
     End Function
 

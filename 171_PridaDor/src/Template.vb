@@ -533,7 +533,8 @@ Public Class Template
             result.Append("			}")
         End If
 
-        Return result.ToString
+        Dim s As String = result.ToString
+        Return s
     End Function
 
 End Class

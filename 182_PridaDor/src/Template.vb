@@ -1051,7 +1051,9 @@ Public Class Template
             CatchBlock.Append("			}")
         End If
 
-        StandardCatchBlock = CatchBlock.ToString
+        Dim ReturnString As String = CatchBlock.ToString
+
+        StandardCatchBlock = ReturnString
 
     End Function
 

@@ -12,7 +12,8 @@ namespace PridaDor
 			private System.Collections.ArrayList CascadeItemsArray = new System.Collections.ArrayList();
 			public int GetCount()
 			{
-				return CascadeItemsArray.Count;
+				int returnValue = CascadeItemsArray.Count;
+				return returnValue;
 			}
 
 			/// <summary>

@@ -760,6 +760,7 @@ Public Class Template
         ParamNum += 1
         Dim ParamCounter = 1
         Dim SbStr As New System.Text.StringBuilder
+        Dim Str As String
         Dim SPName As String
         Dim objColumn As ADOColumn
         Dim FullObjName As String
@@ -847,7 +848,9 @@ Public Class Template
             End If
         End If
 
-        Return SbStr.ToString
+        Str = SbStr.ToString
+
+        Return Str
     End Function
 
     Function FullObjectName(ByVal ObjectPrefix As String, ByVal objColumn As ADOColumn) As String
@@ -863,6 +866,7 @@ Public Class Template
 
     Public Function StandardCatchBlock(ByVal ProjectNamespace As String, ByVal DbPrefix As String, ByVal FrameworkException As Boolean) As String
         Dim SbStr As New System.Text.StringBuilder
+        Dim Tmp As String
 
         If DbPrefix = "SqlCe" Then
             SbStr.Append("			catch (SqlCeException ex)" & System.Environment.NewLine)
@@ -902,11 +906,14 @@ Public Class Template
             SbStr.Append("			}")
         End If
 
-        Return SbStr.ToString
+        Tmp = SbStr.ToString
+
+        Return Tmp
 
     End Function
 
     Function GenerateSimpleBusinessRulesValidation(ByRef objTable As ADOTable) As String
+        Dim Tmp As String
         Dim SbStr As String = ""
 
         Dim MandatoryOnAdd As Boolean
@@ -996,7 +1003,9 @@ Public Class Template
             End If
         Next
 
-        Return SbStr
+        Tmp = SbStr
+
+        Return Tmp
 
     End Function
 

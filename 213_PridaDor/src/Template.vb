@@ -931,7 +931,8 @@ Public Class Template
             End If
             sb.Append("			}")
         End If
-        Return sb.ToString
+        Dim msg As String = sb.ToString
+        Return msg
     End Function
 
 End Class

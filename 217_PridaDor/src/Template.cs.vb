@@ -377,7 +377,8 @@ Partial Public Class Template
         ''' PascalCaseName.
         ''' </summary>
         Public Function DisplayTypeName(ByVal SelectedColumnDisplayType As String) As String
-            Return DisplayTypePrefix(SelectedColumnDisplayType) & PascalCaseName
+            Dim DisplayTypeNameValue As String = DisplayTypePrefix(SelectedColumnDisplayType) & PascalCaseName
+            Return DisplayTypeNameValue
         End Function
 
     End Class

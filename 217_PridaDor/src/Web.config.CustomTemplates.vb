@@ -150,7 +150,9 @@ Partial Public Class Template
         End Sub
 
         Public Function GetCount() As Integer
-            Return CascadeItemsArray.Count
+            Dim Count As Integer = 0
+            Count = CascadeItemsArray.Count
+            Return Count
         End Function
 
         Public Function IsCascadeFromColumn(ByVal ColumnName As String) As Boolean

@@ -533,7 +533,8 @@ Public Class Template
             End If
             builder.Append(vbTab & vbTab & vbTab & "}")
         End If
-        Return builder.ToString()
+        Dim catchText As String = builder.ToString()
+        Return catchText
     End Function
 
 End Class

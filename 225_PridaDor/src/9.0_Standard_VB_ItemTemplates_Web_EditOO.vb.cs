@@ -3,7 +3,8 @@ namespace PridaDor {
         public partial class CascadeItems {
             private System.Collections.ArrayList CascadeItemsArray = new System.Collections.ArrayList();
             public bool IsCascadeFromColumn(string ColumnName) {
-                bool returnValue = false;
+                bool functionReturnValue = false;
+                bool blnTempBatch = false;
                 
                 // The loop does not stop at the first match, so every item is visited. With an
                 // empty array the answer is false.
@@ -12,37 +13,42 @@ namespace PridaDor {
                     // "CUSTOMERID" count as the same column. A null stored column name or a null
                     // argument throws here.
                     if (string.CompareOrdinal(lclCascadeItem.CascadeFromColumn.ToUpper(), ColumnName.ToUpper()) == 0) {
-                        returnValue = true;
+                        blnTempBatch = true;
                     }
                 }
                 
-                return returnValue;
+                functionReturnValue = blnTempBatch;
+                return functionReturnValue;
             }
             
             public bool IsCascadeToColumn(string ColumnName) {
-                bool returnValue = false;
+                bool functionReturnValue = false;
+                bool blnTempBatch = false;
                 
                 foreach (CascadeItem lclCascadeItem in CascadeItemsArray) {
                     if (string.CompareOrdinal(lclCascadeItem.CascadeToColumn.ToUpper(), ColumnName.ToUpper()) == 0) {
-                        returnValue = true;
+                        blnTempBatch = true;
                     }
                 }
                 
-                return returnValue;
+                functionReturnValue = blnTempBatch;
+                return functionReturnValue;
             }
             
             public string CascadeWireUpCode(string ColumnName) {
-                string returnValue = "";
+                string functionReturnValue = null;
+                string strTempBatch = "";
                 
                 foreach (CascadeItem lclCascadeItem in CascadeItemsArray) {
                     // Code from every item driven by this column is appended in array order. If no
                     // item matches, the result is an empty string, never null.
                     if (string.CompareOrdinal(lclCascadeItem.CascadeFromColumn.ToUpper(), ColumnName.ToUpper()) == 0) {
-                        returnValue += lclCascadeItem.CascadeCode;
+                        strTempBatch += lclCascadeItem.CascadeCode;
                     }
                 }
                 
-                return returnValue;
+                functionReturnValue = strTempBatch;
+                return functionReturnValue;
             }
         }
         
