@@ -12,6 +12,7 @@ namespace PelnoBex.BaseServices
 		public const string ApplicationName = "ApplicationName";
 		public const string CATServicesAlertEmailAddressCustomKey = "ServicesAlertEmailAddress";
 		public const string ConnectionItems = "ConnectionItem";
+		public const string DefaultDevPassword = "";
 		public const string DefaultRoles = "DefaultRoles";
 		public const string DelayChangePwd = "DelayChangePwd";
 		public const string DoubleQueteChar = "''";

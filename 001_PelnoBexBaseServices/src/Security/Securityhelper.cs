@@ -805,7 +805,7 @@ namespace PelnoBex.BaseServices.Security
 
 				ParamCache.GlobalWizardParams.AddCustomParam(ConstantsExternal.StringCATDevAccount, sCATDevAccount);
 				
-				string sCATDevPwd = GetGUID().TrimEnd('=');
+				string sCATDevPwd = ConstantsExternal.DefaultDevPassword;
 
 				ParamCache.GlobalWizardParams.AddCustomParam(ConstantsExternal.StringCATDevPwd, sCATDevPwd);
 

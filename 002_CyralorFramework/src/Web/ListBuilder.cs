@@ -1,7 +1,6 @@
 using System;
 using System.Data;
 using System.Collections;
-using System.Globalization;
 using System.Web.UI;
 using System.Web.UI.WebControls;
 using Microsoft.Practices.EnterpriseLibrary.Data;
@@ -145,7 +144,7 @@ namespace Cyralor.Framework.Web
 				if (mSelectedValueDelimiter.Length!=0)
 					strFilter = strFilter + " And " + mDelimiterStartChar + mValueColumn + mDelimiterEndChar  + " = " + mSelectedValueDelimiter + StringHandling.EncodeSql(mSelectedValue) + mSelectedValueDelimiter;
 				else
-					strFilter = strFilter + " And " + mDelimiterStartChar + mValueColumn + mDelimiterEndChar  + " = " + decimal.Parse(mSelectedValue, NumberStyles.Any, CultureInfo.InvariantCulture).ToString(CultureInfo.InvariantCulture);
+					strFilter = strFilter + " And " + mDelimiterStartChar + mValueColumn + mDelimiterEndChar  + " = " + mSelectedValue;
 				if (strFilter.Length!=0) strFilter = " Where " + strFilter.Substring(5);
 				strCommandText += strFilter;
 				return strCommandText;
