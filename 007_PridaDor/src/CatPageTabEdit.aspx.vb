@@ -1079,8 +1079,7 @@ Public Class Template
             End If
             sb.Append(vbTab & vbTab & vbTab & "}")
         End If
-        Dim result As String = sb.ToString()
-        Return result
+        Return sb.ToString()
     End Function
 
 End Class

@@ -700,9 +700,7 @@ Public Class Template
 			sb.Append("			}")
 		End If
 
-		Dim ReturnValue As String = sb.ToString
-
-		Return ReturnValue
+		Return sb.ToString
 
 	End Function
 

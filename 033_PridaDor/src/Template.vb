@@ -747,8 +747,7 @@ Public Class Template
 			End If
 			sb.Append(vbTab & vbTab & vbTab & "}")
 		End If
-		Dim result As String = sb.ToString()
-		Return result
+		Return sb.ToString()
 	End Function
 
 End Class

@@ -1091,7 +1091,6 @@ Public Class Template
             ' As in the other branch, the last line carries no newline; the caller ends it.
             sb.Append(vbTab & vbTab & vbTab & "}")
         End If
-        Dim result As String = sb.ToString()
-        Return result
+        Return sb.ToString()
     End Function
 End Class

@@ -328,7 +328,6 @@ Public Class Template
 
     Public Function StandardCatchBlock(ByVal ProjectNamespace As String, ByVal DbPrefix As String, ByVal FrameworkException As Boolean) As String
         Dim CatchBlock As System.Text.StringBuilder
-        Dim CatchString As String
 
         CatchBlock = New System.Text.StringBuilder
         If DbPrefix = "SqlCe" Then
@@ -349,8 +348,7 @@ Public Class Template
             End If
         End If
         CatchBlock.Append("			End Try" & Environment.NewLine)
-        CatchString = CatchBlock.ToString()
-        Return CatchString
+        Return CatchBlock.ToString()
     End Function
 
 End Class

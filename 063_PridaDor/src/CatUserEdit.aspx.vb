@@ -12,16 +12,16 @@ Public Class Template
     ''' call order, so moving a Write or WriteLine moves that text in the generated file.
     ''' </summary>
     Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerADO.SchemaGenerator)
-        Dim a As String
+        Dim paddedUserName As String
         ' A missing WebApplication parameter counts as False, so by default the control field
         ' declarations below are not written at all.
-        Dim b As Boolean = Generator.ParametersBooleanWithDefault("WebApplication", False)
-        a = Generator.Parameters("UserName") & "                    "
+        Dim isWebApplication As Boolean = Generator.ParametersBooleanWithDefault("WebApplication", False)
+        paddedUserName = Generator.Parameters("UserName") & "                    "
         ' Padding to twenty characters and then cutting to twenty gives a fixed-width "By"
         ' column. A 3-character name becomes those 3 characters plus 17 spaces, and a
         ' 25-character name loses its last 5. Padding first is what keeps Substring(0, 20)
         ' from throwing on names shorter than twenty characters.
-        a = a.Substring(0, 20)
+        paddedUserName = paddedUserName.Substring(0, 20)
         Generator.WriteLine("// ===============================================================================")
         Generator.WriteLine("// Class Name:   CatUserEdit")
         Generator.WriteLine("//")
@@ -41,7 +41,7 @@ Public Class Template
         ' current culture, and a longer one pushes the name to the right.
         Generator.Write(DateTime.Today.ToString("dd-MMM-yyyy"))
         Generator.Write("          ")
-        Generator.Write(a)
+        Generator.Write(paddedUserName)
         Generator.WriteLine(" Initial release")
         Generator.WriteLine("//")
         Generator.WriteLine("// ===============================================================================")
@@ -103,7 +103,7 @@ Public Class Template
         ' they must be declared by another part of the partial class, such as the one ASP.NET
         ' builds from the .aspx markup. With it on, nothing else may declare the same names,
         ' or the class will not compile.
-        If b Then
+        If isWebApplication Then
             Generator.WriteLine(vbTab & vbTab & "/// <summary>")
             Generator.WriteLine(vbTab & vbTab & "/// Label for the TopTab1 caption")
             Generator.WriteLine(vbTab & vbTab & "/// </summary>")

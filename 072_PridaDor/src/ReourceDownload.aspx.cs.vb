@@ -2,8 +2,8 @@ Public Class Template
     Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerADO.SchemaGenerator)
 
 
-        Dim des As String = Generator.Parameters("UserName") & "                    "
-        des = des.Substring(0, 20)
+        Dim paddedUserName As String = Generator.Parameters("UserName") & "                    "
+        paddedUserName = paddedUserName.Substring(0, 20)
         Dim DatabaseClient As String = Generator.Parameters("ADONETDatabaseClient")
         If DatabaseClient = "SqlClient" Then DatabaseClient = "Sql"
         If DatabaseClient = "SqlServerCe" Then DatabaseClient = "SqlCe"
@@ -22,7 +22,7 @@ Public Class Template
         Generator.Write("// ")
         Generator.Write(Date.Today.ToString("dd-MMM-yyyy"))
         Generator.Write("          ")
-        Generator.Write(des)
+        Generator.Write(paddedUserName)
         Generator.WriteLine(" Initial release")
         Generator.WriteLine("//")
         Generator.WriteLine("// ===============================================================================")

@@ -338,9 +338,7 @@ Public Class Template
             ResultString.Append("			}")
         End If
 
-        Dim s As String = ResultString.ToString
-
-        Return (s)
+        Return ResultString.ToString
     End Function
 
     Public Class CascadeItems
@@ -378,23 +376,23 @@ Public Class Template
                 Code = Code & "				ColumnValue = cbo" & col.PascalCaseName & ".SelectedItem.Value.ToString();" & System.Environment.NewLine
                 Code = Code & "			}" & System.Environment.NewLine
 
-                Dim WhereNimbus As String = ""
+                Dim WhereClause As String = ""
                 If ControlType = "DropDown" Or ControlType = "Popup" And FixedList <> "True" And CascadeColumn <> "" Then
                     Code = Code & "			UISupport.PopulateDropDown(""" & LookupConnectionDefault & "ConnectionString"", cbo" & col.PascalCaseName & ".Items,""" & LookupTable & """,""" & LookupValue & """,""" & LookupColumn & """,ColumnValue,"
                     If ParameterColumn <> "" Then
-                        WhereNimbus = WhereNimbus & ParameterColumn & " " & ParameterCondition & " And "
+                        WhereClause = WhereClause & ParameterColumn & " " & ParameterCondition & " And "
                     End If
-                    WhereNimbus = WhereNimbus & CascadeDBColumn & " = "
+                    WhereClause = WhereClause & CascadeDBColumn & " = "
                     If Not col.IsNumeric Then
-                        WhereNimbus = WhereNimbus & "'"
+                        WhereClause = WhereClause & "'"
                     End If
-                    WhereNimbus = """" & WhereNimbus & """"
+                    WhereClause = """" & WhereClause & """"
                     If col.IsNumeric Then
-                        WhereNimbus = WhereNimbus & " + CascadeColumnValue"
+                        WhereClause = WhereClause & " + CascadeColumnValue"
                     Else
-                        WhereNimbus = WhereNimbus & " + CascadeColumnValue + ""'"""
+                        WhereClause = WhereClause & " + CascadeColumnValue + ""'"""
                     End If
-                    Code = Code & WhereNimbus
+                    Code = Code & WhereClause
                     If col.AllowDBNull Then
                         Code = Code & ",true,""<none>"");"
                     Else

@@ -1082,9 +1082,7 @@ Public Class Template
                   code.Append("			}")
             End If
 
-            Dim strCode As String
-            strCode = code.ToString
-            Return strCode
+            Return code.ToString
 
       End Function
 

@@ -20,8 +20,8 @@ Public Class Template
 
         Dim catchBlock As String = StandardCatchBlock(Generator.Parameters("Namespace"), dbPrefix, Generator.ParametersBooleanWithDefault("FrameworkException", False))
         'Pad the user name to 20 characters for the version history
-        Dim spaces As String = Generator.Parameters("UserName") & "                    "
-        spaces = spaces.Substring(0, 20)
+        Dim paddedUserName As String = Generator.Parameters("UserName") & "                    "
+        paddedUserName = paddedUserName.Substring(0, 20)
 
         Generator.WriteLine("' ===============================================================================")
         Generator.Write("' Class Name:   ")
@@ -42,7 +42,7 @@ Public Class Template
         Generator.Write("' ")
         Generator.Write(System.DateTime.Today.ToString("dd-MMM-yyyy"))
         Generator.Write("          ")
-        Generator.Write(spaces)
+        Generator.Write(paddedUserName)
         Generator.WriteLine(" Initial release")
         Generator.WriteLine("'")
         Generator.WriteLine("' ===============================================================================")

@@ -657,8 +657,7 @@ Public Class Template
    End If
  End If
   StartOfCatchBlock.Append("			End Try" + System.Environment.NewLine)
-  Dim CatchBlock As String = StartOfCatchBlock.ToString
-  return CatchBlock 
+  return StartOfCatchBlock.ToString
  End Function
  
 End Class

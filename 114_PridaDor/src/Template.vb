@@ -1347,8 +1347,7 @@ Public Class Template
             End If
         End If
 
-        Dim Result As String = Code.ToString()
-        Return Result
+        Return Code.ToString()
 
     End Function
 
@@ -1407,8 +1406,7 @@ Public Class Template
             Code.Append("			}")
         End If
 
-        Dim FinalCode As String = Code.ToString
-        Return FinalCode
+        Return Code.ToString
 
     End Function
 

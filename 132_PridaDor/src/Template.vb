@@ -352,7 +352,6 @@ Public Class Template
     Public Function StandardCatchBlock(ProjectNamespace As String, DbPrefix As String, FrameworkException As Boolean) As String
         Dim sbCatchCode As New StringBuilder
 
-        Dim strClientCatchBlock As String
 
         If DbPrefix = "SqlCe" Then
             sbCatchCode.Append("			Catch ex As SqlCeException" & Environment.NewLine)
@@ -374,8 +373,7 @@ Public Class Template
             End If
         End If
         sbCatchCode.Append("			End Try" & Environment.NewLine)
-        strClientCatchBlock = sbCatchCode.ToString()
-        Return strClientCatchBlock
+        Return sbCatchCode.ToString()
     End Function
 
 

@@ -971,9 +971,7 @@ Public Class Template
         ''' </summary>
         Public Function DisplayTypeName(ByVal SelectedColumnDisplayType As String) As String
             ' Use the prefix to generate the control's name
-            Dim strDisplayTypeName As String = DisplayTypePrefix(SelectedColumnDisplayType) & Me.PascalCaseName
-
-            Return strDisplayTypeName
+            Return DisplayTypePrefix(SelectedColumnDisplayType) & Me.PascalCaseName
         End Function
 
         Public Function DisplayTypeDefinitionCS() As String

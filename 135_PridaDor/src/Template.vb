@@ -445,11 +445,7 @@ Public Class Template
             mdl.Append("			}")
         End If
 
-        Dim strcatchblock As String
-
-        strcatchblock = mdl.ToString
-
-        Return strcatchblock
+        Return mdl.ToString
     End Function
 
 End Class

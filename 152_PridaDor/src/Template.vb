@@ -30,9 +30,7 @@ Partial Public Class Template
 
 	    strCatch.Append("			End Try" + System.Environment.NewLine)
 
-	    Dim strCatchText As String = strCatch.ToString
-
-	    Return strCatchText
+	    Return strCatch.ToString
 
     End Function
 

@@ -533,8 +533,7 @@ Public Class Template
             result.Append("			}")
         End If
 
-        Dim s As String = result.ToString
-        Return s
+        Return result.ToString
     End Function
 
 End Class

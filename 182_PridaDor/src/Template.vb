@@ -1051,9 +1051,7 @@ Public Class Template
             CatchBlock.Append("			}")
         End If
 
-        Dim ReturnString As String = CatchBlock.ToString
-
-        StandardCatchBlock = ReturnString
+        StandardCatchBlock = CatchBlock.ToString
 
     End Function
 

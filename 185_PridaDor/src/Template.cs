@@ -16,7 +16,7 @@ namespace PridaDor
 
 		public void GenerateCode(ref SchemaGenerator Generator)
 		{
-			BaseGenerator output = (BaseGenerator)Generator;
+			BaseGenerator output = Generator;
 
 			// Padding with 20 spaces before cutting to 20 characters keeps the name column fixed
 			// width even when the name is short or empty, so "Initial release" always lands in the

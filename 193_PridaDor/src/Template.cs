@@ -12,8 +12,7 @@ namespace PridaDor
 			private System.Collections.ArrayList CascadeItemsArray = new System.Collections.ArrayList();
 			public int GetCount()
 			{
-				int returnValue = CascadeItemsArray.Count;
-				return returnValue;
+				return CascadeItemsArray.Count;
 			}
 
 			/// <summary>

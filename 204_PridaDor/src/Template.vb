@@ -760,7 +760,6 @@ Public Class Template
         ParamNum += 1
         Dim ParamCounter = 1
         Dim SbStr As New System.Text.StringBuilder
-        Dim Str As String
         Dim SPName As String
         Dim objColumn As ADOColumn
         Dim FullObjName As String
@@ -848,9 +847,7 @@ Public Class Template
             End If
         End If
 
-        Str = SbStr.ToString
-
-        Return Str
+        Return SbStr.ToString
     End Function
 
     Function FullObjectName(ByVal ObjectPrefix As String, ByVal objColumn As ADOColumn) As String
@@ -866,7 +863,6 @@ Public Class Template
 
     Public Function StandardCatchBlock(ByVal ProjectNamespace As String, ByVal DbPrefix As String, ByVal FrameworkException As Boolean) As String
         Dim SbStr As New System.Text.StringBuilder
-        Dim Tmp As String
 
         If DbPrefix = "SqlCe" Then
             SbStr.Append("			catch (SqlCeException ex)" & System.Environment.NewLine)
@@ -906,14 +902,11 @@ Public Class Template
             SbStr.Append("			}")
         End If
 
-        Tmp = SbStr.ToString
-
-        Return Tmp
+        Return SbStr.ToString
 
     End Function
 
     Function GenerateSimpleBusinessRulesValidation(ByRef objTable As ADOTable) As String
-        Dim Tmp As String
         Dim SbStr As String = ""
 
         Dim MandatoryOnAdd As Boolean
@@ -1003,9 +996,7 @@ Public Class Template
             End If
         Next
 
-        Tmp = SbStr
-
-        Return Tmp
+        Return SbStr
 
     End Function
 

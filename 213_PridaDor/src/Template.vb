@@ -931,8 +931,7 @@ Public Class Template
             End If
             sb.Append("			}")
         End If
-        Dim msg As String = sb.ToString
-        Return msg
+        Return sb.ToString
     End Function
 
 End Class

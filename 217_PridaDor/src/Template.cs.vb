@@ -377,8 +377,7 @@ Partial Public Class Template
         ''' PascalCaseName.
         ''' </summary>
         Public Function DisplayTypeName(ByVal SelectedColumnDisplayType As String) As String
-            Dim DisplayTypeNameValue As String = DisplayTypePrefix(SelectedColumnDisplayType) & PascalCaseName
-            Return DisplayTypeNameValue
+            Return DisplayTypePrefix(SelectedColumnDisplayType) & PascalCaseName
         End Function
 
     End Class

@@ -66,7 +66,7 @@ Partial Public Class Template
         AddMenuRecord(Generator, "Maintain " + Desc, Generator.Parameters("UserPagesDir") + "/" + Generator.Table.PascalCaseName + "TreeEdit.aspx")
 
         ' Optional Settings
-        Dim Author As String = CStr(Generator.Parameters("UserName")) + "                    "
+        Dim Author As String = Generator.Parameters("UserName") + "                    "
         ' Pads the user name with 20 spaces and cuts it to 20 characters so that the header's
         ' "By" column lines up. "abc" becomes "abc" followed by 17 spaces; a 25-character name
         ' loses its last 5 characters.

@@ -150,9 +150,7 @@ Partial Public Class Template
         End Sub
 
         Public Function GetCount() As Integer
-            Dim Count As Integer = 0
-            Count = CascadeItemsArray.Count
-            Return Count
+            Return CascadeItemsArray.Count
         End Function
 
         Public Function IsCascadeFromColumn(ByVal ColumnName As String) As Boolean

@@ -533,8 +533,7 @@ Public Class Template
             End If
             builder.Append(vbTab & vbTab & vbTab & "}")
         End If
-        Dim catchText As String = builder.ToString()
-        Return catchText
+        Return builder.ToString()
     End Function
 
 End Class

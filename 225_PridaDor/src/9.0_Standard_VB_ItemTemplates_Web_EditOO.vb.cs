@@ -3,8 +3,7 @@ namespace PridaDor {
         public partial class CascadeItems {
             private System.Collections.ArrayList CascadeItemsArray = new System.Collections.ArrayList();
             public bool IsCascadeFromColumn(string ColumnName) {
-                bool functionReturnValue = false;
-                bool blnTempBatch = false;
+                bool returnValue = false;
                 
                 // The loop does not stop at the first match, so every item is visited. With an
                 // empty array the answer is false.
@@ -13,42 +12,37 @@ namespace PridaDor {
                     // "CUSTOMERID" count as the same column. A null stored column name or a null
                     // argument throws here.
                     if (string.CompareOrdinal(lclCascadeItem.CascadeFromColumn.ToUpper(), ColumnName.ToUpper()) == 0) {
-                        blnTempBatch = true;
+                        returnValue = true;
                     }
                 }
                 
-                functionReturnValue = blnTempBatch;
-                return functionReturnValue;
+                return returnValue;
             }
             
             public bool IsCascadeToColumn(string ColumnName) {
-                bool functionReturnValue = false;
-                bool blnTempBatch = false;
+                bool returnValue = false;
                 
                 foreach (CascadeItem lclCascadeItem in CascadeItemsArray) {
                     if (string.CompareOrdinal(lclCascadeItem.CascadeToColumn.ToUpper(), ColumnName.ToUpper()) == 0) {
-                        blnTempBatch = true;
+                        returnValue = true;
                     }
                 }
                 
-                functionReturnValue = blnTempBatch;
-                return functionReturnValue;
+                return returnValue;
             }
             
             public string CascadeWireUpCode(string ColumnName) {
-                string functionReturnValue = null;
-                string strTempBatch = "";
+                string returnValue = "";
                 
                 foreach (CascadeItem lclCascadeItem in CascadeItemsArray) {
                     // Code from every item driven by this column is appended in array order. If no
                     // item matches, the result is an empty string, never null.
                     if (string.CompareOrdinal(lclCascadeItem.CascadeFromColumn.ToUpper(), ColumnName.ToUpper()) == 0) {
-                        strTempBatch += lclCascadeItem.CascadeCode;
+                        returnValue += lclCascadeItem.CascadeCode;
                     }
                 }
                 
-                functionReturnValue = strTempBatch;
-                return functionReturnValue;
+                return returnValue;
             }
         }
         

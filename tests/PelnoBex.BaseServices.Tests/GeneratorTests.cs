@@ -40,7 +40,7 @@ namespace PelnoBex.BaseServices.Tests
 			Assert.Equal("Public Class Shop" + Environment.NewLine + "End Class" + Environment.NewLine, File.ReadAllText(output));
 		}
 
-		// issue 8: the namespace was corrected on a copy that was deleted, and the project was made
+		// The namespace was corrected on a copy that was deleted, and the project was made
 		// from the untouched template.
 		[Fact]
 		public void TheMainProjectIsMadeFromTheTemplateWithTheProjectNamespace()
@@ -60,7 +60,7 @@ namespace PelnoBex.BaseServices.Tests
 			Assert.Equal(new[] { Path.Combine(templates, "Main.vbproj") }, Directory.GetFiles(templates));
 		}
 
-		// issue 8: the debug/release choice for a copied framework DLL tested the bare file name for a
+		// The debug/release choice for a copied framework DLL tested the bare file name for a
 		// path separator, so it never applied.
 		[Fact]
 		public void AWebProjectGetsTheFrameworkDllOfTheAssemblyTypeWithoutItsSuffix()

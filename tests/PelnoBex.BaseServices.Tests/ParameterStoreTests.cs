@@ -94,7 +94,7 @@ namespace PelnoBex.BaseServices.Tests
 			Assert.Equal(WizardParams.vsWizardType.ITEM_TEMPLATE, p.WizardType);
 		}
 
-		// issue 8: the name lost its last character and a missing delimiter was not noticed.
+		// The name lost its last character and a missing delimiter was not noticed.
 		[Fact]
 		public void NameValueTextIsStoredUnderTheWholeName()
 		{

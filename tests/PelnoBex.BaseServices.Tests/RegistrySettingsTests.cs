@@ -35,7 +35,7 @@ namespace PelnoBex.BaseServices.Tests
 			Assert.Equal("fallback", RegistryAccessor.GetLocalMachineStringValueWithDefault("PostPersistPath", "fallback"));
 		}
 
-		// issue 6: a missing key was logged, and the logger read its own folder from the missing key
+		// A missing key was logged, and the logger read its own folder from the missing key
 		// again, until the stack overflowed.
 		[Fact]
 		public void AMissingKeyGivesTheDefault()

@@ -24,14 +24,14 @@ namespace PelnoBex.BaseServices.Tests
 			Assert.Equal("Hello World-X", TextManipulator.ProperCase("hELLO woRLD-x"));
 		}
 
-		// issue 8: "&" was left as it was, so the text was not valid XML.
+		// An "&" was left as it was, so the text was not valid XML.
 		[Fact]
 		public void EscapedForXmlEscapesTheAmpersandFirst()
 		{
 			Assert.Equal("a &amp; b &lt;c&gt; &quot;d&quot;", TextManipulator.EscapedForXML("a & b <c> \"d\""));
 		}
 
-		// issue 8: the _ID and _T suffixes were looked for 5 and 3 characters from the end.
+		// The _ID and _T suffixes were looked for 5 and 3 characters from the end.
 		[Theory]
 		[InlineData("Customer_ID", "Customer")]
 		[InlineData("Order_t", "Order")]

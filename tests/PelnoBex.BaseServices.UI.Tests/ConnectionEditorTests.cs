@@ -26,7 +26,7 @@ namespace PelnoBex.BaseServices.UI.Tests
 			// Outside Execute mode the Refresh button opens the editor (Execute adds a row without it).
 			Assert.NotEqual(GlobalResource.params_RuntimeMode_Execute, ParamCache.GlobalWizardParams.RuntimeMode);
 			// The editor's data files (ConnectionTypes.xml, DatabaseTypes.xml, their schemas) are shipped here.
-			string sources = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../001_PelnoBexBaseServices/src"));
+			string sources = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../PelnoBex.BaseServices"));
 			Assert.True(File.Exists(Path.Combine(sources, "ConnectionItem/ConnectionTypes.xml")));
 			ParamCache.GlobalWizardParams.AddCustomParam("BaseServices_Folder", sources);
 			XmlDocument doc = new XmlDocument();
@@ -74,7 +74,7 @@ namespace PelnoBex.BaseServices.UI.Tests
 		{
 			ParamCache.GlobalWizardParams.Init();
 			DataSet items = new DataSet();
-			items.ReadXmlSchema(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../001_PelnoBexBaseServices/src/ConnectionItem/ConnectionItem.xsd"));
+			items.ReadXmlSchema(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../PelnoBex.BaseServices/ConnectionItem/ConnectionItem.xsd"));
 
 			ConnectionItemHelper.SaveToDataSet("", "ADO", "SQL Server", true, true, false, true, false, true, false, true, items,
 				"port", "server", "Shop", "Initial Catalog=shop", "connect", "arguments", "accessor", "runtime", "computer", "user", "database", "password");

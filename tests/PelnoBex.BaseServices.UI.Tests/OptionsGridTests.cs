@@ -27,8 +27,11 @@ namespace PelnoBex.BaseServices.UI.Tests
 			}
 		}
 
-		[Fact]
-		public void CheckBoxColumnGetsItsMasterCheckBoxesAndDefault()
+		/// <summary>
+		/// Saves the given tables as the table settings, then builds the grid with one check-box
+		/// column on a shown form and enters its page.
+		/// </summary>
+		private static CATDataGrid ShowGrid(Form host, BaseWizard wizard, params string[] savedTables)
 		{
 			ParamCache.GlobalWizardParams.Init();
 			DataSet settings = new DataSet();
@@ -36,20 +39,29 @@ namespace PelnoBex.BaseServices.UI.Tests
 			saved.Columns.Add("ConnectionName");
 			saved.Columns.Add("Schema");
 			saved.Columns.Add("TableName");
-			saved.Rows.Add("Shop", "dbo", "Orders");
+			foreach (string table in savedTables)
+			{
+				saved.Rows.Add("Shop", "dbo", table);
+			}
 			ParamCache.GlobalWizardParams.AddCustomParam("TableSettings", (object)settings);
 			XmlDocument doc = new XmlDocument();
 			doc.LoadXml("<Control><NAME>dgOptions</NAME><SizeX>400</SizeX><SizeY>200</SizeY><Columns><Column><NAME>Generate</NAME>"
 				+ "<Tag>Generate</Tag><HeaderText>Generate</HeaderText><ColumnType>System.Boolean</ColumnType>"
 				+ "<DefaultValue>True</DefaultValue><SizeX>80</SizeX></Column></Columns></Control>");
+			CATDataGrid grid = new CATDataGridControlHandler(wizard, doc.DocumentElement, "WizardTest").CreateControl();
+			host.Controls.Add(grid);
+			host.Show();
+			grid.WizardPageEnter();
+			return grid;
+		}
+
+		[Fact]
+		public void CheckBoxColumnGetsItsMasterCheckBoxesAndDefault()
+		{
 			BaseWizard wizard = new BaseWizard(null, new OneTableOrchestrator(), "WizardTest");
 			using (Form host = new Form())
 			{
-				CATDataGrid grid = new CATDataGridControlHandler(wizard, doc.DocumentElement, "WizardTest").CreateControl();
-				host.Controls.Add(grid);
-				host.Show();
-
-				grid.WizardPageEnter();
+				CATDataGrid grid = ShowGrid(host, wizard, "Orders");
 
 				// The table has no "Generate" property, so its cell takes the column's default.
 				Assert.True((bool)grid[0, 3]);
@@ -66,26 +78,10 @@ namespace PelnoBex.BaseServices.UI.Tests
 		[Fact]
 		public void ASavedTableMissingFromTheSchemaDoesNotBlockTheTemplateCheck()
 		{
-			ParamCache.GlobalWizardParams.Init();
-			DataSet settings = new DataSet();
-			DataTable saved = settings.Tables.Add("Table");
-			saved.Columns.Add("ConnectionName");
-			saved.Columns.Add("Schema");
-			saved.Columns.Add("TableName");
-			saved.Rows.Add("Shop", "dbo", "Gone");
-			saved.Rows.Add("Shop", "dbo", "Orders");
-			ParamCache.GlobalWizardParams.AddCustomParam("TableSettings", (object)settings);
-			XmlDocument doc = new XmlDocument();
-			doc.LoadXml("<Control><NAME>dgOptions</NAME><SizeX>400</SizeX><SizeY>200</SizeY><Columns><Column><NAME>Generate</NAME>"
-				+ "<Tag>Generate</Tag><HeaderText>Generate</HeaderText><ColumnType>System.Boolean</ColumnType>"
-				+ "<DefaultValue>True</DefaultValue><SizeX>80</SizeX></Column></Columns></Control>");
 			BaseWizard wizard = new BaseWizard(null, new OneTableOrchestrator(), "WizardTest");
 			using (Form host = new Form())
 			{
-				CATDataGrid grid = new CATDataGridControlHandler(wizard, doc.DocumentElement, "WizardTest").CreateControl();
-				host.Controls.Add(grid);
-				host.Show();
-				grid.WizardPageEnter();
+				CATDataGrid grid = ShowGrid(host, wizard, "Gone", "Orders");
 
 				// "Gone" is not in the schema, so its cell is empty; the ticked "Orders" still counts.
 				Assert.True(grid.CheckTemplatesAreSelected());
