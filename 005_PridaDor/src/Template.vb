@@ -426,9 +426,10 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & "catch (Exception ex)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
-        ' The exception is shown, not rethrown, so execution continues to the redirect check
-        ' below.
+        ' The exception is shown, not rethrown, and the method returns so the page stays up
+        ' with the message.
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblSystemError.Text = ""Unable to update record - Error Message: "" + ex.Message;")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "return;")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine("")
         Generator.WriteLine(vbTab & vbTab & vbTab & "// check to see if cmdupdate was pushed directly")
@@ -482,10 +483,13 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & "/// <param name=""e""></param>")
         Generator.WriteLine(vbTab & vbTab & "void cmdManageResourceType_Click(object sender, EventArgs e)")
         Generator.WriteLine(vbTab & vbTab & "{")
-        ' The save runs first, and the redirect below follows whether or not the save reported
-        ' an error.
+        ' The save runs first. The redirect below follows only when the save reported no error.
+        Generator.WriteLine(vbTab & vbTab & vbTab & "lblSystemError.Text = """";")
         Generator.WriteLine(vbTab & vbTab & vbTab & "cmdUpdate_Click(sender, e);")
-        Generator.WriteLine(vbTab & vbTab & vbTab & "Response.Redirect(""CatResourceTypeEdit.aspx?ResourceTypeID="" + txtOriginalValueResourceTypeId.Text);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "if (lblSystemError.Text.Length == 0)")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "{")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "Response.Redirect(""CatResourceTypeEdit.aspx?ResourceTypeID="" + txtOriginalValueResourceTypeId.Text);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & "}")
         Generator.WriteLine("")
         Generator.WriteLine(vbTab & vbTab & "#endregion")
@@ -511,20 +515,20 @@ Public Class Template
         ' "Widget [Blue]".
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "if (objResource.ResourceText.Length != 0)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "{")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "lblResourceName.Text += "" ["" + objResource.ResourceText + ""]"";")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "lblResourceName.Text += "" ["" + HttpUtility.HtmlEncode(objResource.ResourceText) + ""]"";")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab)
         Generator.WriteLine(vbTab & vbTab & vbTab & "// Record the refering page so we can return there after the update is processed:")
-        ' This runs on every request, postbacks included, and before any click handler reads
-        ' txtReturnTo. Without a referrer the page's own URL is stored, which cmdUpdate_Click
+        ' This runs on first load only, so postbacks keep the stored address for the click
+        ' handlers. Without a referrer the page's own URL is stored, which cmdUpdate_Click
         ' then reloads.
-        Generator.WriteLine(vbTab & vbTab & vbTab & "if (Request.ServerVariables[""HTTP_REFERER""] != null)")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "if (!Page.IsPostBack && Request.ServerVariables[""HTTP_REFERER""] != null)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "txtReturnTo.Text = Request.ServerVariables[""HTTP_REFERER""].ToString();")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
-        Generator.WriteLine(vbTab & vbTab & vbTab & "else")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "else if (!Page.IsPostBack)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "txtReturnTo.Text = Request.Url.ToString();")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
@@ -712,7 +716,7 @@ Public Class Template
         Generator.WriteLine("")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "spacer = new HtmlGenericControl();")
         ' Shows the tag form, [[^file name^]], that refers to this attachment.
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "spacer.InnerHtml = ""&nbsp;&nbsp;&lt;Insert Tag: <b>[[^"" + val.AttributeBinaryFileName + ""^]]</b>&gt;"";")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "spacer.InnerHtml = ""&nbsp;&nbsp;&lt;Insert Tag: <b>[[^"" + HttpUtility.HtmlEncode(val.AttributeBinaryFileName) + ""^]]</b>&gt;"";")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "cell.Controls.Add(spacer);")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
