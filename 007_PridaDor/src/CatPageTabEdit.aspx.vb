@@ -73,6 +73,9 @@ Public Class Template
         If Generator.ParametersBoolean("FrameworkException") Then
             Generator.WriteLine("using Microsoft.Practices.EnterpriseLibrary.ExceptionHandling;")
         End If
+        If dbPrefix = "SqlCe" Then
+            Generator.WriteLine("using System.Data.SqlServerCe;")
+        End If
         Generator.WriteLine("")
         Generator.Write("namespace ")
         Generator.Write(Generator.Parameters("NameSpace"))
@@ -415,9 +418,9 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "tab.Append(""></td>\n"");")
         Generator.WriteLine("")
         Generator.WriteLine(vbTab & vbTab & vbTab & "// middle of tab")
-        Generator.WriteLine(vbTab & vbTab & vbTab & "tab.Append(""\t\t\t\t\t\t<td valign=\""middle\"" class=\""TabText\"" nowrap id='ChildTab"" + TabId + ""' align='center' height='19' alt='"" + strTabText + ""'"");")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "tab.Append(""\t\t\t\t\t\t<td valign=\""middle\"" class=\""TabText\"" nowrap id='ChildTab"" + TabId + ""' align='center' height='19' alt='"" + HttpUtility.HtmlEncode(strTabText).Replace(""'"", ""&#39;"") + ""'"");")
         Generator.WriteLine(vbTab & vbTab & vbTab & "tab.Append("" background='"" + Settings.GetImageDirForUserControl().ToString() + ""/Tab"" + Settings.TabStyle.ToString() + ""-"" + TabColor + ""_Mid.gif'>"");")
-        Generator.WriteLine(vbTab & vbTab & vbTab & "tab.Append(strTabText);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "tab.Append(HttpUtility.HtmlEncode(strTabText));")
         Generator.WriteLine(vbTab & vbTab & vbTab & "tab.Append(""</td>\n"");" & vbTab & vbTab & vbTab)
         Generator.WriteLine("")
         Generator.WriteLine(vbTab & vbTab & vbTab & "// right section of tab")
@@ -561,7 +564,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (gridDataSet == null)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "LoadGridData(gridName);" & vbTab & vbTab & vbTab & vbTab)
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "if (lblSystemError.Text.Length == 0)")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "if (grdPageTabsDataSet != null && lblSystemError.Text.Length == 0)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "// re-enter this routine")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "BindGrid(gridName);")
