@@ -48,6 +48,7 @@ Partial Public Class Template
             End If
 
         Catch
+            Throw
         End Try
 
     End Sub
@@ -158,11 +159,11 @@ Partial Public Class Template
                 If ControlType = "DropDown" And FixedList <> "True" And CascadeColumn <> "" Then
                     ' Cascaded column is a combo box
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & "' Cascade the changes to the cbo" & objColumn.PascalCaseName & " ComboBox" & System.Environment.NewLine
-                    FrameCode = FrameCode & vbTab & vbTab & vbTab & "Dim ColumnValue As String = """"" & System.Environment.NewLine
+                    FrameCode = FrameCode & vbTab & vbTab & vbTab & "Dim ColumnValue" & objColumn.PascalCaseName & " As String = """"" & System.Environment.NewLine
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & "If Not (cbo" & objColumn.PascalCaseName & ".SelectedItem Is Nothing) AndAlso (cbo" & objColumn.PascalCaseName & ".SelectedItem.Value.ToString().Length <> 0) Then" & System.Environment.NewLine
-                    FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "ColumnValue = cbo" & objColumn.PascalCaseName & ".SelectedItem.Value.ToString" & System.Environment.NewLine
+                    FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "ColumnValue" & objColumn.PascalCaseName & " = cbo" & objColumn.PascalCaseName & ".SelectedItem.Value.ToString" & System.Environment.NewLine
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & "End If" & System.Environment.NewLine
-                    FrameCode = FrameCode & vbTab & vbTab & vbTab & "UISupport.PopulateDropDown(Settings." & LookupConnectionDefault & "ConnectionString, cbo" & objColumn.PascalCaseName & ".Items,""" & LookupTable & """,""" & LookupValue & """,""" & LookupColumn & """,ColumnValue,"
+                    FrameCode = FrameCode & vbTab & vbTab & vbTab & "UISupport.PopulateDropDown(Settings." & LookupConnectionDefault & "ConnectionString, cbo" & objColumn.PascalCaseName & ".Items,""" & LookupTable & """,""" & LookupValue & """,""" & LookupColumn & """,ColumnValue" & objColumn.PascalCaseName & ","
                     If ParameterColumn <> "" Then
                         ParameterColumnFilter = ParameterColumnFilter & ParameterColumn & " " & ParameterCondition & " And "
                     End If
@@ -174,7 +175,7 @@ Partial Public Class Template
                     If objColumn.IsNumeric Then
                         ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue"
                     Else
-                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue" & """'""" 'This syntaxt generates CascadeColumnValue"'"
+                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue + ""'""" 'This syntaxt generates CascadeColumnValue + "'"
                     End If
                     FrameCode = FrameCode & ParameterColumnFilter
                     If objColumn.AllowDBNull Then
@@ -205,7 +206,7 @@ Partial Public Class Template
                     Else
                         FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "lkb" & objColumn.PascalCaseName & ".SelectedItem = """"" & System.Environment.NewLine
                     End If
-                    If IsCascadeFromColumn(objColumn.ColumnName) Then
+                    If HasCascadeDependent(Generator, objTable, objColumn.ColumnName) Then
                         ' add javascript call to post the page
                         FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "lkb" & objColumn.PascalCaseName & ".AutoPostBack = True" & System.Environment.NewLine
                     End If
@@ -228,12 +229,12 @@ Partial Public Class Template
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "If (CascadeColumnValue <> ""0"")" & System.Environment.NewLine
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & vbTab & "lkb" & objColumn.PascalCaseName & ".Filter = """ & CascadeColumn & "="""
                     If Not objColumn.IsNumeric Then
-                        ParameterColumnFilter = ParameterColumnFilter & "'"
+                        ParameterColumnFilter = ParameterColumnFilter & " + ""'"""
                     End If
                     If objColumn.IsNumeric Then
                         ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue"
                     Else
-                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue" & """'""" 'This syntaxt generates CascadeColumnValue"'"
+                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue + ""'""" 'This syntaxt generates CascadeColumnValue + "'"
                     End If
                     FrameCode = FrameCode & ParameterColumnFilter & System.Environment.NewLine
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "Else" & System.Environment.NewLine
@@ -262,7 +263,7 @@ Partial Public Class Template
                     Else
                         FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".SelectedItem = """"" & System.Environment.NewLine
                     End If
-                    If IsCascadeFromColumn(objColumn.ColumnName) Then
+                    If HasCascadeDependent(Generator, objTable, objColumn.ColumnName) Then
                         ' add javascript call to post the page
                         FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".AutoPostBack = True" & System.Environment.NewLine
                     End If
@@ -279,12 +280,12 @@ Partial Public Class Template
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "if (CascadeColumnValue <> ""0"")" & System.Environment.NewLine
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".Filter = """ & CascadeColumn & "="""
                     If Not objColumn.IsNumeric Then
-                        ParameterColumnFilter = ParameterColumnFilter & "'"
+                        ParameterColumnFilter = ParameterColumnFilter & " + ""'"""
                     End If
                     If objColumn.IsNumeric Then
                         ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue"
                     Else
-                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue" & """'""" 'This syntaxt generates CascadeColumnValue"'"
+                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue + ""'""" 'This syntaxt generates CascadeColumnValue + "'"
                     End If
                     FrameCode = FrameCode & ParameterColumnFilter & System.Environment.NewLine
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "Else" & System.Environment.NewLine
@@ -300,6 +301,16 @@ Partial Public Class Template
 
         Public Function GetCount() As Integer
             GetCount = CascadeItemsArray.Count
+        End Function
+
+        Private Function HasCascadeDependent(ByRef Generator As SchemaGenerator, ByVal objTable As ADOTable, ByVal ColumnName As String) As Boolean
+            Dim objOther As ADOColumn
+            For Each objOther In objTable.Columns
+                If Generator.GetXMLElement(objOther.FindCustomParamWithDefault("ColumnDisplayType", ""), "CascadeColumn").ToUpper = ColumnName.ToUpper Then
+                    Return True
+                End If
+            Next
+            Return False
         End Function
 
         Public Function IsCascadeFromColumn(ByVal ColumnName As String) As Boolean
