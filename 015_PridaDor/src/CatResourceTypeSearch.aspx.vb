@@ -135,7 +135,7 @@ Public Class Template
         Generator.WriteLine("				&nbsp;<%# (DataBinder.Eval(Container.DataItem, ""ResourceSourceID"").ToString() == ""1"") ? ""Source: <font color=blue>"" + Server.HtmlEncode(Convert.ToString(DataBinder.Eval(Container.DataItem, ""ResourceSourceName""))) + ""</font>"" : ""Source: <font color=green>"" + Server.HtmlEncode(Convert.ToString(DataBinder.Eval(Container.DataItem, ""ResourceSourceName""))) + ""</font>"" %>")
         Generator.WriteLine("				<br /><%# ""Categories: <font color=blue>"" + Server.HtmlEncode(Convert.ToString(DataBinder.Eval(Container.DataItem, ""CategoryList""))) + ""</font>""%>")
         Generator.WriteLine("				<br />")
-        Generator.WriteLine("				<%# DataBinder.Eval(Container.DataItem, ""ResourceText"") %>")
+        Generator.WriteLine("				<%# Server.HtmlEncode(Convert.ToString(DataBinder.Eval(Container.DataItem, ""ResourceText""))) %>")
         Generator.WriteLine("			</ItemTemplate>")
         Generator.WriteLine("		</asp:TemplateColumn>")
         Generator.WriteLine("	</Columns>")
