@@ -187,10 +187,11 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "string rolenames = roles.Trim();")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "if (!String.IsNullOrEmpty(rolenames))")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "{")
-        ' Only the whole string is trimmed, not each name. "Admin; Users" gives "Admin" and "
-        ' Users", with the leading space kept, and IsInRole compares that exact text. The
+        ' Each name is trimmed after the split, so "Admin; Users" gives "Admin" and "Users",
+        ' and IsInRole compares that text. The
         ' count caps the list at 512 entries, and the last entry holds the remainder.
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "string[] rolelist = rolenames.Split(new char[] { ',', ';' }, 512);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "for (int i = 0; i < rolelist.Length; i++) { rolelist[i] = rolelist[i].Trim(); }")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "_root.Roles = rolelist;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
@@ -286,6 +287,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "if (!String.IsNullOrEmpty(rolenames))")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "string[] rolelist = rolenames.Split(new char[] { ',', ';' }, 512);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "for (int i = 0; i < rolelist.Length; i++) { rolelist[i] = rolelist[i].Trim(); }")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "node.Roles = rolelist;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
@@ -459,7 +461,7 @@ Public Class Template
         ' The root is cached only when the dependency was created. When CatMenu changes, the
         ' entry is removed and the check in BuildSiteMap sends the next call back to the
         ' database.
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (SqlDep != null)")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (SqlDep != null && _root != null)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "_context.Cache.Insert(""SiteMapCache"", _root, SqlDep);")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
