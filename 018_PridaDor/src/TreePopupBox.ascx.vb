@@ -173,7 +173,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "mSelectedItem = value;")
         ' A non-empty SelectedItem queries the database at once. KeyField, TableName and
         ' DisplayFields are read by that query, so they must be set before SelectedItem.
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (mSelectedItem!=null & mSelectedItem.Length != 0 )" & vbTab & vbTab & vbTab & vbTab & vbTab)
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (mSelectedItem!=null && mSelectedItem.Length != 0 )" & vbTab & vbTab & vbTab & vbTab & vbTab)
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "// populate default values")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "PopulatePopup();")
@@ -286,7 +286,8 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "mEnabled = value;")
         ' Unlike the other setters, this acts before table and key are known. Enabling adds
-        ' the attributes (AddAttributes checks read-only itself) and shows both images.
+        ' the attributes (AddAttributes checks read-only itself) and shows both images
+        ' unless the control is read-only.
         ' Disabling strips the handlers and hides the images.
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "SetEnabled(mEnabled);")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
@@ -404,7 +405,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "// if selected item specified then populate control")
         ' This runs on postbacks as well, so a SelectedItem set in markup reloads the key and
         ' text from the database on every request.
-        Generator.WriteLine(vbTab & vbTab & vbTab & "if (mSelectedItem!=null & mSelectedItem.Length != 0 )" & vbTab & vbTab & vbTab & vbTab & vbTab)
+        Generator.WriteLine(vbTab & vbTab & vbTab & "if (mSelectedItem!=null && mSelectedItem.Length != 0 )" & vbTab & vbTab & vbTab & vbTab & vbTab)
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "// populate default values")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "PopulatePopup();")
@@ -444,8 +445,8 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "if (isEnabled)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "AddAttributes();")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "this.imgClearPopup.Visible = true;")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "this.imgPopup.Visible = true;")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "this.imgClearPopup.Visible = !mReadOnly;")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "this.imgPopup.Visible = !mReadOnly;")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & "else")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
@@ -466,6 +467,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "if (!mReadOnly)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & "  string strDisplayFields = GetDisplayFields();")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "  string Caption = mCaption.Length != 0 ? mCaption : mKeyField;")
         Generator.WriteLine(vbTab & vbTab & vbTab & "  string OnClickEvent = """";")
         Generator.WriteLine(vbTab & vbTab & vbTab & "  if (mAutoPostBack)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "  {")
@@ -479,7 +481,7 @@ Public Class Template
         ' comma-joined display fields, key field, caption, parent column, child column,
         ' filter. Only the filter is URL-encoded. The others go into single-quoted script
         ' literals as they stand, so none of them may contain a single quote.
-        Generator.WriteLine(vbTab & vbTab & vbTab & "  OnClickEvent += ""','"" + mTableName + ""','"" + strDisplayFields + ""','"" + mKeyField + ""','"" + mCaption + ""','"" + mParentCol + ""','"" + mChildCol + ""','"" + StringHandling.EncodeUrl(mFilter) + ""');"";")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "  OnClickEvent += ""','"" + mTableName + ""','"" + strDisplayFields + ""','"" + mKeyField + ""','"" + Caption + ""','"" + mParentCol + ""','"" + mChildCol + ""','"" + StringHandling.EncodeUrl(mFilter) + ""');"";")
         Generator.WriteLine(vbTab & vbTab & vbTab & "  if (mAutoPostBack)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "  {")
         ' This test runs straight after ShowTreePopup returns, so it only sees a new key if
@@ -494,13 +496,15 @@ Public Class Template
         ' The same handler goes on the text box, so clicking the read-only text opens the
         ' popup too.
         Generator.WriteLine(vbTab & vbTab & vbTab & "  this.txtDescField.Attributes.Add(""onclick"", OnClickEvent);")
-        Generator.WriteLine(vbTab & vbTab & vbTab & "  this.imgPopup.Alt = ""Lookup for "" + mCaption;")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "  this.imgPopup.Alt = ""Lookup for "" + Caption;")
         ' Both client ids are passed so the script can empty the key and the text together.
         Generator.WriteLine(vbTab & vbTab & vbTab & "  this.imgClearPopup.Attributes.Add(""onclick"",""return ClearLookupFields('"" + this.txtIDField.ClientID + ""','"" + this.txtDescField.ClientID + ""');"");")
-        Generator.WriteLine(vbTab & vbTab & vbTab & "  this.imgClearPopup.Alt = ""Clear "" + mCaption + "" lookup"";")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "  this.imgClearPopup.Alt = ""Clear "" + Caption + "" lookup"";")
         Generator.WriteLine(vbTab & vbTab & vbTab & "  this.imgPopup.Attributes.Add(""onmouseover"",""this.style.cursor='hand'"");")
         Generator.WriteLine(vbTab & vbTab & vbTab & "  this.imgClearPopup.Attributes.Add(""onmouseover"",""this.style.cursor='hand'"");")
         Generator.WriteLine(vbTab & vbTab & vbTab & "  this.txtDescField.Attributes.Add(""onmouseover"",""this.style.cursor='hand'"");")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "  this.imgPopup.Visible = true;")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "  this.imgClearPopup.Visible = true;")
         Generator.WriteLine(vbTab & vbTab & "  }")
         Generator.WriteLine(vbTab & vbTab & vbTab & "else")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
@@ -560,7 +564,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "string strDisplayFields = GetDisplayFields();")
         Generator.WriteLine("")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (mKeyField != null && mKeyField.Length != 0 && mSelectedItem!=null & mSelectedItem.Length != 0 )")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (mKeyField != null && mKeyField.Length != 0 && mSelectedItem!=null && mSelectedItem.Length != 0 )")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         ' With no name given, DatabaseFactory uses the default database from the Enterprise
         ' Library configuration.
