@@ -158,13 +158,18 @@ Public Class Template
         Generator.WriteLine("		/// <param name=""e"">Event Arguments</param>")
         ' In add mode neither the hide script nor the tab HTML is produced. Otherwise AddGrids
         ' must have been set at least once before this point: mGrids stays null until then,
-        ' and both methods loop over it. Only CreateTabs is called from here.
+        ' and both methods loop over it. CreateTabs builds a single tab row when SingleTabRow is
+        ' true or there are fewer grids than TabNumberPerRow; otherwise CreateMultipleTabs is
+        ' called.
         Generator.WriteLine("		protected override void OnPreRender (EventArgs e) ")
         Generator.WriteLine("		{")
         Generator.WriteLine("			if (!mAddMode)")
         Generator.WriteLine("			{")
         Generator.WriteLine("				CreateHideChildGridsScript();")
-        Generator.WriteLine("				CreateTabs();")
+        Generator.WriteLine("				if ((mGrids.Count < mTabNumberPerRow) || mSingleTabRow)")
+        Generator.WriteLine("					CreateTabs();")
+        Generator.WriteLine("				else")
+        Generator.WriteLine("					CreateMultipleTabs();")
         Generator.WriteLine("			}		")
         Generator.WriteLine("		}")
         Generator.WriteLine("		#endregion Handle creation of tabs")
@@ -367,11 +372,10 @@ Public Class Template
         Generator.WriteLine("					break;")
         Generator.WriteLine("				}")
         Generator.WriteLine("			}			")
-        ' The row count comes from integer division. With 7 grids and 5 per row, outerloop
-        ' runs 0..1 and gives rows of 5 and 2. With exactly 10 grids it runs 0..2, and the
-        ' last row is an empty <tr></tr>. TabNumberPerRow must be greater than zero, because
-        ' zero divides by zero here.
-        Generator.WriteLine("			for (int outerloop = 0;outerloop <= (mGrids.Count/mTabNumberPerRow);outerloop++)")
+        ' The row count comes from integer division of the last grid index. With 7 grids and
+        ' 5 per row, outerloop runs 0..1 and gives rows of 5 and 2; with 10 grids it also runs
+        ' 0..1. TabNumberPerRow must be greater than zero, because zero divides by zero here.
+        Generator.WriteLine("			for (int outerloop = 0;outerloop <= ((mGrids.Count-1)/mTabNumberPerRow);outerloop++)")
         Generator.WriteLine("			{")
         Generator.WriteLine("				strTabContents.Append(""\t\t\t\t\t\t\t<tr>\n"");				")
         Generator.WriteLine("				for (int x=0;x<mTabNumberPerRow;x++)")
@@ -526,7 +530,7 @@ Public Class Template
         Generator.WriteLine("			tab.Append(""></td>\n"");")
         Generator.WriteLine("")
         Generator.WriteLine("			// seperator cell")
-        Generator.WriteLine("			tab.Append(""\t\t\t\t\t\t<td width=\""5\""></td>\n</tr>\n"");")
+        Generator.WriteLine("			tab.Append(""\t\t\t\t\t\t<td width=\""5\""></td>\n"");")
         Generator.WriteLine("")
         Generator.WriteLine("			// close table")
         Generator.WriteLine("			tab.Append(""</tr>\n</table>\n"");")
