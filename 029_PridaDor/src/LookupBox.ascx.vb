@@ -167,7 +167,7 @@ Public Class Template
         ' A non-empty value queries the database at once and marks the control as populated, so
         ' Page_Load does not repeat the query. An empty value clears both the hidden key and the
         ' description.
-        Generator.WriteLine("				if (mSelectedItem!=null & mSelectedItem.Length != 0 )					")
+        Generator.WriteLine("				if (mSelectedItem!=null && mSelectedItem.Length != 0 )					")
         Generator.WriteLine("				{")
         Generator.WriteLine("					// populate default values")
         Generator.WriteLine("					PopulateLookup();")
@@ -311,7 +311,7 @@ Public Class Template
         Generator.WriteLine("			{")
         Generator.WriteLine("				mEnabled = value;")
         ' Enabled bypasses the SetupLookup guard and adds or removes the script attributes
-        ' directly. It also shows or hides both images.
+        ' directly. It also hides both images, or shows them unless the control is read-only.
         Generator.WriteLine("				SetEnabled(mEnabled);")
         Generator.WriteLine("			}")
         Generator.WriteLine("			get")
@@ -412,7 +412,7 @@ Public Class Template
         Generator.WriteLine("			// if selected item specified then populate control")
         ' Skips the query when the SelectedItem setter has already populated the control during
         ' this request.
-        Generator.WriteLine("			if (mSelectedItem != null & mSelectedItem.Length != 0 && !mHasbeenPopulated)")
+        Generator.WriteLine("			if (mSelectedItem != null && mSelectedItem.Length != 0 && !mHasbeenPopulated)")
         Generator.WriteLine("			{")
         Generator.WriteLine("				// populate default values")
         Generator.WriteLine("				PopulateLookup();")
@@ -428,11 +428,6 @@ Public Class Template
         ' Until they are set, the images have no click handlers.
         Generator.WriteLine("			if (mTableName.Length != 0 && DisplayFields.Count != 0 && mKeyField.Length != 0)")
         Generator.WriteLine("			{")
-        Generator.WriteLine("				string Caption = mCaption;")
-        Generator.WriteLine("				if (mCaption.Length == 0)")
-        Generator.WriteLine("				{")
-        Generator.WriteLine("					Caption = mKeyField;")
-        Generator.WriteLine("				}")
         Generator.WriteLine("				if (mEnabled)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					AddAttributes();")
@@ -449,8 +444,8 @@ Public Class Template
         Generator.WriteLine("			if (isEnabled)")
         Generator.WriteLine("			{")
         Generator.WriteLine("				AddAttributes();")
-        Generator.WriteLine("				this.imgClearLookup.Visible = true;")
-        Generator.WriteLine("				this.imgLookup.Visible = true;")
+        Generator.WriteLine("				this.imgClearLookup.Visible = !mReadOnly;")
+        Generator.WriteLine("				this.imgLookup.Visible = !mReadOnly;")
         Generator.WriteLine("			}")
         Generator.WriteLine("			else")
         Generator.WriteLine("			{")
@@ -473,6 +468,7 @@ Public Class Template
         ' Field names go to the client without brackets. Only the SQL in PopulateLookup uses the
         ' bracketed form.
         Generator.WriteLine("			  string strDisplayFields = GetDisplayFields(false);")
+        Generator.WriteLine("			  string Caption = mCaption.Length != 0 ? mCaption : mKeyField;")
         Generator.WriteLine("			  string OnClickEvent = """";")
         Generator.WriteLine("			  if (mAutoPostBack)")
         Generator.WriteLine("			  {")
@@ -486,9 +482,9 @@ Public Class Template
         ' flag, distinct flag and filter. Each is wrapped in single quotes. The C# bools are
         ' written as "True" or "False".
         Generator.WriteLine("			  OnClickEvent += ""ShowLookup('"" + this.txtIDField.ClientID + ""','"" + this.txtDescField.ClientID;")
-        Generator.WriteLine("			  OnClickEvent += ""','"" + mTableName + ""','"" + strDisplayFields + ""','"" + mKeyField + ""','"" + mCaption + ""','"" + mShowAddButton + ""','"" + mSelectedItem;")
-        ' Only the filter is URL-encoded before it goes into the script string. The other values
-        ' are inserted as they are.
+        Generator.WriteLine("			  OnClickEvent += ""','"" + mTableName + ""','"" + strDisplayFields + ""','"" + mKeyField + ""','"" + EscapeScriptString(Caption) + ""','"" + mShowAddButton + ""','"" + EscapeScriptString(mSelectedItem);")
+        ' Only the filter is URL-encoded before it goes into the script string. The caption and
+        ' the selected item are escaped for it; the other values are inserted as they are.
         Generator.WriteLine("			  OnClickEvent += ""','"" + mPageSize + ""','"" + mShowIDColumn + ""','"" + mDistinct + ""','"" + StringHandling.EncodeUrl(mFilter) + ""');"";")
         Generator.WriteLine("			  if (mAutoPostBack)")
         Generator.WriteLine("			  {")
@@ -499,11 +495,11 @@ Public Class Template
         Generator.WriteLine("  ")
         Generator.WriteLine("			  this.imgLookup.Attributes.Add(""onclick"", OnClickEvent);")
         Generator.WriteLine("			  this.txtDescField.Attributes.Add(""onclick"", OnClickEvent);")
-        Generator.WriteLine("			  this.imgLookup.Alt = ""Lookup for "" + mCaption;")
+        Generator.WriteLine("			  this.imgLookup.Alt = ""Lookup for "" + Caption;")
         ' The onclick returns ClearLookupFields' result, so that result decides whether the
         ' click's default action proceeds.
         Generator.WriteLine("				  this.imgClearLookup.Attributes.Add(""onclick"",""return ClearLookupFields('"" + this.txtIDField.ClientID + ""','"" + this.txtDescField.ClientID + ""');"");")
-        Generator.WriteLine("			  this.imgClearLookup.Alt = ""Clear "" + mCaption + "" lookup"";")
+        Generator.WriteLine("			  this.imgClearLookup.Alt = ""Clear "" + Caption + "" lookup"";")
         Generator.WriteLine("			  this.imgLookup.Attributes.Add(""onmouseover"",""this.style.cursor='hand'"");")
         Generator.WriteLine("			  this.imgClearLookup.Attributes.Add(""onmouseover"",""this.style.cursor='hand'"");")
         Generator.WriteLine("			  this.txtDescField.Attributes.Add(""onmouseover"",""this.style.cursor='hand'"");")
@@ -531,6 +527,14 @@ Public Class Template
         Generator.WriteLine("			this.imgLookup.Attributes.Remove(""onmouseover"");")
         Generator.WriteLine("			this.imgClearLookup.Attributes.Remove(""onmouseover"");")
         Generator.WriteLine("			this.txtDescField.Attributes.Remove(""onmouseover"");")
+        Generator.WriteLine("		}")
+        Generator.WriteLine("")
+        Generator.WriteLine("		/// <summary>")
+        Generator.WriteLine("		/// Escapes a value for use inside a single-quoted script string")
+        Generator.WriteLine("		/// </summary>")
+        Generator.WriteLine("		private static string EscapeScriptString(string value)")
+        Generator.WriteLine("		{")
+        Generator.WriteLine("			return (value ?? """").Replace(@""\"", @""\\"").Replace(""'"", @""\'"");")
         Generator.WriteLine("		}")
         Generator.WriteLine("")
         ' Joins the display fields with commas, optionally bracketing each name for SQL. For
