@@ -94,9 +94,9 @@ Public Class Template
 
 		' variables
         Generator.WriteLine("		private string mGroupName = """";")
-		' Because this field is static, it is shared by every instance of the control in the
-		' application. The last value assigned to TabText applies everywhere.
-		Generator.WriteLine("		private static string mTabText = """";")
+		' This field belongs to each instance of the control, so every control keeps the
+		' value assigned to its own TabText.
+		Generator.WriteLine("		private string mTabText = """";")
 
 		' collections
 		Generator.WriteLine("		private PageInfoItems mPages = new PageInfoItems();		")
@@ -219,6 +219,7 @@ Public Class Template
 		' Tabs are built at PreRender so that GroupName, SingleTabRow, TabNumberPerRow, TabText
 		' and EditMode set during Load or postback events are already in effect.
 		Generator.WriteLine("			PopulateTabs();")
+		Generator.WriteLine("			base.OnPreRender(e);")
 		Generator.WriteLine("		}")
 		Generator.WriteLine("")
 
@@ -435,10 +436,10 @@ Public Class Template
 		Generator.WriteLine("			strTabContents.Append(""\t\t\t\t\t<td valign=\""middle\"" style=\""background-image: url('"" + Settings.GetImageDirForUserControl() + ""/tabback"" + Settings.TabStyle.ToString() + ""-"" + Settings.TabColorScheme.ToString() + ""-middle.gif'); background-repeat: no-repeat;\"" width=\""\"" height=\""25\"">\n"");")
 		Generator.WriteLine("			strTabContents.Append(""\t\t\t\t\t\t<table border=\""0\"" cellpadding=\""0\"" cellspacing=\""0\"" ID=\""Table7\"">\n"");")
 		Generator.WriteLine("		")
-		' Integer division plus an inclusive bound gives Count/perRow + 1 rows. With 12 pages and
-		' 5 per row that is rows 0 to 2 holding 5, 5 and 2 tabs. With 10 pages the third row is
-		' emitted as an empty <tr></tr>. A TabNumberPerRow of 0 throws DivideByZeroException here.
-		Generator.WriteLine("			for (int outerloop = 0;outerloop <= (mPages.Count/mTabNumberPerRow);outerloop++)")
+		' The row count comes from integer division of the last page index. With 12 pages and
+		' 5 per row that is rows 0 to 2 holding 5, 5 and 2 tabs; with 10 pages rows 0 and 1.
+		' A TabNumberPerRow of 0 throws DivideByZeroException here.
+		Generator.WriteLine("			for (int outerloop = 0;outerloop <= ((mPages.Count-1)/mTabNumberPerRow);outerloop++)")
 		Generator.WriteLine("			{")
 		Generator.WriteLine("				strTabContents.Append(""\t\t\t\t\t\t\t<tr>\n"");				")
 		Generator.WriteLine("				for (int x=0;x<mTabNumberPerRow;x++)")
@@ -505,11 +506,11 @@ Public Class Template
 		' The previously selected tab is reset by building its ids from the hidden field value.
 		' That reset has its own try/catch, so if it fails, the new selection and the navigation
 		' that follow still run.
-		Generator.WriteLine("				tab.Append(""\tonclick=\""try{eval('TopTab' + "" + CurrentlySelectedTab.ClientID + "".value + '_Left').background='"" + Settings.GetImageDirForUserControl() + ""/Tab"");")
+		Generator.WriteLine("				tab.Append(""\tonclick=\""try{document.getElementById('TopTab' + "" + CurrentlySelectedTab.ClientID + "".value + '_Left').background='"" + Settings.GetImageDirForUserControl() + ""/Tab"");")
 		Generator.WriteLine("				tab.Append(Settings.TabStyle.ToString() + ""-"" + TabColor + ""_Left.gif';"");")
-		Generator.WriteLine("			tab.Append(""eval('TopTab' + "" + CurrentlySelectedTab.ClientID + "".value).background='"" + Settings.GetImageDirForUserControl() + ""/Tab"");")
+		Generator.WriteLine("			tab.Append(""document.getElementById('TopTab' + "" + CurrentlySelectedTab.ClientID + "".value).background='"" + Settings.GetImageDirForUserControl() + ""/Tab"");")
 		Generator.WriteLine("				tab.Append(Settings.TabStyle.ToString() + ""-"" + TabColor + ""_Mid.gif';"");")
-		Generator.WriteLine("			tab.Append(""eval('TopTab' + "" + CurrentlySelectedTab.ClientID + "".value + '_Right').background='"" + Settings.GetImageDirForUserControl() + ""/Tab"");")
+		Generator.WriteLine("			tab.Append(""document.getElementById('TopTab' + "" + CurrentlySelectedTab.ClientID + "".value + '_Right').background='"" + Settings.GetImageDirForUserControl() + ""/Tab"");")
 		Generator.WriteLine("				tab.Append(Settings.TabStyle.ToString() + ""-"" + TabColor + ""_Right.gif';"");")
 		Generator.WriteLine("				tab.Append(""}catch(err){}"");")
 		Generator.WriteLine("			tab.Append(""TopTab"" + tabCount.ToString() + ""_Left.background=SelectedTabLeft.src;"");")
@@ -589,7 +590,7 @@ Public Class Template
 		Generator.WriteLine("			tab.Append(""></td>\n"");")
 		Generator.WriteLine("")
 		Generator.WriteLine("			// seperator cell")
-		Generator.WriteLine("			tab.Append(""\t\t\t\t\t\t<td width=\""5\""></td>\n</tr>\n"");")
+		Generator.WriteLine("			tab.Append(""\t\t\t\t\t\t<td width=\""5\""></td>\n"");")
 		Generator.WriteLine("")
 		Generator.WriteLine("			// close table")
 		Generator.WriteLine("			tab.Append(""</tr>\n</table>\n"");")
@@ -635,19 +636,18 @@ Public Class Template
 		Generator.WriteLine("		private int MaxLabelLength()")
 		Generator.WriteLine("		{")
 		Generator.WriteLine("			int MaxLabelLength = 0;")
-		Generator.WriteLine("			DataGrid curGrid = null;")
 		Generator.WriteLine("			string TabLabel = """";")
 		Generator.WriteLine("")
 		Generator.WriteLine("			// get max label length")
 		Generator.WriteLine("			for (int x = 0;x<mPages.Count;x++)")
 		Generator.WriteLine("			{")
-		Generator.WriteLine("				if (curGrid.Attributes[""TabLabel""] == null)")
+		Generator.WriteLine("				if (mPages[x].Description == null)")
 		Generator.WriteLine("				{")
-		Generator.WriteLine("					TabLabel = curGrid.ClientID.ToString();")
+		Generator.WriteLine("					TabLabel = """";")
 		Generator.WriteLine("				}")
 		Generator.WriteLine("				else")
 		Generator.WriteLine("				{")
-		Generator.WriteLine("					TabLabel = curGrid.Attributes[""TabLabel""].ToString();")
+		Generator.WriteLine("					TabLabel = mPages[x].Description;")
 		Generator.WriteLine("				}")
 		Generator.WriteLine("				if (TabLabel.Length > MaxLabelLength)")
 		Generator.WriteLine("				{")
