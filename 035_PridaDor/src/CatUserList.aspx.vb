@@ -76,6 +76,9 @@ Public Class Template
         Generator.WriteLine(";")
         Generator.WriteLine("using Cyralor.Framework;")
         Generator.WriteLine("using Cyralor.Framework.Web;")
+        If dbPrefix = "SqlCe" Then
+            Generator.WriteLine("using System.Data.SqlServerCe;")
+        End If
         ' This using line and the ExceptionPolicy calls from StandardCatchBlock both depend on
         ' the FrameworkException option. They must stay in step, or the emitted page will not
         ' compile.
@@ -605,7 +608,8 @@ Public Class Template
         ' This overload of DeleteUser also removes the user's related role and profile data,
         ' which is what the confirm text warns about.
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "Membership.DeleteUser((string)e.CommandArgument);")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "Response.Redirect(_txtCurrentURL.Text);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "Response.Redirect(_txtCurrentURL.Text, false);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "Context.ApplicationInstance.CompleteRequest();")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         ' The catch text is written verbatim right after the emitted try block, so it must
         ' begin with a catch clause. It must not end in a newline, because the WriteLine on
@@ -769,7 +773,9 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & "/// <param name=""e""></param>")
         Generator.WriteLine(vbTab & vbTab & "private void cmdClear_Click(object sender, System.EventArgs e)")
         Generator.WriteLine(vbTab & vbTab & "{")
-        ' Rebinds from the session copy without changing the search box or the page index.
+        ' Reloads every user into the session copy and rebinds, without changing the search
+        ' box or the page index.
+        Generator.WriteLine(vbTab & vbTab & vbTab & "SetDataSource(Membership.GetAllUsers());")
         Generator.WriteLine(vbTab & vbTab & vbTab & "BindGrid(true);")
         Generator.WriteLine(vbTab & vbTab & "}")
         Generator.WriteLine("")
@@ -889,9 +895,12 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "Roles.RemoveUsersFromRoles(new string[1] { u }, new string[1] { role });")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
-        Generator.WriteLine(vbTab & vbTab & vbTab & "catch")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "catch (Exception ex)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "// Ignore, e.g., user is already in role.")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "// Restore the box to the stored membership and show the error.")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "CheckBox failedBox = (CheckBox)sender;")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "failedBox.Checked = !failedBox.Checked;")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblSystemError.Text = ex.Message;")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & "}")
         Generator.WriteLine("")
