@@ -94,9 +94,9 @@ Generator.WriteLine("														<tr>															")
 ' HeaderColorScheme are written unqualified here, unlike the Settings values beside them.
 Generator.WriteLine("															<td style=""width:523px; white-space:nowrap; vertical-align:middle; background-image: url('<%=Settings.GetImageDirForUserControl()%>/header<%=HeaderStyle%>-<%=HeaderColorScheme%>-left.gif');"">")
 ' The font style text is appended after "margin-left:30px;" inside a style attribute. It must
-' therefore be CSS declarations such as "font-weight:bold;". The <%= %> block writes the value as
-' is, with no encoding.
-Generator.WriteLine("																<span style=""margin-left:30px;<%=Settings.HeaderFontStyle%>""><%=Settings.HeaderTitle %></span>")
+' therefore be CSS declarations such as "font-weight:bold;". The <%= %> block HTML-encodes the
+' value before writing it.
+Generator.WriteLine("																<span style=""margin-left:30px;<%=Server.HtmlEncode(Settings.HeaderFontStyle)%>""><%=Server.HtmlEncode(Settings.HeaderTitle) %></span>")
 Generator.WriteLine("															</td>													")
 Generator.WriteLine("															<td style=""width:auto;background-repeat:repeat-x;background-image: url('<%=Settings.GetImageDirForUserControl()%>/header<%=HeaderStyle %>-<%=HeaderColorScheme %>-middle.gif')"">&nbsp;</td>")
 Generator.WriteLine("															<td style=""width:100px;background-image: url('<%=Settings.GetImageDirForUserControl()%>/header<%=HeaderStyle %>-<%=HeaderColorScheme%>-right.gif')"" align=""center"" valign=""middle""></td>")
@@ -123,7 +123,7 @@ Generator.WriteLine("																		<td width=""20"">")
 Generator.WriteLine("																		</td>")
 ' FooterFontStyle is unqualified, while the header uses Settings.HeaderFontStyle. The value is
 ' placed inside a style attribute, so it must be CSS declarations.
-Generator.WriteLine("																		<td><font style=""<%=FooterFontStyle%>"">Developed by <%=Settings.CompanyName%></font></td>")
+Generator.WriteLine("																		<td><font style=""<%=Server.HtmlEncode(FooterFontStyle)%>"">Developed by <%=Settings.CompanyName%></font></td>")
 Generator.WriteLine("																	</tr>")
 Generator.WriteLine("																</table>")
 Generator.WriteLine("															</td>")
