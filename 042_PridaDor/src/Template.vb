@@ -121,7 +121,7 @@ Public Class Template
         ' lblResourceTypeID as ResourceTypeid. That label reads "<New Record>" until an ID is
         ' placed in it. The binding expression is written out verbatim, so it must compile in the
         ' language the PageLanguage parameter selects.
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href='CatResourceTypeAttributeEdit.aspx?ResourceAttributeid=<%# DataBinder.Eval(Container.DataItem, ""ResourceAttributeID"") %>&ResourceTypeid=<%# this.lblResourceTypeID.Text %>'>")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<a href='CatResourceTypeAttributeEdit.aspx?ResourceAttributeid=<%# DataBinder.Eval(Container.DataItem, ""ResourceAttributeID"") %>&ResourceTypeid=<%# lblResourceTypeID.Text %>'>")
         ' Only the angle brackets in the attribute name are replaced with entities, so a name
         ' containing them shows as text instead of being parsed as a tag. Every other character is
         ' written through unchanged.
