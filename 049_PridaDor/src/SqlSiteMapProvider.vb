@@ -104,9 +104,10 @@ Public Class Template
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "string rolenames = reader.GetString(roles).Trim ();")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "if (!String.IsNullOrEmpty(rolenames))")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "{")
-		' Only the outer whitespace was trimmed. For example, "Admin, Editor;Guest" yields
-		' "Admin", " Editor" and "Guest", and at most 512 entries are produced.
+		' Each name is trimmed after the split. For example, "Admin, Editor;Guest" yields
+		' "Admin", "Editor" and "Guest", and at most 512 entries are produced.
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "string[] rolelist = rolenames.Split(new char[] { ',', ';' }, 512);")
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "for (int i = 0; i < rolelist.Length; i++) { rolelist[i] = rolelist[i].Trim(); }")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "_root.Roles = rolelist;")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
@@ -140,6 +141,7 @@ Public Class Template
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "if (!String.IsNullOrEmpty(rolenames))")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "{")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "string[] rolelist = rolenames.Split(new char[] { ',', ';' }, 512);")
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "for (int i = 0; i < rolelist.Length; i++) { rolelist[i] = rolelist[i].Trim(); }")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "node.Roles = rolelist;")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "}")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
@@ -246,7 +248,7 @@ Public Class Template
 		Generator.WriteLine(vbTab & vbTab & vbTab & "{")
 		' Without a dependency the tree is not cached. Every BuildSiteMap call then reaches the
 		' database again.
-		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (SqlDep != null)")
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (SqlDep != null && _root != null)")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "_context.Cache.Insert(""SiteMapCache"", _root, SqlDep);")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
