@@ -89,12 +89,12 @@ Public Class Template
     ' The <%= %> block is written out as plain text, so it runs when the generated page renders,
     ' not at generation time. The button opens feedback for whatever resource ID the code-behind
     ' puts into lblResourceID.
-    Generator.WriteLine("				<input type=""button"" value=""Give Feedback on this Resource"" onclick=""window.open('ResourceFeedback.aspx?Resourceid=<%=this.lblResourceID.Text%>','','scrollbars=yes,width=520,height=570');"" />")
+    Generator.WriteLine("				<input type=""button"" value=""Give Feedback on this Resource"" onclick=""window.open('ResourceFeedback.aspx?Resourceid=<%=lblResourceID.Text%>','','scrollbars=yes,width=520,height=570');"" />")
     Generator.WriteLine("				<br />")
     Generator.WriteLine("				<br />")
     Generator.WriteLine("				<table class=""DefaultText"" border=""1"" cellpadding=""5"" cellspacing=""0"">")
     Generator.WriteLine("					<tr>")
-    Generator.WriteLine("						<td><img src=""~/images/voting.gif"" width=""30"" alt="""" /></td>")
+    Generator.WriteLine("						<td><img src=""~/images/voting.gif"" runat=""server"" width=""30"" alt="""" /></td>")
     Generator.WriteLine("						<td><b>Rate this resource:</b></td>")
     Generator.WriteLine("						<td>")
     ' Each ListItem has the same text and value, so the posted rating is one of the strings "1" to
