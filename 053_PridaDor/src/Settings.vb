@@ -91,9 +91,9 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "catch (Exception ex)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "ExceptionPublisher.PublishEx(ex);")
-        ' If the constructor or Open threw, this returns the field as it stands, which may be null
-        ' or not open. Callers get no exception.
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "return g_Conn;")
+        ' If the constructor or Open threw, the exception is published and then rethrown to the
+        ' caller.
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "throw;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & "}")
