@@ -41,7 +41,7 @@ Public Class Template
 		Generator.WriteLine("     MyBase.New(message) ")
 		Generator.WriteLine("   End Sub ")
 		Generator.WriteLine("")
-		Generator.WriteLine("   Public Sub New(ByVal message As String, ByVal inner As Exception) ")
+		Generator.WriteLine("   Public Sub New(ByVal message As String, ByVal inner As System.Exception) ")
 		Generator.WriteLine("     MyBase.New(message, inner) ")
 		Generator.WriteLine("   End Sub ")
 		Generator.WriteLine("")
