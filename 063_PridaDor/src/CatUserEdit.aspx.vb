@@ -678,15 +678,15 @@ Public Class Template
         ' the ID cannot be changed from this form.
         Generator.WriteLine(vbTab & vbTab & vbTab & "string userIDText = Settings.CurrentUser;")
         Generator.WriteLine(vbTab & vbTab & vbTab & "string emailText = Email.Text;")
-        Generator.WriteLine(vbTab & vbTab & vbTab & "string notSet = ""[Not Set]"";")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "string notSet = ""[not set]"";")
         Generator.WriteLine(vbTab & vbTab & vbTab & "try")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         ' If the user no longer exists, GetUser returns null and the next line throws. The
         ' catch below turns that, and any provider error, into a message on the page.
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "MembershipUser mu = (MembershipUser)Membership.GetUser(userIDText);")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "mu.Email = Email.Text;")
-        ' The comment is compared with Equals, which is case-sensitive. Text equal to "[Not
-        ' Set]" in exactly that case is not saved as the comment.
+        ' The comment is compared with Equals, which is case-sensitive. Text equal to "[not
+        ' set]" in exactly that case is not saved as the comment.
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (Description.Text != null && !Description.Text.Equals(notSet))")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "mu.Comment = Description.Text;")
@@ -907,6 +907,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "// The record was not found. Add a new record instead")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "// should never happen")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "InitializeRecord();")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "return;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "Email.Text = mu.Email;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "ActiveUser.Checked = mu.IsApproved;")
