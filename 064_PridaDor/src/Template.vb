@@ -181,7 +181,7 @@ Public Class Template
             Generator.WriteLine("    </uipConfiguration>")
         End If
 
-        If Generator.Parameters("ConfigBlockType") = "EncryptedXMLConfigFile" Or Generator.Parameters("ConfigBlockType") = "UnencryptedXMLConfigFile" Then
+        If Generator.ParametersBooleanWithDefault("FrameworkConfiguration", False) = True AndAlso Generator.Parameters("ConfigBlockType") = "XML Config File" Then
             Generator.WriteLine(vbTab & "<XmlSerializer>")
             Generator.WriteLine(vbTab & vbTab & "<XmlSerializerSection type=""" & Generator.Parameters("Namespace") & "." & Generator.Parameters("Namespace") & "CustomConfigurationData," & Generator.Parameters("Namespace") & ", Version=1.0.0.0, Culture=neutral, PublicKeyToken=null"">")
             Generator.WriteLine(vbTab & vbTab & vbTab & "<" & Generator.Parameters("Namespace") & "CustomConfigurationData xmlns:xsd=""http://www.w3.org/2001/XMLSchema"" xmlns:xsi=""http://www.w3.org/2001/XMLSchema-instance"">")
