@@ -225,7 +225,7 @@ Public Class Template
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "txtResourceText.Enabled = true;")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "break;")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "case ""Display Only"":")
-		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "txtResourceText.Enabled = true;")
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "txtResourceText.ReadOnly = true;")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "break;")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "case ""Hidden"":")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "lblLabelResourceText.Visible = false;" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab)
