@@ -202,7 +202,7 @@ Public Class CascadeItems
 		strCascadeCode = strCascadeCode & vbTab & vbTab & vbTab & vbTab & "ColumnValue = cbo" & Column.PascalCaseName & ".SelectedItem.Value.ToString();" & Environment.NewLine	
 		strCascadeCode = strCascadeCode & vbTab & vbTab & vbTab & "}" & Environment.NewLine	
 		strWhereClause = ""
-		If strControlType = "DropDown" or (strControlType = "Popup" and strFixedList <> "True") and strCascadeTo <> "" then
+		If (strControlType = "DropDown" or (strControlType = "Popup" and strFixedList <> "True")) and strCascadeTo <> "" then
 			strCascadeCode = strCascadeCode & vbTab & vbTab & vbTab & "UISupport.PopulateDropDown(""" & strLookupConnectionDefault & "ConnectionString"", cbo" & Column.PascalCaseName & ".Items,""" & strLookupTable & """,""" & strLookupValue & """,""" & strLookupColumn & """,ColumnValue,"
 			If strWhereColumn <> "" then
 				strWhereClause = strWhereClause & strWhereColumn & " " & strWhereOperator & " And "
@@ -215,7 +215,7 @@ Public Class CascadeItems
      		If Column.IsNumeric Then
       			strWhereClause = strWhereClause & " + CascadeColumnValue"
      		else
-      			strWhereClause = strWhereClause & " + CascadeColumnValue""'"""
+      			strWhereClause = strWhereClause & " + CascadeColumnValue + ""'"""
      		end if
 			strCascadeCode = strCascadeCode & strWhereClause
 			
