@@ -159,9 +159,13 @@ Public Class Template
         Generator.WriteLine("")
         Generator.WriteLine("		protected void Page_Load(object sender, EventArgs e)")
         Generator.WriteLine("		{")
-        ' This runs on every request, postbacks included. SelectedRoles is not kept in view state,
+        ' This binds only on the first request; on postback the repeater restores its items and
+        ' checkbox states from view state. SelectedRoles is not kept in view state,
         ' so this binding checks only roles assigned through Text earlier in the same request.
-        Generator.WriteLine("			PopulateDataRepeater();")
+        Generator.WriteLine("			if (!IsPostBack)")
+        Generator.WriteLine("			{")
+        Generator.WriteLine("				PopulateDataRepeater();")
+        Generator.WriteLine("			}")
         Generator.WriteLine("		}")
         Generator.WriteLine("		#endregion Page setup code")
         Generator.WriteLine("")
@@ -230,7 +234,7 @@ Public Class Template
         Generator.WriteLine("				{")
         Generator.WriteLine("					CheckBoxRepeater.DataBind();")
         Generator.WriteLine("				}")
-        Generator.WriteLine("				catch {}")
+        Generator.WriteLine("				catch { throw; }")
         Generator.WriteLine("			}")
         Generator.WriteLine("		}")
         Generator.WriteLine("		private string GetSelectedRoleString()")
