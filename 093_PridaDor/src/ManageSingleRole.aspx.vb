@@ -245,6 +245,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "MembershipUser OneUser = null;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "foreach (string username in muc)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "OneUser = null;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "try")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "{")
         ' The false argument leaves the user's last-activity time unchanged, so listing
