@@ -91,7 +91,7 @@ Public Class Template
 		Generator.WriteLine("			// Put user code to initialize the page here")
 		Generator.WriteLine("			if (Request[""caption""] != null && Request[""caption""].ToString().Length != 0)")
 		Generator.WriteLine("			{")
-		Generator.WriteLine("				lblCaption.Text = ""Select an image for '"" + Request[""caption""].ToString() +""'."";")
+		Generator.WriteLine("				lblCaption.Text = ""Select an image for '"" + Server.HtmlEncode(Request[""caption""].ToString()) +""'."";")
 		Generator.WriteLine("			}")
 		Generator.WriteLine("			// Check all required fields are present")
 		Generator.WriteLine("			if (Request[""Table""] == null || Request[""Table""].ToString().Length == 0")
