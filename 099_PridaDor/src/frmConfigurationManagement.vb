@@ -164,6 +164,7 @@ Public Class Template
                 Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
             End If
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
+            Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "regKey.Close();")
             Generator.WriteLine(vbTab & vbTab & vbTab & "}")
             Generator.WriteLine(vbTab & vbTab & vbTab & "catch( Exception e )")
             Generator.WriteLine(vbTab & vbTab & vbTab & "{")
@@ -173,6 +174,7 @@ Public Class Template
             Generator.WriteLine(vbTab & vbTab & vbTab & "}")
             ' Initialize is reached only after the registry keys exist. Its failures are shown
             ' to the user and the constructor still completes.
+            If Generator.ParametersBooleanWithDefault("FrameworkConfiguration", False) Then
             Generator.WriteLine(vbTab & vbTab & vbTab & "try")
             Generator.WriteLine(vbTab & vbTab & vbTab & "{")
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "ConfigurationManager.Initialize();")
@@ -188,6 +190,7 @@ Public Class Template
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "MessageBox.Show( message );")
             Generator.WriteLine(vbTab & vbTab & vbTab & "}")
+            End If
         End If
         Generator.WriteLine(vbTab & vbTab & "}")
         Generator.WriteLine("")
