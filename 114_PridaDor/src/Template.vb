@@ -73,6 +73,9 @@ Public Class Template
             Generator.WriteLine("using Microsoft.Practices.EnterpriseLibrary.ExceptionHandling;")
         End If
         Generator.WriteLine("using Cyralor.Framework;")
+        If DbPrefix = "SqlCe" Then
+            Generator.WriteLine("using System.Data.SqlServerCe;")
+        End If
 
         'Write namespace
         Generator.WriteLine("")
@@ -289,7 +292,7 @@ Public Class Template
         Generator.WriteLine("				// Run the command given a database connection object")
         Generator.WriteLine("				Database db = DatabaseFactory.CreateDatabase(dbConnectionName);")
         Generator.WriteLine("				DataSet ds = LoadAllDataSet(dbConnectionName, whereClause, 0);")
-        Generator.WriteLine("				if (ds != null & ds.Tables.Count != 0)")
+        Generator.WriteLine("				if (ds != null && ds.Tables.Count != 0)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					foreach (DataRow dr in ds.Tables[0].Rows)")
         Generator.WriteLine("					{")
@@ -413,7 +416,7 @@ Public Class Template
                 Generator.Write(objColumn1.SqlEncodedColumnNameEscapedCS)
                 Generator.Write(" <= '"" + StringHandling.MakeSqlServerDateOnly(")
                 Generator.Write(objColumn1.CamelCaseName)
-                Generator.WriteLine(".ToString()) + "" 23:59.999'"";")
+                Generator.WriteLine(".ToString()) + "" 23:59:59.999'"";")
             ElseIf objColumn1.IsNumeric Then
                 Generator.Write("				strWhere += """)
                 Generator.Write(Where)
@@ -769,7 +772,7 @@ Public Class Template
                     Generator.Write(objColumn1.SqlEncodedColumnNameEscapedCS)
                     Generator.Write(" <= '"" + StringHandling.MakeSqlServerDateOnly(obj._OriginalKey_")
                     Generator.Write(objColumn1.PascalCaseName)
-                    Generator.WriteLine(") + "" 23:59.999'"");")
+                    Generator.WriteLine(") + "" 23:59:59.999'"");")
                 ElseIf objColumn1.IsUnicode Then
                     Generator.Write("				strSql.Append(""")
                     Generator.Write(Where)
@@ -854,7 +857,7 @@ Public Class Template
                     Generator.Write(objColumn1.SqlEncodedColumnNameEscapedCS)
                     Generator.Write(" <= '"" + StringHandling.MakeSqlServerDateOnly(obj.")
                     Generator.Write(objColumn1.PascalCaseName)
-                    Generator.WriteLine(") + "" 23:59.999'"");")
+                    Generator.WriteLine(") + "" 23:59:59.999'"");")
                 Else
                     Generator.Write("				strSql.Append(""")
                     Generator.Write(Where)
@@ -943,7 +946,7 @@ Public Class Template
                     Generator.Write("				strSql.Append(""")
                     Generator.Write(Where)
                     Generator.Write(objColumn1.SqlEncodedColumnNameEscapedCS)
-                    Generator.Write(" >= '"" + StringHandling.MakeSqlServerDate(")
+                    Generator.Write(" >= '"" + StringHandling.MakeSqlServerDateOnly(")
                     Generator.Write(objColumn1.CamelCaseName)
                     Generator.WriteLine(".ToString()) + ""'"");")
                     Where = " AND "
@@ -1313,7 +1316,8 @@ Public Class Template
         If DBReturnObject = "DataSet" Then
             Code.Append("				DataSet ds = db.ExecuteDataSet(SPCommand);" & Environment.NewLine)
         ElseIf DBReturnObject = "DataReader" Then
-            Code.Append("				IDataReader dr = db.ExecuteReader(SPCommand);" & Environment.NewLine)
+            Code.Append("				DataSet SPResult = db.ExecuteDataSet(SPCommand);" & Environment.NewLine)
+            Code.Append("				IDataReader dr = SPResult.Tables.Count != 0 ? SPResult.CreateDataReader() : new DataTable().CreateDataReader();" & Environment.NewLine)
         Else
             Code.Append("				db.ExecuteNonQuery(SPCommand);" & Environment.NewLine)
         End If
