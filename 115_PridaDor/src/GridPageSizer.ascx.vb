@@ -207,7 +207,6 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "if (OptionsList[3] != -1)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "opt4.Text = OptionsList[3].ToString();")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "opt4.CssClass = ""ChosenGridPageSizerOption"";")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "opt4.ToolTip = ""Set grids page size to "" + opt4.Text + "" rows"";")
         ' Visible is only ever set to true here. When there is no fourth size, opt4 keeps
         ' whatever visibility it started with.
@@ -215,6 +214,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (OptionsList[3] == ItemsPerPage)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "opt4.Checked = true;")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "opt4.CssClass = ""ChosenGridPageSizerOption"";")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}" & vbTab & vbTab & vbTab)
         Generator.WriteLine(vbTab & vbTab & "}")
