@@ -37,7 +37,7 @@ Partial Public Class Template
         For Each objCol In objTable.Columns
             ' Upper-casing here lets GetColumnDisplayType compare against "HIDDEN" and "DISPLAY
             ' ONLY" without regard to case.
-            Dim currentSelectString As String = objCol.FindCustomParam("SelectStringTag").ToString.ToUpper
+            Dim currentSelectString As String = objCol.FindCustomParam(SelectStringTag).ToString.ToUpper
 
             ' A fresh extender per column keeps each column's display type, visibility and
             ' required flag separate.
@@ -170,6 +170,7 @@ Partial Public Class Template
                 ElseIf ControlType = "ListBox" Then
                     ReturnVal = "ListBox"
                 ElseIf ControlType = "RadioButton" Then
+                    ReturnVal = "RadioButton"
                 ElseIf ControlType = "TextBox" Then
                     ReturnVal = "TextBox"
                 ElseIf Me.WinFormControlType = "None" Then
