@@ -180,12 +180,12 @@ Partial Public Class Template
 					' Any value that ToString cannot turn into a parseable date, such as an empty
 					' value, lands in the catch. That shows the current date and time with the
 					' CheckBox unchecked, so "no date" survives a load.
-					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + DisplayTypeName(ColumnDisplayType) + ".Value = DateTime.Parse(obj." + PascalCaseName + ".ToString());" + Environment.NewLine
+					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + DisplayTypeName(ColumnDisplayType) + ".SetDate(DateTime.Parse(obj." + PascalCaseName + ".ToString()));" + Environment.NewLine
 					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + DisplayTypeName("CheckBox") + ".Checked = true;" + Environment.NewLine
 					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + "}" + Environment.NewLine
 					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + "catch" + Environment.NewLine
 					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + "{" + Environment.NewLine
-					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + DisplayTypeName(ColumnDisplayType) + ".Value = DateTime.Now;" + Environment.NewLine
+					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + DisplayTypeName(ColumnDisplayType) + ".SetDate(DateTime.Now);" + Environment.NewLine
 					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + DisplayTypeName("CheckBox") + ".Checked = false;" + Environment.NewLine
 					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + "}" + Environment.NewLine
 
@@ -204,7 +204,7 @@ Partial Public Class Template
 				Case "ComboBox"
 					'If the strFixedList = True, populate it from the Fixed List, otherwise, populate it from a LookupTable
 					If strFixedList = "True" Then
-						strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + "Common.PopulateDropDown(ref " & DisplayTypeName(ColumnDisplayType) & ",@" + Chr(34) + strFixedListItems + Chr(34) + "," + Chr(34) + Chr(34) + ");" + Environment.NewLine
+						strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + "Common.PopulateDropDown(ref " & DisplayTypeName(ColumnDisplayType) & ",@" + Chr(34) + strFixedListItems + Chr(34) + ",obj." + PascalCaseName + ");" + Environment.NewLine
 					Else
 						If strParameterColumn <> "" And strParameterCondition <> "" Then	'If there is a ParameterColumn then use it
 							' Unlike initialisation, which passes "", the stored value
@@ -219,7 +219,9 @@ Partial Public Class Template
 				Case "CheckBox"
 					' TrueValue is lower-cased at generation time and the stored value at run
 					' time, so the match ignores case. Example: TrueValue "Y" emits == "y", which
-					' "Y" and "y" both satisfy. Every other stored value unchecks the box.
+					' "Y" and "y" both satisfy. Without a TrueValue/FalseValue pair the save stores
+					' "True"/"False", so "True" is matched. Every other stored value unchecks the box.
+					If strTrueValue = "" Or strFalseValue = "" Then strTrueValue = "True"
 					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + "if (obj." + PascalCaseName + ".ToString().ToLower() == " + Chr(34) + strTrueValue.ToLower + Chr(34) + ")" + Environment.NewLine
 					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + "{" + Environment.NewLine
 					strReturn = strReturn + vbTab + vbTab + vbTab + vbTab + vbTab + vbTab + DisplayTypeName(ColumnDisplayType) + ".Checked = true;" + Environment.NewLine
@@ -377,7 +379,7 @@ Partial Public Class Template
 			If ControlVisble = False Then strCode = strCode + DesignerCodeIndent + "this." + ControlName + ".Visible = false;" + Environment.NewLine
 			' Every generated calendar is wired to the same handler, so the generated form must
 			' declare Calendar_DateChanged.
-			If AddChangeEventHandler = True Then strCode = strCode + DesignerCodeIndent + "this." + ControlName + ".DateChanged += new System.DateRangeEventHandler(this.Calendar_DateChanged);" + Environment.NewLine
+			If AddChangeEventHandler = True Then strCode = strCode + DesignerCodeIndent + "this." + ControlName + ".DateChanged += new System.Windows.Forms.DateRangeEventHandler(this.Calendar_DateChanged);" + Environment.NewLine
 
 			Return strCode
 		End Function
