@@ -629,7 +629,7 @@ Partial Public Class Template
         Generator.WriteLine("				// Validate the record - Exit if errors")
         Generator.Write("				")
         Generator.Write(Generator.Table.PascalCaseName)
-        Generator.WriteLine("Business.Validate(""ConnectionString"", obj, Enums.AddUpdateMode.AddMode);")
+        Generator.WriteLine("Business.Validate(""ConnectionString"", obj, m_AddNewRecord ? Enums.AddUpdateMode.AddMode : Enums.AddUpdateMode.UpdateMode);")
         Generator.WriteLine("				if (obj.ErrorCollection.Count > 0)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					string ErrorMessage = ""Validation failed for the following reason(s):-"" + System.Environment.NewLine;")
