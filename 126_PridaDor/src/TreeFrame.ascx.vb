@@ -94,7 +94,7 @@ Public Class Template
         Generator.WriteLine("         GetExpandedChildren(tn, arlExpanded) ")
         Generator.WriteLine("       End If ")
         Generator.WriteLine("     Next ")
-        Generator.WriteLine("     tvwMenu.Controls.Clear ")
+        Generator.WriteLine("     tvwMenu.Nodes.Clear ")
         ' Only displayed rows of type Menu for the current project and connection are read,
         ' ordered by Seq and then Label.
         Generator.WriteLine("     Dim MenuSQLString As String = ""SELECT * FROM CatMenu WHERE Display=1 AND Type='Menu' AND ProjectName='"" + Settings.ProjectName + ""' AND ConnectionName = '"" + Settings.ConnectionName + ""' ORDER BY Seq, Label"" ")
@@ -118,8 +118,9 @@ Public Class Template
         ' shown.
         Generator.WriteLine("           If Not (dr(""RequiredFields"").ToString = """") Then ")
         Generator.WriteLine("             RequiredFields = dr(""RequiredFields"").ToString.Split("","".ToCharArray) ")
+        Generator.WriteLine("             RequiredFieldsPresent = True ")
         Generator.WriteLine("             For Each RequiredField As String In RequiredFields ")
-        Generator.WriteLine("               RequiredFieldsPresent = (Not (objStateEngine(dr(""ConnectionName"").ToString + ""."" + RequiredField).ToString = """")) ")
+        Generator.WriteLine("               RequiredFieldsPresent = RequiredFieldsPresent AndAlso (Not (objStateEngine(dr(""ConnectionName"").ToString + ""."" + RequiredField).ToString = """")) ")
         Generator.WriteLine("             Next ")
         Generator.WriteLine("             If RequiredFieldsPresent Then ")
         Generator.WriteLine("               AddNode(dr) ")
@@ -174,9 +175,10 @@ Public Class Template
         ' to False. Each schema table adds one child. For example, table "Customer" gives
         ' "Customer Web Service" linking to "CustomerWebServiceFrame.aspx".
         If Generator.ParametersBooleanWithDefault("FrameworkWebServices", False) Then
-            Generator.WriteLine(vbTab & vbTab & vbTab & "tNodeRoot = new TreeNode();")
-            Generator.WriteLine(vbTab & vbTab & vbTab & "tNodeRoot.Text = ""Web Services"";")
-            Generator.WriteLine(vbTab & vbTab & vbTab & "tNodeRoot.NodeData = ""Default.aspx"";")
+            Generator.WriteLine(vbTab & vbTab & vbTab & "Dim tNodeRoot As TreeNode = New TreeNode ")
+            Generator.WriteLine(vbTab & vbTab & vbTab & "Dim tNode As TreeNode ")
+            Generator.WriteLine(vbTab & vbTab & vbTab & "tNodeRoot.Text = ""Web Services"" ")
+            Generator.WriteLine(vbTab & vbTab & vbTab & "tNodeRoot.NodeData = ""Default.aspx"" ")
             For Each tbl As ADOTable In Generator.Tables
                 Generator.WriteLine(vbTab & vbTab & vbTab & "tNode = New TreeNode ")
                 Generator.Write(vbTab & vbTab & vbTab & "tNode.Text = """)
@@ -190,12 +192,15 @@ Public Class Template
             Generator.WriteLine(vbTab & vbTab & vbTab & "tNodeRoot.Expanded = True ")
             Generator.WriteLine(vbTab & vbTab & vbTab & "tvwMenu.Nodes.Add(tNodeRoot)" & vbTab & vbTab & vbTab)
         End If
-        ' A non-empty SNI request value takes precedence and is copied into the SNI field.
-        ' Without one, the SNI value restored by Persister reselects the last node on a
+        ' A non-empty SNI request value takes precedence: a node index selects that node, a
+        ' URL keeps the node matched above, and the selected index is copied into the SNI
+        ' field. Without one, the SNI value restored by Persister reselects the last node on a
         ' request that carries no SNI.
         Generator.WriteLine("     If Not (Request(""SNI"") Is Nothing) AndAlso Not (Request(""SNI"").Length = 0) Then ")
-        Generator.WriteLine("       tvwMenu.SelectedNodeIndex = Request(""SNI"").ToString ")
-        Generator.WriteLine("       ExpandFromRoot(Request(""SNI"").ToString) ")
+        Generator.WriteLine("       If Not (tvwMenu.GetNodeFromIndex(Request(""SNI"").ToString) Is Nothing) Then ")
+        Generator.WriteLine("         tvwMenu.SelectedNodeIndex = Request(""SNI"").ToString ")
+        Generator.WriteLine("       End If ")
+        Generator.WriteLine("       ExpandFromRoot(tvwMenu.SelectedNodeIndex.ToString) ")
         Generator.WriteLine("       SNI = tvwMenu.SelectedNodeIndex.ToString ")
         Generator.WriteLine("     Else ")
         Generator.WriteLine("       If Not (SNI Is Nothing) AndAlso Not (SNI.Length = 0) Then ")
@@ -217,6 +222,7 @@ Public Class Template
         Generator.WriteLine("         tmpId += ""."" ")
         Generator.WriteLine("       Else ")
         Generator.WriteLine("         ' break ")
+        Generator.WriteLine("         Exit For ")
         Generator.WriteLine("       End If ")
         Generator.WriteLine("     Next ")
         Generator.WriteLine("   End Sub ")
@@ -330,8 +336,9 @@ Public Class Template
         Generator.WriteLine("           For Each dr As DataRowView In dv ")
         Generator.WriteLine("             If Not (dr(""RequiredFields"").ToString = """") Then ")
         Generator.WriteLine("               RequiredFields = dr(""RequiredFields"").ToString.Split("","".ToCharArray) ")
+        Generator.WriteLine("               RequiredFieldsPresent = True ")
         Generator.WriteLine("               For Each RequiredField As String In RequiredFields ")
-        Generator.WriteLine("                 RequiredFieldsPresent = (Not (objStateEngine(dr(""ConnectionName"").ToString + ""."" + RequiredField).ToString = """")) ")
+        Generator.WriteLine("                 RequiredFieldsPresent = RequiredFieldsPresent AndAlso (Not (objStateEngine(dr(""ConnectionName"").ToString + ""."" + RequiredField).ToString = """")) ")
         Generator.WriteLine("               Next ")
         Generator.WriteLine("               If RequiredFieldsPresent Then ")
         Generator.WriteLine("                 AddChildNode(dr, ParentNode) ")
