@@ -864,9 +864,9 @@ Public Class Template
 			Generator.WriteLine(vbTab & vbTab & "Public Shared Function RootDirectory() As String")
 			Generator.WriteLine(vbTab & vbTab & vbTab & "Dim _context As HttpContext = HttpContext.Current")
 			' The application path is read from the current request, so this needs a live
-			' HttpContext. A trailing "/" is added before returning.
+			' HttpContext. The returned path always ends with exactly one "/".
 			Generator.WriteLine(vbTab & vbTab & vbTab & "Dim Directory As String = _context.Request.ApplicationPath.ToString")
-			Generator.WriteLine(vbTab & vbTab & vbTab & "Return Directory + ""/""")
+			Generator.WriteLine(vbTab & vbTab & vbTab & "Return Directory.TrimEnd(""/""c) + ""/""")
 			Generator.WriteLine(vbTab & vbTab & "End Function")
 			Generator.WriteLine("")
 			Generator.WriteLine(vbTab & vbTab & "Public Shared ReadOnly Property UserPagesDir() As String")
