@@ -65,6 +65,9 @@ Public Class Template
         Generator.WriteLine("Imports System ")
         Generator.WriteLine("Imports System.Data ")
         Generator.WriteLine("Imports System.Data.OleDb ")
+        If DbPrefix = "SqlCe" Then
+            Generator.WriteLine("Imports System.Data.SqlServerCe")
+        End If
         Generator.WriteLine("Imports System.Collections ")
         Generator.Write("Imports ")
         Generator.Write(Generator.Parameters("Namespace"))
@@ -409,18 +412,18 @@ Public Class Template
         For Each column As ADOColumn In objTable.Columns
 
             strPatternMatchType = column.SimpleBusinessRules.PatternMatchType
-            strRegexPattern = column.SimpleBusinessRules.RegexPattern
-            strFormattedRegexValidationMessage = column.SimpleBusinessRules.FormattedRegexValidationMessage
+            strRegexPattern = Replace(column.SimpleBusinessRules.RegexPattern, """", """""")
+            strFormattedRegexValidationMessage = Replace(column.SimpleBusinessRules.FormattedRegexValidationMessage, """", """""")
             bMandatoryOnAdd = column.SimpleBusinessRules.MandatoryOnAdd
             bMandatoryOnUpdate = column.SimpleBusinessRules.MandatoryOnUpdate
-            strMandatoryFieldValidationMessage = column.SimpleBusinessRules.FormattedMandatoryFieldValidationMessage
+            strMandatoryFieldValidationMessage = Replace(column.SimpleBusinessRules.FormattedMandatoryFieldValidationMessage, """", """""")
 
             bEnabledOnAdd = column.SimpleBusinessRules.EnabledOnAdd
             bEnabledOnUpdate = column.SimpleBusinessRules.EnabledOnUpdate
             bPerformRangeCheck = column.SimpleBusinessRules.PerformRangeCheck
             strLowerValue = column.SimpleBusinessRules.LowerValue
             strUpperValue = column.SimpleBusinessRules.UpperValue
-            strFormattedRangeValidationMessage = column.SimpleBusinessRules.FormattedRangeValidationMessage
+            strFormattedRangeValidationMessage = Replace(column.SimpleBusinessRules.FormattedRangeValidationMessage, """", """""")
 
             strRuleType = column.SimpleBusinessRules.AddSystemValue
             strSystemText = column.SimpleBusinessRules.UpdateSystemValue
