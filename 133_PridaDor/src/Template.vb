@@ -346,6 +346,7 @@ Public Class Template
         Generator.WriteLine("			{")
         Generator.WriteLine("				ExceptionPublisher.PublishEx(ex, true);")
         Generator.WriteLine("			}")
+        Generator.WriteLine("			m_FormDataDirty = false;")
         Generator.WriteLine("		}")
 
         Generator.WriteLine("")
@@ -427,6 +428,7 @@ Public Class Template
         Generator.WriteLine("			{")
         Generator.WriteLine("				ExceptionPublisher.PublishEx(ex, true);")
         Generator.WriteLine("			}")
+        Generator.WriteLine("			m_FormDataDirty = false;")
         Generator.WriteLine("		}")
 
         Generator.WriteLine("")
@@ -794,7 +796,7 @@ Public Class Template
 
         For Each Column In objTable.Columns
             ' Check for selection tags
-            strSelectString = Column.FindCustomParam("SelectStringTag").ToString.ToUpper
+            strSelectString = Column.FindCustomParam(SelectStringTag).ToString.ToUpper
             objColumn = New ColumnExtender(Generator, Column, strSelectString)
 
             DisplayTypeDefinition += objColumn.DisplayTypeDefinitionCS
@@ -905,7 +907,7 @@ Public Class Template
                 ElseIf ControlType = "ListBox" Then
                     strColumnDisplayType = "ListBox"
                 ElseIf ControlType = "RadioButton" Then
-                    'not yet
+                    strColumnDisplayType = "RadioButton"
                 ElseIf ControlType = "TextBox" Then
                     strColumnDisplayType = "TextBox"
                 ElseIf Me.WinFormControlType = "None" Then
@@ -1222,12 +1224,12 @@ Public Class Template
                     strReturnValue &= "					{" & System.Environment.NewLine
                     ' Any failure, including an empty or unparsable value, shows the current time
                     ' and clears the check box so the field reads as unset.
-                    strReturnValue &= "						" & Me.DisplayTypeName(ColumnDisplayType) & ".Value = DateTime.Parse(objDataEntity." & Me.PascalCaseName & ".ToString());" & System.Environment.NewLine
+                    strReturnValue &= "						" & Me.DisplayTypeName(ColumnDisplayType) & ".SetDate(DateTime.Parse(objDataEntity." & Me.PascalCaseName & ".ToString()));" & System.Environment.NewLine
                     strReturnValue &= "						" & Me.DisplayTypeName("CheckBox") & ".Checked = true;" & System.Environment.NewLine
                     strReturnValue &= "					}" & System.Environment.NewLine
                     strReturnValue &= "					catch" & System.Environment.NewLine
                     strReturnValue &= "					{" & System.Environment.NewLine
-                    strReturnValue &= "						" & Me.DisplayTypeName(ColumnDisplayType) & ".Value = DateTime.Now;" & System.Environment.NewLine
+                    strReturnValue &= "						" & Me.DisplayTypeName(ColumnDisplayType) & ".SetDate(DateTime.Now);" & System.Environment.NewLine
                     strReturnValue &= "						" & Me.DisplayTypeName("CheckBox") & ".Checked = false;" & System.Environment.NewLine
                     strReturnValue &= "					}" & System.Environment.NewLine
                 Case "DateTimePicker"
@@ -1243,7 +1245,7 @@ Public Class Template
                     strReturnValue &= "					}" & System.Environment.NewLine
                 Case "ComboBox"
                     If FixedList = "True" Then
-                        strReturnValue &= "					Common.PopulateDropDown(ref " & Me.DisplayTypeName(ColumnDisplayType) & ",@""" & FixedListItems & """,""""" & ");" & System.Environment.NewLine
+                        strReturnValue &= "					Common.PopulateDropDown(ref " & Me.DisplayTypeName(ColumnDisplayType) & ",@""" & FixedListItems & """,objDataEntity." & Me.PascalCaseName & ");" & System.Environment.NewLine
                     Else
                         If ParameterColumn <> "" And ParameterCondition <> "" Then
                             ' Passing the entity's current value lets the lookup list preselect
@@ -1254,8 +1256,9 @@ Public Class Template
                         End If
                     End If
                 Case "CheckBox"
-                    ' The comparison ignores case against the configured TrueValue; anything else
-                    ' leaves the box unchecked.
+                    ' The comparison ignores case against the configured TrueValue, or against True
+                    ' when the value pair is not configured; anything else leaves the box unchecked.
+                    If TrueValue = "" Or FalseValue = "" Then TrueValue = "True"
                     strReturnValue &= "					if (objDataEntity." & Me.PascalCaseName & ".ToString().ToLower() == """ & TrueValue.ToLower & """)" & System.Environment.NewLine
                     strReturnValue &= "					{" & System.Environment.NewLine
                     strReturnValue &= "						" & Me.DisplayTypeName(ColumnDisplayType) & ".Checked = true;" & System.Environment.NewLine
@@ -1318,7 +1321,7 @@ Public Class Template
                 Case "MonthCalendar"
                     strReturnValue += RenderCalendarCS(DisplayTypeName(ColumnDisplayType), CalendarLeftPosition, ControlTop, CalendarLeftWidth, CalendarLeftHeight, "", ControlTabIndex, True, Visible, True)
                     ControlTabIndex += 1
-                    strReturnValue += RenderCheckBoxCS(DisplayTypeName("CheckBox"), DataFieldLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
+                    strReturnValue += RenderCheckBoxCS(DisplayTypeName("CheckBox"), HeaderLabelLeftPosition, ControlTop + HeaderLabelHeight, HeaderLabelWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
                     ' Leaves room below the 155-high calendar.
                     ControlSpacing = 164
                 Case "DateTimePicker"
