@@ -66,8 +66,8 @@ Public Class Template
 
         Generator.WriteLine("")
         Generator.WriteLine("-- change this if you want to use a different userid")
-        ' SQL Server silently truncates longer names assigned to this variable.
-        Generator.WriteLine("DECLARE @UserID VARCHAR(50)")
+        ' The variable is sysname, the type SQL Server uses for login names.
+        Generator.WriteLine("DECLARE @UserID SYSNAME")
         Generator.Write("SET @UserID = '")
         ' Single quotes are doubled so a user such as a'b stays inside the T-SQL literal as
         ' 'a''b'.
