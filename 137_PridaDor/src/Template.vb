@@ -75,7 +75,7 @@ Public Class Template
             ' Defaults to True, so every column is described unless it sets ListSelect to false.
             Dim bSummary As Boolean = col.FindCustomParamBooleanWithDefault("ListSelect", True)
             ' Falls back to the column name when the column has no Description.
-            Dim sDescriptionC As String = Generator.EscapedCS(col.FindCustomParamWithDefault("Description", col.ColumnName))
+            Dim sDescriptionC As String = Generator.EscapedXML(col.FindCustomParamWithDefault("Description", col.ColumnName))
             ' ColumnDisplayType holds an XML fragment. ControlType, LookupTable, LookupColumn and
             ' DateControl are each read from it by element name.
             Dim sControlDisplayTypeString As String = col.FindCustomParam("ColumnDisplayType")
@@ -220,6 +220,9 @@ Public Class Template
         Generator.WriteLine("" & vbTab & "" & vbTab & "" & vbTab & "Use the 'Edit' and 'View' links on each row to edit or view the associated record.")
         Generator.WriteLine("" & vbTab & "" & vbTab & "</td>" + vbTab + vbTab)
         Generator.WriteLine("" & vbTab & "</tr>")
+        Generator.WriteLine("</table>")
+        Generator.WriteLine("    </td>")
+        Generator.WriteLine("  </tr>")
         Generator.WriteLine("</table>")
         Generator.WriteLine("</body>")
         Generator.WriteLine("</html>")
