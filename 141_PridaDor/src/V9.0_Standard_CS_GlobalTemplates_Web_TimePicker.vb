@@ -273,9 +273,8 @@ Public Class Template
         ' A null or empty stored time leaves both drop-downs as they are.
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (mSelectedTime != null && mSelectedTime.Length != 0)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
-        ' Hours must be set before Minutes. Setting Hours rebuilds the hours list, and that
-        ' also clears the minute items. Setting Minutes then refills the minute list before it
-        ' selects a value.
+        ' Hours must be set before Minutes. Setting Hours rebuilds both lists and drops the
+        ' minute selection. Setting Minutes then selects the minute again.
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "this.Hours = DateTime.ParseExact(mSelectedTime,""dd/MM/yyyy HH:mm:ss"", null).Hour;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "this.Minutes = DateTime.ParseExact(mSelectedTime,""dd/MM/yyyy HH:mm:ss"", null).Minute;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
@@ -288,11 +287,12 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & "private void SelectHourValue(DropDownList ddl, int value)")
         Generator.WriteLine(vbTab & vbTab & "{")
         ' The hours list is rebuilt on every call, so the earlier hour selection is discarded
-        ' and the minute items are emptied as well.
+        ' and the minute list is rebuilt without its selection.
         Generator.WriteLine(vbTab & vbTab & vbTab & "PopulateHoursCombo();")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "PopulateMinutesCombo();")
         Generator.WriteLine(vbTab & vbTab & vbTab & "try")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "SelectComboValue(ddl, value.ToString());")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "SelectComboValue(ddl, value.ToString().PadLeft(2,'0'));")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & "catch (Exception ex)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
@@ -316,7 +316,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "// round value to nearest interval")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "MinuteValue = MRound(value,mTimeInterval);")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "SelectComboValue(ddl, MinuteValue.ToString());")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "SelectComboValue(ddl, MinuteValue.ToString().PadLeft(2,'0'));")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & "catch (Exception ex)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
