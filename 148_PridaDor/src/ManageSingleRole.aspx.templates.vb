@@ -104,7 +104,7 @@ Generator.WriteLine("												<itemstyle horizontalalign=""center"" />")
 Generator.WriteLine("												<itemtemplate>")
 ' The tick is read from Roles when the rows are bound, against Settings.CurrentRole, and each
 ' change posts back at once to EnabledChanged.
-Generator.WriteLine("													<asp:checkbox runat=""server"" oncheckedchanged=""EnabledChanged"" autopostback=""true"" checked='<%#Roles.IsUserInRole((string) DataBinder.Eval(Container.DataItem, ""UserName"").ToString(), (string)Settings.CurrentRole)%>' />")
+Generator.WriteLine("													<asp:checkbox runat=""server"" oncheckedchanged=""EnabledChanged"" autopostback=""true"" checked='<%#Roles.IsUserInRole(DataBinder.Eval(Container.DataItem, ""UserName"").ToString(), Convert.ToString(Settings.CurrentRole))%>' />")
 Generator.WriteLine("												</itemtemplate>")
 Generator.WriteLine("											</asp:TemplateField>")
 Generator.WriteLine("                    </columns>")
