@@ -173,13 +173,13 @@ Public Class Template
 		' HashCode
 		Generator.WriteLine("")
 		Generator.WriteLine("   Public Overloads Overrides Function GetHashCode() As Integer ")
-		Generator.WriteLine("     Dim ObjectHashCode As Integer = 0      ")
+		Generator.WriteLine("     Dim ObjectHashCode As Long = 0      ")
 		For Each column In Generator.Table.Columns
 			Generator.Write("		 ObjectHashCode += m")
 			Generator.Write(column.PascalCaseName)
 			Generator.WriteLine(".GetHashCode")
 		Next
-		Generator.WriteLine("     Return ObjectHashCode ")
+		Generator.WriteLine("     Return CInt(ObjectHashCode Mod Integer.MaxValue) ")
 		Generator.WriteLine("   End Function ")
 		' Clone
 		Generator.WriteLine("")
