@@ -197,7 +197,7 @@ Partial Public Class Template
                      If objColumn.IsNumeric Then
                          WhereCommand = WhereCommand & " + CascadeColumnValue"
                      Else
-                         WhereCommand = WhereCommand & " + CascadeColumnValue""'"""
+                         WhereCommand = WhereCommand & " + CascadeColumnValue + ""'"""
                      End If
 
                      FilterCommand = FilterCommand & WhereCommand
@@ -223,9 +223,9 @@ Partial Public Class Template
 
                      If LoadFromQueryString Then
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "// Load the lkb" & objColumn.PascalCaseName & " From The URL QueryString" & Environment.NewLine
-                         FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "if(Request["""" + objColumn.PascalCaseName + """"] != null)" & Environment.NewLine
+                         FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "if(Request[""" & objColumn.PascalCaseName & """] != null)" & Environment.NewLine
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "{" & Environment.NewLine
-                         FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & vbTab & "lkb" & objColumn.PascalCaseName & ".SelectedItem = Request["" + objColumn.PascalCaseName + ""].ToString();" & Environment.NewLine
+                         FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & vbTab & "lkb" & objColumn.PascalCaseName & ".SelectedItem = Request[""" & objColumn.PascalCaseName & """].ToString();" & Environment.NewLine
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "}" & Environment.NewLine
                      ElseIf LoadFromState Then
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "// Load the lkb" & objColumn.PascalCaseName & " From The Session State Engine" & Environment.NewLine
@@ -234,7 +234,7 @@ Partial Public Class Template
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "lkb" & objColumn.PascalCaseName & ".SelectedItem = """";" & Environment.NewLine
                      End If
 
-                     If Me.IsCascadeFromColumn(objColumn.ColumnName) Then
+                     If IsCascadeSourceColumn(Generator, objTable, objColumn.ColumnName) Then
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "lkb" & objColumn.PascalCaseName & ".AutoPostBack = true;"
                      End If
 
@@ -259,19 +259,19 @@ Partial Public Class Template
                      End If
 
                      'now deal with the cascade conditions
-                     FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "if (CascadeColumnValue.Length != 00"")" & Environment.NewLine
+                     FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "if (CascadeColumnValue.Length != 0)" & Environment.NewLine
                      FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "{" & Environment.NewLine
 
-                     FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & vbTab & "lkb" & objColumn.PascalCaseName & ".Filter = """ & FromColumnName + "="""
+                     FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & vbTab & "lkb" & objColumn.PascalCaseName & ".Filter = """ & FromColumnName + "="
 
                      If Not objColumn.IsNumeric Then
                          WhereCommand = WhereCommand & "'"
                      End If
 
                      If objColumn.IsNumeric Then
-                         WhereCommand = WhereCommand & " + CascadeColumnValue"
+                         WhereCommand = WhereCommand & """ + CascadeColumnValue"
                      Else
-                         WhereCommand = WhereCommand & " + CascadeColumnValue""'"""
+                         WhereCommand = WhereCommand & """ + CascadeColumnValue + ""'"""
 
                      End If
                      FilterCommand = FilterCommand & WhereCommand & ";" & Environment.NewLine
@@ -297,9 +297,9 @@ Partial Public Class Template
 
                      If LoadFromQueryString Then
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "// Load the tpb" & objColumn.PascalCaseName & " From The URL QueryString" & Environment.NewLine
-                         FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "if(Request["""" + objColumn.PascalCaseName + """"] != null)" & Environment.NewLine
+                         FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "if(Request[""" & objColumn.PascalCaseName & """] != null)" & Environment.NewLine
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "{" & Environment.NewLine
-                         FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".SelectedItem = Request["""" + objColumn.PascalCaseName + """"].ToString();" & Environment.NewLine
+                         FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".SelectedItem = Request[""" & objColumn.PascalCaseName & """].ToString();" & Environment.NewLine
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "}" & Environment.NewLine
                      ElseIf LoadFromState Then
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "// Load the tpb" & objColumn.PascalCaseName & " From The Session State Engine" & Environment.NewLine
@@ -308,7 +308,7 @@ Partial Public Class Template
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".SelectedItem = """";" & Environment.NewLine
                      End If
 
-                     If Me.IsCascadeFromColumn(objColumn.ColumnName) Then
+                     If IsCascadeSourceColumn(Generator, objTable, objColumn.ColumnName) Then
                          FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".AutoPostBack = true;"
                      End If
 
@@ -322,19 +322,19 @@ Partial Public Class Template
                      FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".ChildColumn = """ & ChildColumn & """;" & Environment.NewLine
 
                      'now deal with the cascade conditions
-                     FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "if (CascadeColumnValue.Length != 00"")" & Environment.NewLine
+                     FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "if (CascadeColumnValue.Length != 0)" & Environment.NewLine
                      FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & "{" & Environment.NewLine
 
-                     FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".Filter = """ & FromColumnName + "="""
+                     FilterCommand = FilterCommand & vbTab & vbTab & vbTab & vbTab & vbTab & "tpb" & objColumn.PascalCaseName & ".Filter = """ & FromColumnName + "="
 
                      If Not objColumn.IsNumeric Then
                          WhereCommand = WhereCommand & "'"
                      End If
 
                      If objColumn.IsNumeric Then
-                         WhereCommand = WhereCommand & " + CascadeColumnValue"
+                         WhereCommand = WhereCommand & """ + CascadeColumnValue"
                      Else
-                         WhereCommand = WhereCommand & " + CascadeColumnValue""'"""
+                         WhereCommand = WhereCommand & """ + CascadeColumnValue + ""'"""
 
                      End If
                      FilterCommand = FilterCommand & WhereCommand & ";" & Environment.NewLine
@@ -350,6 +350,16 @@ Partial Public Class Template
                  CascadeItemsArray.Add(New CascadeItem(FromColumnName, ToColumnName, FilterCommand))
              Next
          End Sub
+
+         Private Function IsCascadeSourceColumn(ByRef Generator As sho.SchemaGenerator, ByVal objTable As ADOTable, ByVal ColumnName As String) As Boolean
+             Dim objOther As ADOColumn
+             For Each objOther In objTable.Columns
+                 If Generator.GetXMLElement(objOther.FindCustomParamWithDefault("ColumnDisplayType", ""), "CascadeColumn").ToUpper() = ColumnName.ToUpper() Then
+                     Return True
+                 End If
+             Next
+             Return False
+         End Function
 
 #End Region
 
