@@ -151,9 +151,9 @@ Generator.WriteLine("												<asp:view runat=""server"" id=""view2"">")
 Generator.WriteLine("												<asp:label runat=""server"" id=""AddToRole"" text=""Select a user by clicking 'Edit Roles'""/><br/>")
 Generator.WriteLine("												<asp:repeater runat=""server"" id=""CheckBoxRepeater"">")
 Generator.WriteLine("												<itemtemplate>")
-' The (bool) cast is C# syntax. Binding expressions compile in the page language, so this line
-' compiles only when PageLanguage is C#.
-Generator.WriteLine("												<asp:checkBox runat=""server"" id=""CheckBox1"" autopostback=""true"" oncheckedchanged=""RoleMembershipChanged"" text='<%# Container.DataItem.ToString()%>' checked='<%# (bool)Roles.IsUserInRole(Settings.CurrentUser, Container.DataItem.ToString()) %>'/>")
+' Binding expressions compile in the page language, so this expression uses no language-specific
+' syntax and compiles for either PageLanguage.
+Generator.WriteLine("												<asp:checkBox runat=""server"" id=""CheckBox1"" autopostback=""true"" oncheckedchanged=""RoleMembershipChanged"" text='<%# Container.DataItem.ToString()%>' checked='<%# Roles.IsUserInRole(Settings.CurrentUser, Container.DataItem.ToString()) %>'/>")
 Generator.WriteLine("												<br/>")
 Generator.WriteLine("												</itemtemplate>")
 Generator.WriteLine("												</asp:repeater>")
