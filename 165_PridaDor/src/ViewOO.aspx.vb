@@ -277,7 +277,7 @@ Partial Public Class Template
         Generator.WriteLine("")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "// Check if any existing key values were passed in")
         isFirst = True
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if(")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if(" & If(HasTabChildren, "true || (", ""))
         For Each PKColumn As ADOColumn In Generator.Table.PKColumns
             If isFirst Then
                 Generator.Write(vbTab & vbTab & vbTab & vbTab & "Request[""")
@@ -290,7 +290,7 @@ Partial Public Class Template
                 Generator.WriteLine("""] != null")
             End If
         Next
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & ")")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & If(HasTabChildren, "))", ")"))
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         If HasConcurrencyChecking Then
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "// setup viewstate entries for each grid" & vbTab)
@@ -299,7 +299,9 @@ Partial Public Class Template
                     Dim GridName As String = ChildRelation.PascalCaseFKTableName & ChildRelation.RelationshipTableSequenceFormatted
                     Generator.WriteLine(vbTab & vbTab)
                     Dim RelationshipSelect As String = ChildRelation.FindCustomParam("SelectRelationship")
-                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
+                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipSelect", "True") = "True" And ChildRelation.FKTable.PKColumns.Count > 0 _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildCollection", "True") = "True" _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
                         Generator.Write("          SetupGridViewState(grd")
                         Generator.Write(GridName)
                         Generator.WriteLine(");")
@@ -376,9 +378,9 @@ Partial Public Class Template
                 Generator.Write(vbTab & vbTab & vbTab & vbTab & vbTab & "PrintViewURL += """)
                 Generator.Write(Separator)
                 Generator.Write(PKColumn.PascalCaseName)
-                Generator.Write("="" + StringHandling.EncodeUrl(Request[""")
+                Generator.Write("="" + StringHandling.EncodeUrl(txtOriginalValue")
                 Generator.Write(PKColumn.PascalCaseName)
-                Generator.WriteLine("""].ToString());")
+                Generator.WriteLine(".Text);")
                 Separator = "&"
             Next
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "_txtPrintViewURL.Text = PrintViewURL;")
@@ -698,7 +700,9 @@ Partial Public Class Template
                 If TableExists(ChildRelation.FKTableName, Generator.Tables) Then
                     Dim GridName As String = ChildRelation.PascalCaseFKTableName & ChildRelation.RelationshipTableSequenceFormatted
                     Dim RelationshipSelect As String = ChildRelation.FindCustomParam("SelectRelationship")
-                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
+                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipSelect", "True") = "True" And ChildRelation.FKTable.PKColumns.Count > 0 _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildCollection", "True") = "True" _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
                         Generator.Write(vbTab & vbTab & vbTab & vbTab & vbTab & "case ""grd")
                         Generator.Write(GridName)
                         Generator.WriteLine(""":")
@@ -753,7 +757,7 @@ Partial Public Class Template
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "// bind the data")
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "gridName.DataBind();")
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
-            Generator.Write(Generator.CodePreservationRegion("ApplyMetaDataEnd"))
+            Generator.Write(Generator.CodePreservationRegion("BindGridEnd"))
             Generator.WriteLine("")
             Generator.WriteLine(vbTab & vbTab & vbTab & "}")
             Generator.WriteLine(vbTab & vbTab & vbTab & "catch (Exception ex)")
@@ -784,7 +788,9 @@ Partial Public Class Template
                 If TableExists(ChildRelation.FKTableName, Generator.Tables) Then
                     Dim GridName As String = ChildRelation.PascalCaseFKTableName & ChildRelation.RelationshipTableSequenceFormatted
                     Dim RelationshipSelect As String = ChildRelation.FindCustomParam("SelectRelationship")
-                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
+                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipSelect", "True") = "True" And ChildRelation.FKTable.PKColumns.Count > 0 _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildCollection", "True") = "True" _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
                         Generator.Write(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "case ""grd")
                         Generator.Write(GridName)
                         Generator.WriteLine(""":")
@@ -826,7 +832,9 @@ Partial Public Class Template
                 If TableExists(ChildRelation.FKTableName, Generator.Tables) Then
                     Dim GridName As String = ChildRelation.PascalCaseFKTableName & ChildRelation.RelationshipTableSequenceFormatted
                     Dim RelationshipSelect As String = ChildRelation.FindCustomParam("SelectRelationship")
-                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
+                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipSelect", "True") = "True" And ChildRelation.FKTable.PKColumns.Count > 0 _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildCollection", "True") = "True" _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
                         Generator.Write(vbTab & vbTab & vbTab & vbTab & vbTab & "case ""grd")
                         Generator.Write(GridName)
                         Generator.WriteLine(""":")
@@ -867,7 +875,9 @@ Partial Public Class Template
                 If TableExists(ChildRelation.FKTableName, Generator.Tables) Then
                     Dim GridName As String = ChildRelation.PascalCaseFKTableName & ChildRelation.RelationshipTableSequenceFormatted
                     Dim RelationshipSelect As String = ChildRelation.FindCustomParam("SelectRelationship")
-                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
+                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipSelect", "True") = "True" And ChildRelation.FKTable.PKColumns.Count > 0 _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildCollection", "True") = "True" _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
                         Generator.Write(vbTab & vbTab & vbTab & vbTab & "case ""grd")
                         Generator.Write(GridName)
                         Generator.WriteLine(""":")
@@ -916,7 +926,9 @@ Partial Public Class Template
                 If TableExists(ChildRelation.FKTableName, Generator.Tables) Then
                     Dim GridName As String = ChildRelation.PascalCaseFKTableName & ChildRelation.RelationshipTableSequenceFormatted
                     Dim RelationshipSelect As String = ChildRelation.FindCustomParam("SelectRelationship")
-                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
+                    If Generator.GetXMLElement(RelationshipSelect, "RelationshipSelect", "True") = "True" And ChildRelation.FKTable.PKColumns.Count > 0 _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildCollection", "True") = "True" _
+                     AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
                         Generator.WriteLine(vbTab & vbTab & "/// <summary>")
                         Generator.WriteLine(vbTab & vbTab & "/// Fires when grid is databound")
                         Generator.WriteLine(vbTab & vbTab & "/// </summary>")
@@ -950,7 +962,7 @@ Partial Public Class Template
                                 NumberOfLookups = NumberOfLookups + 1
                             End If
                         Next
-                        If NumberOfLookups > 0 Then
+                        If ChildRelation.FKTable.Columns.Count > 0 Then
                             For Each GridColumn As ADOColumn In ChildRelation.FKTable.Columns
                                 Dim ColumnDisplayType As String = GridColumn.FindCustomParam("ColumnDisplayType")
                                 Dim ControlType As String = Generator.GetXMLElement(ColumnDisplayType, "ControlType")
@@ -1072,14 +1084,17 @@ Partial Public Class Template
                                     ElseIf DisplayFormat <> "N/A" And DisplayFormat <> "" Or UseDBMetaData Then
                                         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "// format values appropriately")
                                         Generator.Write(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "if (e.Item.FindControl(""lblR")
+                                        Generator.Write(GridName)
                                         Generator.Write(GridColumn.PascalCaseName)
                                         Generator.Write(""") != null && e.Item.FindControl(""lblR")
+                                        Generator.Write(GridName)
                                         Generator.Write(GridColumn.PascalCaseName)
                                         Generator.WriteLine(""") is Label)")
                                         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "{")
                                         Generator.Write(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "System.Web.UI.WebControls.Label lblR")
                                         Generator.Write(GridColumn.PascalCaseName)
                                         Generator.Write(" = ((Label) e.Item.FindControl(""lblR")
+                                        Generator.Write(GridName)
                                         Generator.Write(GridColumn.PascalCaseName)
                                         Generator.WriteLine("""));")
                                         Generator.Write(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "lblR")
@@ -1483,7 +1498,7 @@ Partial Public Class Template
                                 Generator.Write(vbTab & vbTab & vbTab & vbTab & "lbl")
                                 Generator.Write(Column.PascalCaseName)
                                 Generator.Write(".Text = StringHandling.FormatString(PageMetaData.GetItemAttribute(""DisplayFormat"", """)
-                                Generator.Write(Column.PascalCaseName)
+                                Generator.Write(Generator.EscapedCS(Column.ColumnName))
                                 Generator.Write(""",""")
                                 Generator.Write(CStr(DisplayFormat))
                                 Generator.Write("""), obj.")
@@ -1708,7 +1723,7 @@ Partial Public Class Template
                             Generator.Write(vbTab & vbTab & vbTab & vbTab & "lbl")
                             Generator.Write(Column.PascalCaseName)
                             Generator.Write(".Text = StringHandling.FormatString(PageMetaData.GetItemAttribute(""DisplayFormat"", """)
-                            Generator.Write(Column.PascalCaseName)
+                            Generator.Write(Generator.EscapedCS(Column.ColumnName))
                             Generator.Write(""",""")
                             Generator.Write(CStr(DisplayFormat))
                             Generator.Write("""), TypeConversion.ConvertToString(obj.")
@@ -1739,7 +1754,9 @@ Partial Public Class Template
                     If TableExists(ChildRelation.FKTableName, Generator.Tables) Then
                         Dim GridName As String = ChildRelation.PascalCaseFKTableName & ChildRelation.RelationshipTableSequenceFormatted
                         Dim RelationshipSelect As String = ChildRelation.FindCustomParam("SelectRelationship")
-                        If Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
+                        If Generator.GetXMLElement(RelationshipSelect, "RelationshipSelect", "True") = "True" And ChildRelation.FKTable.PKColumns.Count > 0 _
+                         AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildCollection", "True") = "True" _
+                         AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
                             If isFirst Then
                                 Generator.Write(vbTab & vbTab & vbTab & vbTab & "BindGrid(grd")
                                 Generator.Write(GridName)
