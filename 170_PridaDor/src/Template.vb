@@ -584,7 +584,7 @@ Public Sub ProcessDisplayColumns(ByRef Generator As PelnoBex.SchemaHandler.Schem
 	For Each Column In objTable.Columns
 		' Upper-casing here is what lets ColumnExtender compare against HIDDEN and DISPLAY ONLY no
 		' matter how the setting was typed.
-		columnSelectString = Column.FindCustomParam("SelectStringTag").ToString.ToUpper
+		columnSelectString = Column.FindCustomParam(SelectStringTag).ToString.ToUpper
 
 		' Create a ColumnExtender class
 		ColumnExtend = New ColumnExtender(Generator, Column, columnSelectString)
@@ -745,6 +745,7 @@ Public Class ColumnExtender
 		ElseIf controlType = "ListBox" Then
 			ColumnDisplayType = "ListBox"
 		ElseIf controlType = "RadioButton" Then
+			ColumnDisplayType = "RadioButton"
 		ElseIf controlType = "TextBox" Then
 			ColumnDisplayType = "TextBox"
 		ElseIf WinFormControlType = "None" Then
@@ -1069,12 +1070,12 @@ Public Class ColumnExtender
 			Case "MonthCalendar"
 				ReturnString = ReturnString & "					try" & System.Environment.NewLine
 				ReturnString = ReturnString & "					{" & System.Environment.NewLine
-				ReturnString = ReturnString & "						" & DisplayTypeName(ColumnDisplayType) & ".Value = DateTime.Parse(objDataEntity." & PascalCaseName & ".ToString());" & System.Environment.NewLine
+				ReturnString = ReturnString & "						" & DisplayTypeName(ColumnDisplayType) & ".SetDate(DateTime.Parse(objDataEntity." & PascalCaseName & ".ToString()));" & System.Environment.NewLine
 				ReturnString = ReturnString & "						" & DisplayTypeName("CheckBox") & ".Checked = true;" & System.Environment.NewLine
 				ReturnString = ReturnString & "					}" & System.Environment.NewLine
 				ReturnString = ReturnString & "					catch" & System.Environment.NewLine
 				ReturnString = ReturnString & "					{" & System.Environment.NewLine
-				ReturnString = ReturnString & "						" & DisplayTypeName(ColumnDisplayType) & ".Value = DateTime.Now;" & System.Environment.NewLine
+				ReturnString = ReturnString & "						" & DisplayTypeName(ColumnDisplayType) & ".SetDate(DateTime.Now);" & System.Environment.NewLine
 				ReturnString = ReturnString & "						" & DisplayTypeName("CheckBox") & ".Checked = false;" & System.Environment.NewLine
 				ReturnString = ReturnString & "					}" & System.Environment.NewLine
 			Case "DateTimePicker"
@@ -1090,7 +1091,7 @@ Public Class ColumnExtender
 				ReturnString = ReturnString & "					}" & System.Environment.NewLine
 			Case "ComboBox"
 				If fixedList = "True" Then
-					ReturnString = ReturnString & "					Common.PopulateDropDown(ref " & DisplayTypeName(ColumnDisplayType) & ",@""" & fixedListItems & ""","""");" & System.Environment.NewLine
+					ReturnString = ReturnString & "					Common.PopulateDropDown(ref " & DisplayTypeName(ColumnDisplayType) & ",@""" & fixedListItems & """,objDataEntity." & PascalCaseName & ");" & System.Environment.NewLine
 				Else
 					' Same lookup and filter rule as in InitializeDisplayFieldsCS, with
 					' objDataEntity's value in place of the empty text.
@@ -1104,6 +1105,7 @@ Public Class ColumnExtender
 			Case "CheckBox"
 				' Both sides are lower-cased, so matching TrueValue ignores case. Any other stored
 				' value leaves the box unchecked.
+				If (TrueValue = "") Or (FalseValue = "") Then TrueValue = "True"
 				ReturnString = ReturnString & "					if (objDataEntity." & PascalCaseName & ".ToString().ToLower() == """ & TrueValue.ToLower & """)" & System.Environment.NewLine
 				ReturnString = ReturnString & "					{" & System.Environment.NewLine
 				ReturnString = ReturnString & "						" & DisplayTypeName(ColumnDisplayType) & ".Checked = true;" & System.Environment.NewLine
@@ -1166,9 +1168,9 @@ Public Class ColumnExtender
 			Case "MonthCalendar"
 				ReturnString = ReturnString & RenderCalendarCS(DisplayTypeName(ColumnDisplayType), CalendarLeftPosition, ControlTop, CalendarLeftWidth, CalendarLeftHeight, "", ControlTabIndex, True, Visible, True)
 				ControlTabIndex = ControlTabIndex + 1
-				ReturnString = ReturnString & RenderCheckBoxCS(DisplayTypeName("CheckBox"), CalendarLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
-				' 164 is the calendar height of 155 plus 9 px. The companion CheckBox shares the
-				' calendar's top-left position and gets the next tab index.
+				ReturnString = ReturnString & RenderCheckBoxCS(DisplayTypeName("CheckBox"), HeaderLabelLeftPosition, ControlTop + HeaderLabelHeight, HeaderLabelWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
+				' 164 is the calendar height of 155 plus 9 px. The companion CheckBox sits below the
+				' header label, clear of the calendar, and gets the next tab index.
 				StandardHeightDelta = 164
 			Case "DateTimePicker"
 				ReturnString = ReturnString & RenderDateTimePickerCS(DisplayTypeName(ColumnDisplayType), DataFieldLeftPosition, ControlTop, DataFieldWidth, DataFieldHeight, "", ControlTabIndex, True, Visible, True)
@@ -1236,7 +1238,7 @@ Public Class ColumnExtender
 			' ListBox_SelectedIndexChanged, TextBox_TextChanged) must exist in the form's own
 			' code. One handler serves every control of its kind, so it can only tell them apart
 			' through the sender.
-			StringToReturn = StringToReturn & DesignerCodeIndent & "this." & ControlName & ".DateChanged += new System.DateRangeEventHandler(this.Calendar_DateChanged);" & System.Environment.NewLine
+			StringToReturn = StringToReturn & DesignerCodeIndent & "this." & ControlName & ".DateChanged += new System.Windows.Forms.DateRangeEventHandler(this.Calendar_DateChanged);" & System.Environment.NewLine
 		End If
 
 		RenderCalendarCS = StringToReturn
