@@ -123,8 +123,8 @@ Public Class Template
 		Generator.WriteLine("")
 		Generator.WriteLine("   Private Sub PopulateHoursCombo() ")
 		Generator.WriteLine("     cboHours.Items.Clear ")
-		' Clearing the minute list here means setting Hours leaves the minute list empty until
-		' PopulateMinutesCombo runs again.
+		' Clearing the minute list here means it stays empty until PopulateMinutesCombo runs
+		' again.
 		Generator.WriteLine("     cboMinutes.Items.Clear ")
 		Generator.WriteLine("     Dim hour As Integer = 0 ")
 		Generator.WriteLine("     While hour < 24 ")
@@ -165,8 +165,8 @@ Public Class Template
 		Generator.WriteLine("   Private Sub SelectTimeValue() ")
 		Generator.WriteLine("     Try ")
 		Generator.WriteLine("       If Not (mSelectedTime Is Nothing) AndAlso Not (mSelectedTime.Length = 0) Then ")
-		' Hours must be set before Minutes: setting Hours empties the minute list, and setting
-		' Minutes rebuilds it.
+		' Hours must be set before Minutes: setting Hours rebuilds the minute list and drops its
+		' selection, and setting Minutes selects it again.
 		Generator.WriteLine("         Me.Hours = DateTime.ParseExact(mSelectedTime, ""dd/MM/yyyy HH:mm:ss"", Nothing).Hour ")
 		Generator.WriteLine("         Me.Minutes = DateTime.ParseExact(mSelectedTime, ""dd/MM/yyyy HH:mm:ss"", Nothing).Minute ")
 		Generator.WriteLine("       End If ")
@@ -178,6 +178,7 @@ Public Class Template
 		' Rebuilding clears any previous selection. An hour outside 0 to 23 leaves nothing
 		' selected.
 		Generator.WriteLine("     PopulateHoursCombo ")
+		Generator.WriteLine("     PopulateMinutesCombo ")
 		Generator.WriteLine("     Try ")
 		Generator.WriteLine("       SelectComboValue(ddl, value.ToString.PadLeft(2, ""0""C)) ")
 		Generator.WriteLine("     Catch ex As Exception ")
