@@ -121,8 +121,8 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         ' A missing tag clears the box, because GetValueFromXML returns "" when the tag is not
         ' found.
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "txtRegexPattern.Text = GetValueFromXML(value, ""RegexPattern"");")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "txtRegexValidationMessage.Text = GetValueFromXML(value, ""RegexValidationMessage"");")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "txtRegexPattern.Text = GetValueFromXML(value, ""RegexPattern"").Replace(""&lt;"", ""<"").Replace(""&gt;"", "">"");")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "txtRegexValidationMessage.Text = GetValueFromXML(value, ""RegexValidationMessage"").Replace(""&lt;"", ""<"").Replace(""&gt;"", "">"");")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & "}")
         Generator.WriteLine("")
