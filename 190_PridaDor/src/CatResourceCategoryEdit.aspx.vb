@@ -169,7 +169,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "if (objResource.ResourceText.Length != 0)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "{")
         ' For example, name "Printer" with text "Floor 2" shows as "Printer [Floor 2]".
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "lblResourceName.Text += "" ["" + objResource.ResourceText + ""]"";")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "lblResourceName.Text += "" ["" + HttpUtility.HtmlEncode(objResource.ResourceText) + ""]"";")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "LoadCategories(txtOriginalValueResourceTypeId.Text, txtOriginalValueResourceId.Text);")
@@ -240,9 +240,13 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & "void cmdManageResourceType_Click(object sender, EventArgs e)")
         Generator.WriteLine(vbTab & vbTab & "{")
         ' Saves first. cmdUpdate_Click only redirects when cmdUpdate itself was clicked, so
-        ' the redirect that follows here is the one that runs.
+        ' the redirect that follows here is the one that runs, unless the save set an error.
+        Generator.WriteLine(vbTab & vbTab & vbTab & "lblSystemError.Text = """";")
         Generator.WriteLine(vbTab & vbTab & vbTab & "cmdUpdate_Click(sender, e);")
-        Generator.WriteLine(vbTab & vbTab & vbTab & "Response.Redirect(""CatResourceTypeEdit.aspx?ResourceTypeID="" + txtOriginalValueResourceTypeId.Text);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "if (lblSystemError.Text.Length == 0)")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "{")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "Response.Redirect(""CatResourceTypeEdit.aspx?ResourceTypeID="" + txtOriginalValueResourceTypeId.Text);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab)
         Generator.WriteLine(vbTab & vbTab & "/// <summary>")
