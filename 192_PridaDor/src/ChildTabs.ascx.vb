@@ -233,10 +233,10 @@ Public Class Template
         ' The tab-disabling scan above is the same as in CreateTabs and must also come before
         ' any CreateTab call.
         Generator.WriteLine("     Dim outerloop As Integer = 0 ")
-        ' `/` is floating-point division, so the bound is not truncated. With 7 grids and 5
-        ' per row, 7 / 5 = 1.4, so rows 0 and 1 are built. TabNumberPerRow is expected to be
+        ' A row is built while its first index is below the grid count. With 7 grids and 5
+        ' per row, rows 0 and 1 are built. TabNumberPerRow is expected to be
         ' above zero.
-        Generator.WriteLine("     While outerloop <= (mGrids.Count / mTabNumberPerRow) ")
+        Generator.WriteLine("     While (outerloop * mTabNumberPerRow) < mGrids.Count ")
         Generator.WriteLine("       strTabContents.Append("""" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & ""<tr>"" & Microsoft.VisualBasic.Chr(10) & """") ")
         Generator.WriteLine("       Dim x1 As Integer = 0 ")
         Generator.WriteLine("       While x1 < mTabNumberPerRow ")
@@ -350,7 +350,7 @@ Public Class Template
         Generator.WriteLine("       tab.Append("" background='"" + Settings.GetImageDirForUserControl + ""/Tab"" + Settings.TabStyle.ToString + ""-"" + Settings.TabColorScheme.ToString + ""_Right.gif' width='36' height='19'"") ")
         Generator.WriteLine("     End If ")
         Generator.WriteLine("     tab.Append(""></td>"" & Microsoft.VisualBasic.Chr(10) & """") ")
-        Generator.WriteLine("     tab.Append("""" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & ""<td width=""""5""""></td>"" & Microsoft.VisualBasic.Chr(10) & ""</tr>"" & Microsoft.VisualBasic.Chr(10) & """") ")
+        Generator.WriteLine("     tab.Append("""" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & """" & Microsoft.VisualBasic.Chr(9) & ""<td width=""""5""""></td>"" & Microsoft.VisualBasic.Chr(10) & """") ")
         Generator.WriteLine("     tab.Append(""</tr>"" & Microsoft.VisualBasic.Chr(10) & ""</table>"" & Microsoft.VisualBasic.Chr(10) & """") ")
         Generator.WriteLine("     tab.Append(""</td>"" & Microsoft.VisualBasic.Chr(10) & """") ")
         ' As with the loop counters, the Math.Min result is discarded and tabCount goes up by
