@@ -40,7 +40,7 @@ Generator.WriteLine(" 		      var ColumnList = document.getElementById('<% =Disp
 Generator.WriteLine(" 		      var Description = """";")
 Generator.WriteLine(" 		      if (ColumnList != null)")
 Generator.WriteLine(" 		      {")
-Generator.WriteLine("		        if (ColumnList.value.Length != 0)")
+Generator.WriteLine("		        if (ColumnList.value.length != 0)")
 Generator.WriteLine("		        {")
 Generator.WriteLine("		          var DisplayFields = ColumnList.value.split("","");		        ")
 Generator.WriteLine("		          for (var i=0; i<DisplayFields.length;i++)")
