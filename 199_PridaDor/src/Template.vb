@@ -125,6 +125,7 @@ Public Class Template
                     Generator.WriteLine("")
                     Generator.WriteLine("" & vbTab & "SET NOCOUNT ON")
                     Generator.WriteLine("")
+                    Generator.WriteLine("" & vbTab & "DECLARE @Err int")
                     Generator.Write("" & vbTab & "DELETE FROM ")
                     Generator.Write(objTable.SqlEncodedFullTableName)
                     Generator.WriteLine("")
@@ -141,9 +142,10 @@ Public Class Template
                         Generator.WriteLine("")
                         strWhere = " AND "
                     Next
+                    Generator.WriteLine("" & vbTab & "SELECT @Err = @@ERROR")
                     Generator.WriteLine("")
                     Generator.WriteLine("" & vbTab & "SET NOCOUNT OFF")
-                    Generator.WriteLine("" & vbTab & "RETURN (@@ERROR)")
+                    Generator.WriteLine("" & vbTab & "RETURN (@Err)")
                     Generator.WriteLine("")
                     Generator.WriteLine("GO")
                 End If
@@ -187,6 +189,7 @@ Public Class Template
                     Generator.WriteLine("")
                     Generator.WriteLine("" & vbTab & "SET NOCOUNT ON")
                     Generator.WriteLine("")
+                    Generator.WriteLine("" & vbTab & "DECLARE @Err int")
                     Generator.Write("" & vbTab & "INSERT INTO ")
                     Generator.Write(objTable.SqlEncodedFullTableName)
                     Generator.WriteLine("")
@@ -217,6 +220,7 @@ Public Class Template
                         End If
                     Next
                     Generator.WriteLine("" & vbTab & vbTab & ")")
+                    Generator.WriteLine("" & vbTab & "SELECT @Err = @@ERROR")
                     ' The identity value goes into the parameter that StoredProcParamList declares
                     ' as OUTPUT for Insert, because it adds autoincrement columns even when they
                     ' are not updatable.
@@ -225,12 +229,12 @@ Public Class Template
                             If objColumn3.IsAutoIncrement Then
                                 Generator.Write("" & vbTab & "SELECT @")
                                 Generator.Write(objColumn3.PascalCaseName)
-                                Generator.WriteLine(" = @@IDENTITY")
+                                Generator.WriteLine(" = SCOPE_IDENTITY()")
                             End If
                         Next
                     End If
                     Generator.WriteLine("" & vbTab & "SET NOCOUNT OFF")
-                    Generator.WriteLine("" & vbTab & "RETURN (@@ERROR)")
+                    Generator.WriteLine("" & vbTab & "RETURN (@Err)")
                     Generator.WriteLine("")
                     Generator.WriteLine("GO")
                 End If
@@ -274,6 +278,7 @@ Public Class Template
                     Generator.WriteLine("")
                     Generator.WriteLine("" & vbTab & "SET NOCOUNT ON")
                     Generator.WriteLine("")
+                    Generator.WriteLine("" & vbTab & "DECLARE @Err int")
                     Generator.WriteLine("" & vbTab & "SELECT")
                     ' The select list has no parentheses, so the separator starts empty rather
                     ' than "(". All columns are returned, not only updatable ones.
@@ -298,9 +303,10 @@ Public Class Template
                         Generator.WriteLine("")
                         strWhere = " AND "
                     Next
+                    Generator.WriteLine("" & vbTab & "SELECT @Err = @@ERROR")
                     Generator.WriteLine("")
                     Generator.WriteLine("" & vbTab & "SET NOCOUNT OFF")
-                    Generator.WriteLine("" & vbTab & "RETURN (@@ERROR)")
+                    Generator.WriteLine("" & vbTab & "RETURN (@Err)")
                     Generator.WriteLine("")
                     Generator.WriteLine("GO")
                 End If
@@ -344,6 +350,7 @@ Public Class Template
                     Generator.WriteLine("")
                     Generator.WriteLine("" & vbTab & "SET NOCOUNT ON")
                     Generator.WriteLine("")
+                    Generator.WriteLine("" & vbTab & "DECLARE @Err int")
                     Generator.Write("" & vbTab & "UPDATE ")
                     Generator.Write(objTable.SqlEncodedFullTableName)
                     Generator.WriteLine("")
@@ -373,9 +380,10 @@ Public Class Template
                         Generator.WriteLine("")
                         strWhere = " AND "
                     Next
+                    Generator.WriteLine("" & vbTab & "SELECT @Err = @@ERROR")
                     Generator.WriteLine("")
                     Generator.WriteLine("" & vbTab & "SET NOCOUNT OFF")
-                    Generator.WriteLine("" & vbTab & "RETURN (@@ERROR)")
+                    Generator.WriteLine("" & vbTab & "RETURN (@Err)")
                     Generator.WriteLine("")
                     Generator.WriteLine("GO")
                 End If
