@@ -17,15 +17,25 @@ Public Class Template
         Generator.WriteLine("' set of attributes. Change these attribute values to modify the information")
         Generator.WriteLine("' associated with an assembly.")
         Generator.WriteLine("'")
-        ' The <%= %> markers sit inside the string literals, so this method writes them out as
-        ' text rather than evaluating them. Only the namespace on the key file line is
-        ' resolved here.
-        Generator.WriteLine("<assembly: AssemblyTitle(""<%=Generator.Parameters(""SystemDescription"")%>"")>")
-        Generator.WriteLine("<assembly: AssemblyDescription(""<%=Generator.Parameters(""SystemDescription"")%>"")>")
+        ' The title, description, company, product and copyright take their values from the
+        ' generator parameters and the current year, each line built from several calls like
+        ' the key file line below.
+        Generator.Write("<assembly: AssemblyTitle(""")
+        Generator.Write(Generator.Parameters("SystemDescription"))
+        Generator.WriteLine(""")>")
+        Generator.Write("<assembly: AssemblyDescription(""")
+        Generator.Write(Generator.Parameters("SystemDescription"))
+        Generator.WriteLine(""")>")
         Generator.WriteLine("<assembly: AssemblyConfiguration("""")>")
-        Generator.WriteLine("<assembly: AssemblyCompany(""<%=Generator.Parameters(""CompanyName"")%>"")>")
-        Generator.WriteLine("<assembly: AssemblyProduct(""<%=Generator.Parameters(""SystemDescription"")%>"")>")
-        Generator.WriteLine("<assembly: AssemblyCopyright(""Copyright (C) <%=System.DateTime.Now.Year.ToString()%> <%=Generator.Parameters(""CompanyName"")%>"")>")
+        Generator.Write("<assembly: AssemblyCompany(""")
+        Generator.Write(Generator.Parameters("CompanyName"))
+        Generator.WriteLine(""")>")
+        Generator.Write("<assembly: AssemblyProduct(""")
+        Generator.Write(Generator.Parameters("SystemDescription"))
+        Generator.WriteLine(""")>")
+        Generator.Write("<assembly: AssemblyCopyright(""Copyright (C) " & System.DateTime.Now.Year.ToString() & " ")
+        Generator.Write(Generator.Parameters("CompanyName"))
+        Generator.WriteLine(""")>")
         Generator.WriteLine("<assembly: AssemblyTrademark("""")>")
         Generator.WriteLine("<assembly: AssemblyCulture("""")>" & vbTab & vbTab)
         Generator.WriteLine("<assembly: ComVisible(false)>")
