@@ -202,7 +202,7 @@ Public Class Template
             Generator.WriteLine("")
             Generator.WriteLine(Tab2 & "/// <summary>")
             Generator.Write(Tab2 & "/// Stateful object property accessor for the ")
-            Generator.Write(objColumn.FindCustomParamWithDefault("3ption", objColumn.ColumnName))
+            Generator.Write(objColumn.FindCustomParamWithDefault("Caption", objColumn.ColumnName))
             Generator.WriteLine(" column")
             Generator.WriteLine(Tab2 & "/// </summary>")
             Generator.WriteLine(Tab2 & "/// <remarks>")
@@ -303,7 +303,7 @@ Public Class Template
                 Generator.Write(objColumn.SqlEncodedColumnNameEscapedCS)
                 Generator.Write(" <= '"" + Common.MakeSqlServerDateOnly(")
                 Generator.Write(objColumn.CamelCaseName)
-                Generator.WriteLine(".ToString()) + "" 23:59.999'"";")
+                Generator.WriteLine(".ToString()) + "" 23:59:59.999'"";")
 
             ElseIf objColumn.IsNumeric Then
                 Generator.Write(Tab2 & Chr(9) & Chr(9) & "strWhere += """)
@@ -330,11 +330,13 @@ Public Class Template
         Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & Chr(9) & "strSql += "" WHERE "" + strWhere;")
         Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "}")
         Generator.WriteLine("")
-        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "SqlCeDataReader dr;")
+        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & DbPrefix & "DataReader dr;")
         Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "// Run the command given a database connection object")
         Generator.Write(Tab2 & Chr(9) & Chr(9) & "dr = " & DbPrefix & "Helper.ExecuteReader(Settings.GlobalConnection, CommandType.Text, strSql);")
         Generator.WriteLine("")
         Generator.WriteLine("")
+        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "try")
+        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "{")
         Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "while (dr.Read())")
         Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "{")
 
@@ -353,7 +355,11 @@ Public Class Template
 
         Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "}")
         Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "")
-        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "dr.Close();")
+        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "}")
+        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "finally")
+        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "{")
+        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & Chr(9) & "dr.Close();")
+        Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "}")
         Generator.WriteLine(Tab2 & Chr(9) & "}")
         Generator.Write(StandardCatchString)
         Generator.WriteLine("")
@@ -382,6 +388,7 @@ Public Class Template
         DataAccessOption = Generator.Parameters("DataAccessOption")
 
         If DataAccessOption = "Stored Procedures" Then
+            Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & Chr(9) & objTable.PascalCaseName & "Data obj = this;")
             Generator.Write(StoredProcCall(objTable, DbPrefix, "Insert", "obj."))
             Generator.WriteLine("")
         Else
@@ -480,6 +487,7 @@ Public Class Template
         Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & "{")
 
         If DataAccessOption = "Stored Procedures" Then
+            Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & Chr(9) & objTable.PascalCaseName & "Data obj = this;")
             Generator.Write(StoredProcCall(objTable, DbPrefix, "Update", "obj.", "", ModifyPrimaryKey))
             Generator.WriteLine("")
         Else
@@ -558,7 +566,7 @@ Public Class Template
                     Generator.Write(objColumn.SqlEncodedColumnNameEscapedCS)
                     Generator.Write(" <= '"" + Common.MakeSqlServerDateOnly(this.")
                     Generator.Write(objColumn.PascalCaseName)
-                    Generator.WriteLine(") + "" 23:59.999'"");")
+                    Generator.WriteLine(") + "" 23:59:59.999'"");")
 
                 Else
                     Generator.Write(Tab2 & Chr(9) & Chr(9) & Chr(9) & "strSql.Append(""")
@@ -602,6 +610,7 @@ Public Class Template
         Generator.WriteLine(Tab2 & Chr(9) & "{")
 
         If DataAccessOption = "Stored Procedures" Then
+            Generator.WriteLine(Tab2 & Chr(9) & Chr(9) & objTable.PascalCaseName & "Data obj = this;")
             Generator.Write(StoredProcCall(objTable, DbPrefix, "Delete", "obj."))
             Generator.WriteLine("")
         Else
@@ -636,7 +645,7 @@ Public Class Template
                     Generator.Write(objColumn.SqlEncodedColumnNameEscapedCS)
                     Generator.Write(" <= '"" + Common.MakeSqlServerDateOnly(this.")
                     Generator.Write(objColumn.PascalCaseName)
-                    Generator.WriteLine(") + "" 23:59.999'"");")
+                    Generator.WriteLine(") + "" 23:59:59.999'"");")
 
                 Else
                     Generator.Write(Tab2 & Chr(9) & Chr(9) & "strSql.Append(""")
@@ -932,10 +941,10 @@ Public Class Template
 
             PatternMatchType = objColumn.SimpleBusinessRules.PatternMatchType
             PatternMatchingString = objColumn.SimpleBusinessRules.RegexPattern
-            FormattedPatternMatchingErrorMessage = objColumn.SimpleBusinessRules.FormattedRegexValidationMessage
+            FormattedPatternMatchingErrorMessage = objColumn.SimpleBusinessRules.FormattedRegexValidationMessage.Replace("\", "\\").Replace("""", "\""")
             MandatoryOnAdd = objColumn.SimpleBusinessRules.MandatoryOnAdd
             MandatoryOnUpdate = objColumn.SimpleBusinessRules.MandatoryOnUpdate
-            FormattedNotBlankMessage = objColumn.SimpleBusinessRules.FormattedMandatoryFieldValidationMessage
+            FormattedNotBlankMessage = objColumn.SimpleBusinessRules.FormattedMandatoryFieldValidationMessage.Replace("\", "\\").Replace("""", "\""")
 
 
             EnabledOnAdd = objColumn.SimpleBusinessRules.EnabledOnAdd
@@ -943,7 +952,7 @@ Public Class Template
             PerformRangeCheck = objColumn.SimpleBusinessRules.PerformRangeCheck
             LowerValue = objColumn.SimpleBusinessRules.LowerValue
             UpperValue = objColumn.SimpleBusinessRules.UpperValue
-            FormattedRangeErrorMessage = objColumn.SimpleBusinessRules.FormattedRangeValidationMessage
+            FormattedRangeErrorMessage = objColumn.SimpleBusinessRules.FormattedRangeValidationMessage.Replace("\", "\\").Replace("""", "\""")
             AddSystemValue = objColumn.SimpleBusinessRules.AddSystemValue
             UpdateSystemValue = objColumn.SimpleBusinessRules.UpdateSystemValue
             DefaultSystemValue = objColumn.SimpleBusinessRules.DefaultSystemValue
@@ -974,7 +983,7 @@ Public Class Template
             If objColumn.Updatable AndAlso PatternMatchType <> "None" And PatternMatchingString <> "" Then
                 SbStr = SbStr & "			if(this." & objColumn.PascalCaseName & " != null && this." & objColumn.PascalCaseName & " .ToString().Length != 0)" & System.Environment.NewLine
                 SbStr = SbStr & "			{" & System.Environment.NewLine
-                SbStr = SbStr & "				if (Validation.RegexValidation(this." & objColumn.PascalCaseName & ", """ & PatternMatchingString & """))" & System.Environment.NewLine
+                SbStr = SbStr & "				if (Validation.RegexValidation(this." & objColumn.PascalCaseName & ", @""" & PatternMatchingString.Replace("""", """""") & """))" & System.Environment.NewLine
                 SbStr = SbStr & "				{" & System.Environment.NewLine
                 SbStr = SbStr & "					ErrorCollection.Add(""" & FormattedPatternMatchingErrorMessage & """);" & System.Environment.NewLine
                 SbStr = SbStr & "				}" & System.Environment.NewLine
@@ -986,7 +995,7 @@ Public Class Template
 
                 SbStr = SbStr & "			if(this." & objColumn.PascalCaseName & " != null && this." & objColumn.PascalCaseName & " .ToString().Length != 0)" & System.Environment.NewLine
                 SbStr = SbStr & "			{" & System.Environment.NewLine
-                SbStr = SbStr & "				if (Validation.RegexValidation(this." & objColumn.PascalCaseName & ", """ & PatternMatchingString & """))" & System.Environment.NewLine
+                SbStr = SbStr & "				if (Validation.RegexValidation(this." & objColumn.PascalCaseName & ", @""" & PatternMatchingString.Replace("""", """""") & """))" & System.Environment.NewLine
                 SbStr = SbStr & "				{" & System.Environment.NewLine
                 SbStr = SbStr & "					ErrorCollection.Add(""" & FormattedRangeErrorMessage & """);" & System.Environment.NewLine
                 SbStr = SbStr & "				}" & System.Environment.NewLine
