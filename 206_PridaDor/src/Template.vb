@@ -152,19 +152,22 @@ Public Class Template
 		Generator.WriteLine("	</appSettings>")
 		Generator.WriteLine("	<connectionStrings>")
 		Dim Connection As PelnoBex.BaseServices.Generator.ConnectionItem
+		Dim entryName As String
 		For Each Connection In Generator.ConnectionItems
+			entryName = Connection.ConnectionNameDefault & "ConnectionString"
 			' The client is one global parameter, so every connection gets the same provider. Only
 			' the exact value "OleDb" selects OleDb; anything else, including a missing value,
 			' produces SqlClient entries.
 			If Generator.Parameters("ADONETDatabaseClient") = "OleDb" Then
-				' Every entry is written under the name "ConnectionString", the name that
-				' dataConfiguration refers to.
-				Generator.Write("		<add name=""ConnectionString"" connectionString=""")
+				' Each entry is named by the item's ConnectionNameDefault followed by
+				' "ConnectionString", the name the generated pages read; the first item's is
+				' empty, so its entry is "ConnectionString", the name dataConfiguration refers to.
+				Generator.Write("		<add name=""" & entryName & """ connectionString=""")
 				Generator.Write(Connection.ConnectionString1XmlEncoded)
 				Generator.WriteLine(""" providerName=""System.Data.OleDb"" />")
 			Else
 				'SQL Client
-				Generator.Write("		<add name=""ConnectionString"" connectionString=""")
+				Generator.Write("		<add name=""" & entryName & """ connectionString=""")
 				Generator.Write(Connection.ConnectionString1SqlClientXmlEncoded)
 				Generator.WriteLine(""" providerName=""System.Data.SqlClient"" />")
 			End If
