@@ -108,7 +108,7 @@ Public Class Template
             End If
 
             ' Save off the description
-            Dim ColumnDescription As String = Generator.EscapedCS(Column.FindCustomParamWithDefault("Description", Column.ColumnName))
+            Dim ColumnDescription As String = Generator.EscapedXML(Column.FindCustomParamWithDefault("Description", Column.ColumnName))
 
             ' Does the application specify that this column has a drop down?
             Dim sColumnDisplayType As String = Column.FindCustomParam("ColumnDisplayType")
@@ -487,12 +487,14 @@ Public Class Template
                         Generator.Write(LanguageColumnName)
                         Generator.WriteLine(""") %>' />" & vbTab & vbTab & vbTab & vbTab)
                     End If
-                    ' ControlToValidate must stay equal to the TextBox id "cel" + PascalCaseName
-                    ' written above.
+                    ' ControlToValidate must stay equal to the control id written above: "tmp" +
+                    ' PascalCaseName for a TimePicker, "celE" + PascalCaseName for a DateBox,
+                    ' otherwise "cel" + PascalCaseName.
                     If Column.AllowDBNull = False Then
                         Generator.Write(vbTab & vbTab & vbTab & vbTab & "<asp:RequiredFieldValidator SetFocusOnError=""true"" id=""valRFcel")
                         Generator.Write(Column.PascalCaseName)
-                        Generator.Write(""" runat=""server""  CssClass=""ErrorMessage""" & vbTab & "ErrorMessage=""<br/>Required field""" & vbTab & "Display=""Dynamic"" controltovalidate=""cel")
+                        Generator.Write(""" runat=""server""  CssClass=""ErrorMessage""" & vbTab & "ErrorMessage=""<br/>Required field""" & vbTab & "Display=""Dynamic"" controltovalidate=""")
+                        Generator.Write(If(Column.DefaultControlType <> "DatePicker", "cel", If(DateControl = "TimePicker", "tmp", "celE")))
                         Generator.Write(Column.PascalCaseName)
                         Generator.WriteLine("""></asp:RequiredFieldValidator>")
                     End If
@@ -579,6 +581,7 @@ Public Class Template
                 ' Generate code to load a drop down list with a default selection
                 Dim CascadeColumnCode As String = "" & vbCrLf
                 CascadeColumnCode = CascadeColumnCode & vbTab & vbTab & vbTab & "// Cascade the changes to the cbo" & objColumn.PascalCaseName & " ComboBox" & vbCrLf
+                CascadeColumnCode = CascadeColumnCode & vbTab & vbTab & vbTab & "{" & vbCrLf
                 CascadeColumnCode = CascadeColumnCode & vbTab & vbTab & vbTab & "string ColumnValue = """";" & vbCrLf
                 CascadeColumnCode = CascadeColumnCode & vbTab & vbTab & vbTab & "if (cbo" & objColumn.PascalCaseName & ".SelectedItem != null && cbo" & objColumn.PascalCaseName & ".SelectedItem.Value.ToString().Length != 0)" & vbCrLf
                 CascadeColumnCode = CascadeColumnCode & vbTab & vbTab & vbTab & "{" & vbCrLf
@@ -587,9 +590,9 @@ Public Class Template
 
                 ' Get the parameter
                 Dim Parameter As String = ""
-                ' DropDown columns always get an item. Popup columns get one only when FixedList
-                ' is not exactly "True" and a CascadeColumn is named.
-                If ControlType = "DropDown" Or (ControlType = "Popup" And FixedListInd <> "True" And CascadeColumnName <> "") Then
+                ' DropDown columns, and Popup columns whose FixedList is not exactly "True", get an
+                ' item only when a CascadeColumn is named.
+                If (ControlType = "DropDown" Or (ControlType = "Popup" And FixedListInd <> "True")) And CascadeColumnName <> "" Then
                     ' The connection name is LookupConnectionDefault plus "ConnectionString", e.g.
                     ' "Main" gives "MainConnectionString".
                     CascadeColumnCode = CascadeColumnCode & vbTab & vbTab & vbTab & "UISupport.PopulateDropDown(""" & LookupConnectionDefault & "ConnectionString"", cbo" & objColumn.PascalCaseName & ".Items,""" & LookupTableName & """,""" & LookupValue & """,""" & LookupColumnName & """,ColumnValue,"
@@ -602,10 +605,15 @@ Public Class Template
                         Parameter = Parameter & ParameterColumn & " " & ParameterCondition & " And "
                     End If
                     Parameter = Parameter & CascadeColumnName & " = "
-                    ' Quoting follows IsNumeric of this dependent column, not of CascadeColumn.
-                    If Not objColumn.IsNumeric Then Parameter = Parameter & "'"
+                    ' Quoting follows IsNumeric of the CascadeColumn when it is in this table,
+                    ' else of this dependent column.
+                    Dim objValueColumn As ADOColumn = objColumn
+                    For Each objCandidate As ADOColumn In objTable.Columns
+                        If objCandidate.ColumnName.ToUpper = CascadeColumnName.ToUpper Then objValueColumn = objCandidate
+                    Next
+                    If Not objValueColumn.IsNumeric Then Parameter = Parameter & "'"
                     Parameter = """" & Parameter & """"
-                    If objColumn.IsNumeric Then
+                    If objValueColumn.IsNumeric Then
                         ' Numeric values are parsed and reprinted in the invariant culture, so the
                         ' decimal separator is always ".". An empty or non-numeric
                         ' CascadeColumnValue makes decimal.Parse throw FormatException.
@@ -619,6 +627,7 @@ Public Class Template
                     Else
                         CascadeColumnCode = CascadeColumnCode & ",false,"""");"
                     End If
+                    CascadeColumnCode = CascadeColumnCode & vbCrLf & vbTab & vbTab & vbTab & "}"
                     ' The item runs from CascadeColumnName, the driving column, to this column,
                     ' whose list is refilled.
                     CascadeItemsArray.Add(New CascadeItem(CascadeColumnName, FormFieldColumnName, CascadeColumnCode))
