@@ -65,6 +65,7 @@ Partial Public Class Template
                 ' The generated code refers to the combo by "cbo" plus the column's
                 ' PascalCaseName.
                 CascadeCode = "			// Cascade the changes to the cbo" & objColumn.PascalCaseName & " ComboBox" & Environment.NewLine
+                CascadeCode += "			{" & Environment.NewLine
                 CascadeCode += "			string ColumnValue = """";" & Environment.NewLine
                 CascadeCode += "			if (cbo" & objColumn.PascalCaseName & ".SelectedItem != null && cbo" & objColumn.PascalCaseName & ".SelectedItem.Value.ToString().Length != 0)" & Environment.NewLine
                 CascadeCode += "			{" & Environment.NewLine
@@ -88,9 +89,13 @@ Partial Public Class Template
                         CascadeColumValueString = CascadeColumValueString & ParameterColumn & " " & ParameterCondition & " And "
                     End If
                     CascadeColumValueString = CascadeColumValueString & CascadeColumn & " = "
-                    ' Quoting depends on this target column's IsNumeric, not on the type of the
-                    ' cascade source column.
-                    If Not objColumn.IsNumeric Then
+                    ' Quoting follows IsNumeric of the CascadeColumn when it is in this table,
+                    ' else of this target column.
+                    Dim objValueColumn As ADOColumn = objColumn
+                    For Each objCandidate As ADOColumn In objTable.Columns
+                        If objCandidate.ColumnName.ToUpper = CascadeColumn.ToUpper Then objValueColumn = objCandidate
+                    Next
+                    If Not objValueColumn.IsNumeric Then
                         CascadeColumValueString &= "'"
                     End If
                     ' Wraps the filter in quotes so it becomes a C# string expression. For
@@ -98,10 +103,10 @@ Partial Public Class Template
                     ' CascadeColumn "RegionID" on a numeric column give "Active = 1 And RegionID =
                     ' " + CascadeColumnValue.
                     CascadeColumValueString = """" & CascadeColumValueString & """"
-                    If objColumn.IsNumeric Then
+                    If objValueColumn.IsNumeric Then
                         CascadeColumValueString &= " + CascadeColumnValue"
                     Else
-                        CascadeColumValueString &= " + CascadeColumnValue""'"""
+                        CascadeColumValueString &= " + CascadeColumnValue + ""'"""
                     End If
                     CascadeCode &= CascadeColumValueString
                     If objColumn.AllowDBNull Then
@@ -109,6 +114,7 @@ Partial Public Class Template
                     Else
                         CascadeCode &= ",false,"""");"
                     End If
+                    CascadeCode &= Environment.NewLine & "			}"
 
                     ' Keyed by the source column (CascadeColumn) and the target column (this
                     ' column), so one source column can drive several combos.
