@@ -42,6 +42,7 @@ Partial Public Class Template
 
 				Dim PopulateCode As String = ""
 				PopulateCode += "			// Cascade the changes to the cbo" & objColumn.PascalCaseName & " ComboBox" & Environment.NewLine
+				PopulateCode += "			{" & Environment.NewLine
 				' The generated code reads this column's own current selection; it stays an empty
 				' string when nothing is selected or the selected value is empty.
 				PopulateCode += "			string ColumnValue = """";" & Environment.NewLine
@@ -65,14 +66,18 @@ Partial Public Class Template
 					' ParameterCondition "= 1" and CascadeColumn "RegionID": "Active = 1 And
 					' RegionID = " + CascadeColumnValue.
 					AdditionalFilter += CascadeColumn & " = "
-					' The quoting choice follows IsNumeric of the column being filled, not of
-					' CascadeColumn.
-					If Not objColumn.IsNumeric Then AdditionalFilter += "'"
+					' The quoting choice follows IsNumeric of CascadeColumn when it is in this
+					' table, else of the column being filled.
+					Dim objValueColumn As ADOColumn = objColumn
+					For Each objCandidate As ADOColumn In objTable.Columns
+						If objCandidate.ColumnName.ToUpper = CascadeColumn.ToUpper Then objValueColumn = objCandidate
+					Next
+					If Not objValueColumn.IsNumeric Then AdditionalFilter += "'"
 					AdditionalFilter = """" & AdditionalFilter & """"
-					If objColumn.IsNumeric Then
+					If objValueColumn.IsNumeric Then
 						AdditionalFilter += " + CascadeColumnValue"
 					Else
-						AdditionalFilter += " + CascadeColumnValue""'"""
+						AdditionalFilter += " + CascadeColumnValue + ""'"""
 					End If
 					PopulateCode += AdditionalFilter
 					If objColumn.AllowDBNull Then
@@ -80,6 +85,7 @@ Partial Public Class Template
 					Else
 						PopulateCode += ",false,"""");"
 					End If
+					PopulateCode += Environment.NewLine & "			}"
 					' Keyed by the source column (CascadeColumn) and the target column being
 					' filled (ColumnName), in table column order.
 					CascadeItemsArray.Add(New CascadeItem(CascadeColumn, ColumnName, PopulateCode))
