@@ -151,9 +151,19 @@ Generator.WriteLine("();")
 				If szValue <> "" Then 
 					Generator.Write   ("			obj.")
 					Generator.Write	  (col.PascalCaseName)
-					Generator.Write   (" = """)
-					Generator.Write	  (szValue)
-					Generator.WriteLine(""";")
+					If col.IsNumeric Or col.DataType = "bit" Then
+						Generator.Write   (" = (" & col.CLRVariableType & ")")
+						Generator.Write	  (szValue)
+						Generator.WriteLine(";")
+					ElseIf col.DataType = "datetime" Or col.DataType = "smalldatetime" Then
+						Generator.Write   (" = DateTime.Parse(""")
+						Generator.Write	  (szValue)
+						Generator.WriteLine(""");")
+					Else
+						Generator.Write   (" = """)
+						Generator.Write	  (szValue)
+						Generator.WriteLine(""";")
+					End If
 				ElseIf col.DataType = "bit" Then
 					Generator.Write   ("			obj.")
 					Generator.Write	  (col.PascalCaseName)
