@@ -86,8 +86,8 @@ Partial Public Class Template
 						strOutput += "				if (obj." + PascalCaseName + ".HasValue)" + Environment.NewLine
 						strOutput += "				{" + Environment.NewLine
 						strOutput += "					" + DisplayTypeName("CheckBox") + ".Checked = true;" + Environment.NewLine
-						strOutput += "					" + DisplayTypeName(ColumnDisplayType) + ".SelectedDate = obj." + PascalCaseName + ";" + Environment.NewLine
-						strOutput += "					" + DisplayTypeName(ColumnDisplayType) + ".VisibleDate = obj." + PascalCaseName + ";" + Environment.NewLine
+						strOutput += "					" + DisplayTypeName(ColumnDisplayType) + ".SelectedDate = obj." + PascalCaseName + ".Value;" + Environment.NewLine
+						strOutput += "					" + DisplayTypeName(ColumnDisplayType) + ".VisibleDate = obj." + PascalCaseName + ".Value;" + Environment.NewLine
 						strOutput += "				}" + Environment.NewLine
 						strOutput += "				else" + Environment.NewLine
 						strOutput += "				{" + Environment.NewLine
