@@ -233,13 +233,11 @@ Partial Public Class Template
                 ' The pattern allows an optional sign, digits and at most one decimal point,
                 ' for example "-12.5", ".5" or "12.".
                 strOutput &= RenderRegExValidatorCS(DisplayTypeName("RegExValidator"), DisplayTypeName(ColumnDisplayType), "[-+]?\d*\.?\d*", "<br/>The '" & ColumnNameXML & "' field must be a number", Visible)
-            End If
-            If IntegerValidatorRequired Then
+            ElseIf IntegerValidatorRequired Then
                 ' The digit count is capped at DefaultDisplayLength. For example, a length of
                 ' 5 gives "[-+]?\d{1,5}", which allows "-12345" but not six digits.
                 strOutput &= RenderRegExValidatorCS(DisplayTypeName("RegExValidator"), DisplayTypeName(ColumnDisplayType), "[-+]?\d{1," & DefaultDisplayLength & "}", "<br/>The '" & ColumnNameXML & "' field must be a number", Visible)
-            End If
-            If RegexValidatorRequired Then
+            ElseIf RegexValidatorRequired Then
                 strOutput &= RenderRegExValidatorCS(DisplayTypeName("RegExValidator"), DisplayTypeName(ColumnDisplayType), RegexPattern, RegexValidationMessage, Visible)
             End If
             If RangeValidatorRequired Then
