@@ -71,7 +71,7 @@ Public Class Template
     Generator.WriteLine("   Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs) ")
     Generator.WriteLine("     Dim ParametersMissing As Boolean = False ")
     Generator.WriteLine("     If Not (Request(""caption"") Is Nothing) AndAlso Not (Request(""caption"").ToString.Length = 0) Then ")
-    Generator.WriteLine("       lblCaption.Text = ""Select an image for '"" + Request(""caption"").ToString + ""'."" ")
+    Generator.WriteLine("       lblCaption.Text = ""Select an image for '"" + Server.HtmlEncode(Request(""caption"").ToString) + ""'."" ")
     Generator.WriteLine("     End If ")
     Generator.WriteLine("     If Request(""ID"") Is Nothing OrElse Request(""ID"").ToString = """" OrElse Request(""Table"") Is Nothing OrElse Request(""Table"").ToString = """" OrElse Request(""IField"") Is Nothing OrElse Request(""IField"").ToString = """" OrElse Request(""KField"") Is Nothing OrElse Request(""KField"").ToString = """" Then ")
     Generator.WriteLine("       ParametersMissing = True ")
