@@ -285,7 +285,7 @@ Public Class Template
       Generator.WriteLine(")")
     Else
       Dim first = True
-      Generator.Write("				If ")
+      Generator.Write("				If " & If(HasTabChildren, "True OrElse (", ""))
       For Each column As ADOColumn In Generator.Table.PKColumns
         If first = True Then
           Generator.Write("Not (Request(""")
@@ -298,6 +298,7 @@ Public Class Template
           Generator.Write(""") Is Nothing)")
         End If
       Next
+      If HasTabChildren Then Generator.Write(")")
     End If
     Generator.WriteLine("Then")
     If GridFound Then
@@ -307,7 +308,7 @@ Public Class Template
           PascalTableName = relationship.PascalCaseFKTableName & relationship.RelationshipTableSequenceFormatted
           Generator.WriteLine("		")
           paramsControl = relationship.FindCustomParam("SelectRelationship")
-          If Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
+          If Generator.GetXMLElement(paramsControl, "RelationshipSelect", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildCollection", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
             Generator.Write("          SetupGridViewState(grd")
             Generator.Write(PascalTableName)
             Generator.WriteLine(")")
@@ -525,7 +526,7 @@ Public Class Template
           PascalTableName = relationship.PascalCaseFKTableName & relationship.RelationshipTableSequenceFormatted
           paramsControl = relationship.FindCustomParam("SelectRelationship")
 
-          If Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
+          If Generator.GetXMLElement(paramsControl, "RelationshipSelect", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildCollection", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
             Generator.Write("			 Case ""grd")
             Generator.Write(PascalTableName)
             Generator.WriteLine("""")
@@ -578,7 +579,7 @@ Public Class Template
           PascalTableName = relationship.PascalCaseFKTableName & relationship.RelationshipTableSequenceFormatted
           paramsControl = relationship.FindCustomParam("SelectRelationship")
 
-          If Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
+          If Generator.GetXMLElement(paramsControl, "RelationshipSelect", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildCollection", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
             Generator.Write("					Case ""grd")
             Generator.Write(PascalTableName)
             Generator.WriteLine("""")
@@ -616,7 +617,7 @@ Public Class Template
           PascalTableName = relationship.PascalCaseFKTableName & relationship.RelationshipTableSequenceFormatted
           paramsControl = relationship.FindCustomParam("SelectRelationship")
 
-          If Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
+          If Generator.GetXMLElement(paramsControl, "RelationshipSelect", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildCollection", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
             Generator.Write("				Case ""grd")
             Generator.Write(PascalTableName)
             Generator.WriteLine("""")
@@ -646,7 +647,7 @@ Public Class Template
         If TableExists(relationship.FKTableName, Generator.Tables) Then
           PascalTableName = relationship.PascalCaseFKTableName & relationship.RelationshipTableSequenceFormatted
           paramsControl = relationship.FindCustomParam("SelectRelationship")
-          If Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
+          If Generator.GetXMLElement(paramsControl, "RelationshipSelect", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildCollection", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
             Generator.Write("			Case ""grd")
             Generator.Write(PascalTableName)
             Generator.WriteLine("""")
@@ -690,7 +691,7 @@ Public Class Template
         If TableExists(relationship.FKTableName, Generator.Tables) Then
           PascalTableName = relationship.PascalCaseFKTableName & relationship.RelationshipTableSequenceFormatted
           paramsControl = relationship.FindCustomParam("SelectRelationship")
-          If Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
+          If Generator.GetXMLElement(paramsControl, "RelationshipSelect", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildCollection", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
             Generator.WriteLine("		' Fires when grid is databound")
             Generator.Write("		Private Sub grd")
             Generator.Write(PascalTableName)
@@ -717,7 +718,7 @@ Public Class Template
                 listboxfound = listboxfound + 1
               End If
             Next
-            If listboxfound > 0 Then
+            If relationship.FKTable.Columns.Count > 0 Then
               Dim Description As String
               Dim ControlFixedList As String
               Dim ControlParameter2 As String
@@ -1325,7 +1326,7 @@ Public Class Template
               Generator.Write("				lbl")
               Generator.Write(column.PascalCaseName)
               Generator.Write(".Text = StringHandling.FormatString(PageMetaData.GetItemAttribute(""DisplayFormat"", """)
-              Generator.Write(column.PascalCaseName)
+              Generator.Write(Generator.EscapedVB(column.ColumnName))
               Generator.Write(""",""")
               Generator.Write(format)
               Generator.Write("""), obj.")
@@ -1357,7 +1358,7 @@ Public Class Template
           If TableExists(relationship.FKTableName, Generator.Tables) Then
             PascalTableName = relationship.PascalCaseFKTableName & relationship.RelationshipTableSequenceFormatted
             paramsControl = relationship.FindCustomParam("SelectRelationship")
-            If Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
+            If Generator.GetXMLElement(paramsControl, "RelationshipSelect", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildCollection", "True") = "True" AndAlso Generator.GetXMLElement(paramsControl, "RelationshipChildTabControl") = "Show As Grid" Then
               If FirstSearch Then
                 Generator.Write("				BindGrid(grd")
                 Generator.Write(PascalTableName)
