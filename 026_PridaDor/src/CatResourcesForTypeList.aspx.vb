@@ -78,13 +78,13 @@ Public Class Template
     ' Binding expressions run when the grid is data-bound, so lblResourceTypeID must hold the type
     ' ID before binding; otherwise the links get an empty ResourceTypeid. The image directory is
     ' read later, at render time.
-    Generator.WriteLine("								<a href='CatResourceEdit.aspx?Resourceid=<%# DataBinder.Eval(Container.DataItem, ""ResourceID"") %>&ResourceTypeid=<%# this.lblResourceTypeID.Text %>'><img src=""<%=Settings.GetImageDirForUserControl()%>/miniedit.gif"" alt=""Click this to edit this record"" style=""border:0px;"" /></a>")
-    Generator.WriteLine("								<a href='../CatResources/CatResourceView.aspx?Resourceid=<%# DataBinder.Eval(Container.DataItem, ""ResourceID"") %>&ResourceTypeid=<%# this.lblResourceTypeID.Text %>'><img src=""<%=Settings.GetImageDirForUserControl()%>/miniview.gif"" alt=""Click this to view this record"" style=""border:0px;"" /></a>")
+    Generator.WriteLine("								<a href='CatResourceEdit.aspx?Resourceid=<%# DataBinder.Eval(Container.DataItem, ""ResourceID"") %>&ResourceTypeid=<%# lblResourceTypeID.Text %>'><img src=""<%=Settings.GetImageDirForUserControl()%>/miniedit.gif"" alt=""Click this to edit this record"" style=""border:0px;"" /></a>")
+    Generator.WriteLine("								<a href='../CatResources/CatResourceView.aspx?Resourceid=<%# DataBinder.Eval(Container.DataItem, ""ResourceID"") %>&ResourceTypeid=<%# lblResourceTypeID.Text %>'><img src=""<%=Settings.GetImageDirForUserControl()%>/miniview.gif"" alt=""Click this to view this record"" style=""border:0px;"" /></a>")
     Generator.WriteLine("							</ItemTemplate>")
     Generator.WriteLine("							<FooterTemplate>")
     ' This link passes only the type ID and no Resourceid, which sends the edit page a request for
     ' a new record.
-    Generator.WriteLine("								<a href='CatResourceEdit.aspx?ResourceTypeid=<%# this.lblResourceTypeID.Text %>'><b>Add ")
+    Generator.WriteLine("								<a href='CatResourceEdit.aspx?ResourceTypeid=<%# lblResourceTypeID.Text %>'><b>Add ")
     Generator.WriteLine("										New Resource</b></a>")
     Generator.WriteLine("							</FooterTemplate>")
     Generator.WriteLine("						</asp:TemplateColumn>")
