@@ -114,9 +114,9 @@ Generator.WriteLine("			set")
 Generator.WriteLine("			{")
 ' Tags absent from value leave the matching box empty. The string passed in must not be null,
 ' because IndexOf is called on it.
-Generator.WriteLine("				txtLowerValue.Text = GetValueFromXML(value, ""LowerValue"");")
-Generator.WriteLine("				txtUpperValue.Text = GetValueFromXML(value, ""UpperValue"");")
-Generator.WriteLine("				txtRangeValidationMessage.Text = GetValueFromXML(value, ""RangeValidationMessage"");")
+Generator.WriteLine("				txtLowerValue.Text = GetValueFromXML(value, ""LowerValue"").Replace(""&lt;"", ""<"").Replace(""&gt;"", "">"");")
+Generator.WriteLine("				txtUpperValue.Text = GetValueFromXML(value, ""UpperValue"").Replace(""&lt;"", ""<"").Replace(""&gt;"", "">"");")
+Generator.WriteLine("				txtRangeValidationMessage.Text = GetValueFromXML(value, ""RangeValidationMessage"").Replace(""&lt;"", ""<"").Replace(""&gt;"", "">"");")
 Generator.WriteLine("			}")
 Generator.WriteLine("		}")
 Generator.WriteLine("")
