@@ -288,7 +288,7 @@ Public Class Template
         Generator.WriteLine("	End Function")
         Generator.WriteLine("")
         Generator.WriteLine("	Public Overloads Overrides Function GetHashCode() As Integer")
-        Generator.WriteLine("		Dim ObjectHashCode As Integer = 0")
+        Generator.WriteLine("		Dim ObjectHashCode As Long = 0")
 
         ' Declare ObjectHashCode calculation code for each column 
         Generator.WriteLine("		ObjectHashCode += mUserId.GetHashCode")
@@ -313,7 +313,7 @@ Public Class Template
 
         ' Declare ObjectHashCode calculation code for each column 
         Generator.WriteLine("		ObjectHashCode += mUserGroupId.GetHashCode")
-        Generator.WriteLine("		Return ObjectHashCode")
+        Generator.WriteLine("		Return CInt(ObjectHashCode Mod Integer.MaxValue)")
         Generator.WriteLine("	End Function")
         Generator.WriteLine("")
 
