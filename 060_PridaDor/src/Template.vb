@@ -53,7 +53,7 @@ Public Class Template
         Generator.WriteLine("				<td align=""right"" valign=""middle"" style=""background: url('<%=Settings.GetImageDirForUserControl()%>/navbar<%= Settings.NavBarStyle %>-<%= Settings.NavBarColorScheme %>.gif');"">")
         Generator.WriteLine("					<table border=""0"" cellpadding=""0"" cellspacing=""0"">")
         Generator.WriteLine("					 	<tr>")
-        Generator.WriteLine("							<td><font style=""<%= Settings.NavBarFontStyle %>""><%=Settings.HeaderTitle %></font>")
+        Generator.WriteLine("							<td><font style=""<%= Settings.NavBarFontStyle %>""><%=Server.HtmlEncode(Settings.HeaderTitle) %></font>")
         Generator.WriteLine("							</td>")
         Generator.WriteLine("							<td width=""20"">")
         Generator.WriteLine("							</td>")
