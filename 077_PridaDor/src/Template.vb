@@ -377,7 +377,7 @@ Public Class Template
                 Code = Code & "			}" & System.Environment.NewLine
 
                 Dim WhereClause As String = ""
-                If ControlType = "DropDown" Or ControlType = "Popup" And FixedList <> "True" And CascadeColumn <> "" Then
+                If (ControlType = "DropDown" Or (ControlType = "Popup" And FixedList <> "True")) And CascadeColumn <> "" Then
                     Code = Code & "			UISupport.PopulateDropDown(""" & LookupConnectionDefault & "ConnectionString"", cbo" & col.PascalCaseName & ".Items,""" & LookupTable & """,""" & LookupValue & """,""" & LookupColumn & """,ColumnValue,"
                     If ParameterColumn <> "" Then
                         WhereClause = WhereClause & ParameterColumn & " " & ParameterCondition & " And "
