@@ -50,6 +50,9 @@ Public Class Template
         Generator.WriteLine("Imports System.Collections")
         Generator.WriteLine("Imports System.ComponentModel")
         Generator.WriteLine("Imports System.Data")
+        If dbPrefix = "SqlCe" Then
+            Generator.WriteLine("Imports System.Data.SqlServerCe")
+        End If
         Generator.WriteLine("Imports System.Diagnostics")
         Generator.WriteLine("Imports System.Web")
         Generator.WriteLine("Imports System.Web.Services")
