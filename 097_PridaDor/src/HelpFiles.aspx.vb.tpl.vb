@@ -59,7 +59,7 @@ Public Class Template
 		Generator.WriteLine(vbTab & vbTab & vbTab & "tvwMenu.SelectedStyle.Add(""background-color"", Settings.NavBodyColor)")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "tvwMenu.HoverStyle.Add(""background-color"", Settings.NavBodyColor)")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "tvwMenu.DefaultStyle.Add(""background-color"", Settings.NavBodyColor)")
-		Generator.WriteLine(vbTab & vbTab & vbTab & "tvwMenu.Controls.Clear()")
+		Generator.WriteLine(vbTab & vbTab & vbTab & "tvwMenu.Nodes.Clear()")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "Dim tNode As TreeNode")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "Dim tNodeRoot As TreeNode")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "tNodeRoot = New TreeNode")
