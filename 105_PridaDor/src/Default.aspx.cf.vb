@@ -44,7 +44,7 @@ Public Class Template
         Generator.WriteLine("                <img src=""<%=Settings.GetImageDirForUserControl()%>/CATLogo.gif"" alt=""CAT Logo"" />")
         Generator.WriteLine("                <br />")
         Generator.WriteLine("                <br />")
-        Generator.WriteLine("                Welcome to the <%=Settings.HeaderTitle%> Web Application<br />")
+        Generator.WriteLine("                Welcome to the <%=Server.HtmlEncode(Settings.HeaderTitle)%> Web Application<br />")
         Generator.WriteLine("                <br />")
         Generator.WriteLine("                This application has been creating using CAT (Fenbevio's Automation Technology).<br />")
         Generator.WriteLine("                <br />")
