@@ -175,12 +175,12 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<br/>")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<asp:repeater runat=""server"" id=""CheckBoxRepeater"">")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<itemtemplate>")
-        ' The binding expression uses C# syntax (== null, ?:, a (bool) cast), so the page
-        ' compiles only when PageLanguage is C#. With no current user every role box renders
+        ' The binding expression uses no language-specific syntax, so the page compiles for
+        ' either PageLanguage. A missing current user becomes "", so every role box renders
         ' unchecked. Otherwise a box is checked when Roles.IsUserInRole reports the user in
         ' that role. The item's ToString() serves as both the label and the role name, so the
         ' repeater must be bound to role-name strings.
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<asp:checkbox runat=""server"" id=""checkBox1"" text='<%# Container.DataItem.ToString()%>' checked='<%# (Settings.CurrentUser == null) ? false : (bool)Roles.IsUserInRole(Settings.CurrentUser, Container.DataItem.ToString())%>'/>")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<asp:checkbox runat=""server"" id=""checkBox1"" text='<%# Container.DataItem.ToString()%>' checked='<%# Roles.IsUserInRole(Settings.CurrentUser + """", Container.DataItem.ToString())%>'/>")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<br/>")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "</itemtemplate>")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "</asp:repeater>")
