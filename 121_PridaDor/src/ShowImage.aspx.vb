@@ -90,7 +90,7 @@ Public Class Template
         Generator.WriteLine("			// Put user code to initialize the page here")
         Generator.WriteLine("			if (Request[""caption""] != null && Request[""caption""].ToString().Length != 0)")
         Generator.WriteLine("			{")
-        Generator.WriteLine("				lblCaption.Text = Request[""caption""].ToString();")
+        Generator.WriteLine("				lblCaption.Text = Server.HtmlEncode(Request[""caption""].ToString());")
         Generator.WriteLine("			}")
         Generator.WriteLine("			if (Request[""Table""] == null || Request[""Table""].ToString().Length == 0 ")
         Generator.WriteLine("				|| Request[""IField""] == null || Request[""IField""].ToString().Length == 0")
