@@ -124,7 +124,7 @@ Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerA
                 Generator.Write(Column.SqlEncodedColumnNameEscapedCS)
                 Generator.Write(" <= '"" + StringHandling.MakeSqlServerDateOnly(")
                 Generator.Write(Column.PascalCaseName)
-                Generator.WriteLine(".ToString()) + "" 23:59.999'"");")
+                Generator.WriteLine(".ToString()) + "" 23:59:59.999'"");")
             Else
                 Generator.Write("				WhereClause.Append(""")
                 Generator.Write(Column.SqlEncodedColumnNameEscapedCS)
