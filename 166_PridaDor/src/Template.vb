@@ -55,7 +55,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & "Private Sub Page_Load(ByVal sender As Object, ByVal e As System.EventArgs)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "Dim ParametersMissing As Boolean = False")
         Generator.WriteLine(vbTab & vbTab & vbTab & "If Not (Request(""caption"") Is Nothing) AndAlso Not (Request(""caption"").ToString.Length = 0) Then")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblCaption.Text = Request(""caption"").ToString")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblCaption.Text = Server.HtmlEncode(Request(""caption"").ToString)")
         Generator.WriteLine(vbTab & vbTab & vbTab & "End If")
         Generator.WriteLine(vbTab & vbTab & vbTab & "If Request(""ID"") Is Nothing OrElse Request(""ID"").ToString = """" OrElse Request(""Table"") Is Nothing OrElse Request(""Table"").ToString = """" OrElse Request(""IField"") Is Nothing OrElse Request(""IField"").ToString = """" OrElse Request(""KField"") Is Nothing OrElse Request(""KField"").ToString = """" OrElse Request(""PWidth"") Is Nothing OrElse Request(""PWidth"").ToString = """" OrElse Request(""PHeight"") Is Nothing OrElse Request(""PHeight"").ToString = """" Then")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "ParametersMissing = True")
