@@ -87,6 +87,9 @@ Public Class Template
         Generator.WriteLine(";")
         Generator.WriteLine("using System.Runtime.InteropServices;")
         Generator.WriteLine("using Cyralor.Framework;")
+        If DbPrefix = "SqlCe" Then
+            Generator.WriteLine("using System.Data.SqlServerCe;")
+        End If
         Generator.WriteLine("")
 
         '*************************************************************************************************************************
