@@ -41,7 +41,7 @@ Public Class Template
 		Generator.WriteLine("<head runat=""server"">")
 		' Text between <%= and %> is written out literally here. It is evaluated by ASP.NET when
 		' the generated page is served, not when the template runs.
-		Generator.WriteLine("    <title><%=Settings.HeaderTitle%></title>")
+		Generator.WriteLine("    <title><%=Server.HtmlEncode(Settings.HeaderTitle)%></title>")
 		Generator.WriteLine(" " & vbTab & vbTab & "<link href=""~/_css/Default.css"" type=""text/css"" rel=""stylesheet"" />")
 		' The titles "full", "medium" and "narrow" must match the arguments that the header links
 		' pass to setActiveStyleSheet. Renaming one side breaks the width switch.
@@ -137,7 +137,7 @@ Public Class Template
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<table cellpadding=""0"" cellspacing=""0"" id=""HeaderTable"" style=""width:100%;height:30px;"">")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<tr>")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<td valign=""middle"" style=""width:523px; background-repeat:no-repeat; background-image: url('<%=Settings.GetImageDirForUserControl()%>/header<%= Settings.HeaderStyle %>-<%= Settings.HeaderColorScheme %>-left.gif')"">")
-		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<span style=""margin-left:30px;<%=Settings.HeaderFontStyle%>""><%=Settings.HeaderTitle %></span>")
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<span style=""margin-left:30px;<%=Server.HtmlEncode(Settings.HeaderFontStyle)%>""><%=Server.HtmlEncode(Settings.HeaderTitle) %></span>")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "</td>" & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab)
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<td style=""width:auto;background-repeat:repeat-x;background-image: url('<%=Settings.GetImageDirForUserControl()%>/header<%= Settings.HeaderStyle %>-<%= Settings.HeaderColorScheme %>-middle.gif')"">&nbsp;</td>")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "<td style=""width:100px;background-image: url('<%=Settings.GetImageDirForUserControl()%>/header<%= Settings.HeaderStyle %>-<%= Settings.HeaderColorScheme %>-right.gif')"" align=""center"" valign=""middle"">")
@@ -299,7 +299,7 @@ Public Class Template
 		' functions at that point. Neither these functions nor setActiveStyleSheet is defined in
 		' this markup, so an external script has to supply them.
 		Generator.WriteLine(vbTab & vbTab & vbTab & "            <img alt="""" src=""<%=Settings.GetImageDirForUserControl()%>/spacer.gif"" id=""imgCriteriaLoad"" onload=""SetupCriteriaDiv();SetupStyleSheetAndPanel();"" />")
-		Generator.WriteLine(vbTab & vbTab & vbTab & "            <span style=""margin-left:30px;<%=Settings.FooterFontStyle%>"">Developed by <%=Settings.CompanyName%></span>")
+		Generator.WriteLine(vbTab & vbTab & vbTab & "            <span style=""margin-left:30px;<%=Server.HtmlEncode(Settings.FooterFontStyle)%>"">Developed by <%=Settings.CompanyName%></span>")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "</td>")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "</tr>")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "</table>")
