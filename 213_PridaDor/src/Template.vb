@@ -505,7 +505,7 @@ Public Class Template
         Generator.Write    ("				ds = LINQDatasetHelper.LoadAllDataSet(dbConnectionName, """)
         Generator.Write(Generator.Table.SqlEncodedFullTableNameEscapedCS)
         Generator.WriteLine    (""", whereClause, 0);")
-        Generator.WriteLine("				if (ds != null & ds.Tables.Count != 0)")
+        Generator.WriteLine("				if (ds != null && ds.Tables.Count != 0)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					foreach (DataRow dr in ds.Tables[0].Rows)")
         Generator.WriteLine("					{")
