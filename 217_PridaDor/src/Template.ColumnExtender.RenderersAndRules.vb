@@ -382,15 +382,13 @@ Partial Public Class Template
             If RequiredField = True Then
                 NewString = NewString + RenderFieldDefinitionCS(DisplayTypeName("RequiredFieldValidator"), "RequiredFieldValidator", "")
             End If
-            ' Each of these flags declares a RegularExpressionValidator field, named through
-            ' DisplayTypeName("RegExValidator").
+            ' The first of these flags that is set declares the one RegularExpressionValidator
+            ' field, named through DisplayTypeName("RegExValidator"), as RenderControl renders one tag.
             If NumericValidatorRequired = True Then
                 NewString = NewString + RenderFieldDefinitionCS(DisplayTypeName("RegExValidator"), "RegularExpressionValidator", "")
-            End If
-            If IntegerValidatorRequired = True Then
+            ElseIf IntegerValidatorRequired = True Then
                 NewString = NewString + RenderFieldDefinitionCS(DisplayTypeName("RegExValidator"), "RegularExpressionValidator", "")
-            End If
-            If RegexValidatorRequired = True Then
+            ElseIf RegexValidatorRequired = True Then
                 NewString = NewString + RenderFieldDefinitionCS(DisplayTypeName("RegExValidator"), "RegularExpressionValidator", "")
             End If
             If RangeValidatorRequired = True Then
