@@ -202,8 +202,8 @@ Partial Public Class Template
         ' EntityId carries the page mode as well as a key. -2 means no key was passed
         ' (startup, pick an item). 0 means add a new item. -1 is the value used for the root
         ' node. Any other value is the row being edited. It is assigned only inside the
-        ' first-request block, so on a postback it keeps the C# default of 0.
-        Generator.WriteLine("		private int EntityId;")
+        ' first-request block and kept in view state across postbacks.
+        Generator.WriteLine("		private int EntityId { get { object o = ViewState[""EntityId""]; return o == null ? 0 : (int)o; } set { ViewState[""EntityId""] = value; } }")
         ' false means a normal page and true means popup mode. In popup mode Close replaces
         ' Cancel, and a successful update redirects with NewID in the query string.
         Generator.WriteLine("		private bool mPageMode = false;")
@@ -1131,7 +1131,7 @@ Partial Public Class Template
             Generator.WriteLine("				Settings.SessionStateEngine = objStateEngine;")
         End If
 
-        Generator.Write("				if (obj.") : Generator.Write(GetResolvedPascalCaseName(Generator, Generator.Table, TreeChildColumn)) : Generator.WriteLine(".ToString().Length != 0)")
+        Generator.Write("				if (obj.") : Generator.Write(GetResolvedPascalCaseName(Generator, Generator.Table, TreeParentColumnPascalCase)) : Generator.WriteLine(".ToString().Length != 0)")
         Generator.WriteLine("				{")
         ' The arguments pass the table, the display column, the child column and this row's
         ' parent value. The resulting label text is copied to OldParentName.
@@ -1175,13 +1175,13 @@ Partial Public Class Template
         Generator.WriteLine("			// get selected index from hidden value")
         Generator.WriteLine("			string strSel = NodeIndex.Value;")
         Generator.WriteLine("")
-        ' Only expanded top-level TreeNode objects are added here; their expanded descendants
-        ' are recorded by ValuePath in GetExpandedChildren.
+        ' Expanded top-level nodes are recorded by ValuePath here, their expanded descendants
+        ' in GetExpandedChildren.
         Generator.WriteLine("			foreach (TreeNode tn in tvwEdit.Nodes)")
         Generator.WriteLine("			{")
         Generator.WriteLine("				if (tn.Expanded == true)					")
         Generator.WriteLine("				{")
-        Generator.WriteLine("					arlExpanded.Add(tn);")
+        Generator.WriteLine("					arlExpanded.Add(tn.ValuePath);")
         Generator.WriteLine("					GetExpandedChildren(tn, arlExpanded);")
         Generator.WriteLine("				}")
         Generator.WriteLine("			}")
@@ -1221,7 +1221,7 @@ Partial Public Class Template
         Generator.WriteLine("				if (EntityId == -2) // startup mode")
         Generator.WriteLine("				{											")
         Generator.WriteLine("					nNew.Value = CurrentEntityId;")
-        Generator.WriteLine("					nNew.Text = DisplayColumn;")
+        Generator.WriteLine("					nNew.Text = HttpUtility.HtmlEncode(DisplayColumn);")
         Generator.WriteLine("					nNew.NavigateUrl = ""javascript:treeonclick("" + CurrentEntityId + "");"";")
         Generator.WriteLine("					if (HasChildren(CurrentEntityId))")
         Generator.WriteLine("					{")
@@ -1240,13 +1240,13 @@ Partial Public Class Template
         Generator.WriteLine("					if (EntityId != int.Parse(CurrentEntityId))")
         Generator.WriteLine("					{	")
         If TreeSequenceColumn <> "" Then
-            Generator.WriteLine("						nNew.Text = DisplayColumn;")
+            Generator.WriteLine("						nNew.Text = HttpUtility.HtmlEncode(DisplayColumn);")
             ' Example: display text "Main Office" and id 7 give
             ' "javascript:reParent('Main_Office',7);".
-            Generator.WriteLine("            nNew.NavigateUrl = ""javascript:reParent('"" + MakeTreeviewText(DisplayColumn + ""',"" + CurrentEntityId) + "");"";")
+            Generator.WriteLine("            nNew.NavigateUrl = ""javascript:reParent('"" + MakeTreeviewText(EncodeForScript(HttpUtility.HtmlEncode(DisplayColumn)) + ""',"" + CurrentEntityId) + "");"";")
         Else
-            Generator.WriteLine("						nNew.Text = DisplayColumn;")
-            Generator.WriteLine("            nNew.NavigateUrl = ""javascript:reParent('"" + MakeTreeviewText(DisplayColumn + ""',"" + CurrentEntityId) + "");"";")
+            Generator.WriteLine("						nNew.Text = HttpUtility.HtmlEncode(DisplayColumn);")
+            Generator.WriteLine("            nNew.NavigateUrl = ""javascript:reParent('"" + MakeTreeviewText(EncodeForScript(HttpUtility.HtmlEncode(DisplayColumn)) + ""',"" + CurrentEntityId) + "");"";")
         End If
         ' At the top level in add and edit modes, children are loaded without a HasChildren
         ' check. The recursive overload simply adds nothing when the query returns no rows.
@@ -1255,9 +1255,9 @@ Partial Public Class Template
         Generator.WriteLine("					else")
         Generator.WriteLine("					{	")
         If TreeSequenceColumn <> "" Then
-            Generator.WriteLine("            nNew.Text = ""<a href='javascript:currentNode();' style='text-decoration:none;'>"" + DisplayColumn + ""</a>"";")
+            Generator.WriteLine("            nNew.Text = ""<a href='javascript:currentNode();' style='text-decoration:none;'>"" + HttpUtility.HtmlEncode(DisplayColumn) + ""</a>"";")
         Else
-            Generator.WriteLine("            nNew.Text = ""<a href='javascript:currentNode();' style='text-decoration:none;'>"" + DisplayColumn + ""</a>"";")
+            Generator.WriteLine("            nNew.Text = ""<a href='javascript:currentNode();' style='text-decoration:none;'>"" + HttpUtility.HtmlEncode(DisplayColumn) + ""</a>"";")
         End If
         Generator.WriteLine("					}")
         Generator.WriteLine("				}")
@@ -1293,7 +1293,7 @@ Partial Public Class Template
         ' Re-expands matching top-level nodes after the rebuild.
         Generator.WriteLine("			foreach (TreeNode tnNew in tvwEdit.Nodes)")
         Generator.WriteLine("			{")
-        Generator.WriteLine("				if (arlExpanded.Contains(tnNew))")
+        Generator.WriteLine("				if (arlExpanded.Contains(tnNew.ValuePath))")
         Generator.WriteLine("				{")
         Generator.WriteLine("					tnNew.Expanded = true;")
         Generator.WriteLine("					ExpandChildren(tnNew, arlExpanded);")
@@ -1322,7 +1322,7 @@ Partial Public Class Template
         Generator.WriteLine("				if (EntityId == -2) // startup mode")
         Generator.WriteLine("				{						")
         Generator.WriteLine("					nNew.Value = CurrentEntityId;")
-        Generator.WriteLine("					nNew.Text = DisplayColumn;")
+        Generator.WriteLine("					nNew.Text = HttpUtility.HtmlEncode(DisplayColumn);")
         Generator.WriteLine("					nNew.NavigateUrl = ""javascript:treeonclick("" + CurrentEntityId + "");"";")
         Generator.WriteLine("					if (HasChildren(CurrentEntityId))")
         Generator.WriteLine("					{")
@@ -1340,11 +1340,11 @@ Partial Public Class Template
         Generator.WriteLine("					if (EntityId != int.Parse(CurrentEntityId))")
         Generator.WriteLine("					{")
         If TreeSequenceColumn <> "" Then
-            Generator.WriteLine("						nNew.Text = DisplayColumn;")
-            Generator.WriteLine("						nNew.NavigateUrl = ""javascript:reParent('"" + MakeTreeviewText(DisplayColumn + ""',"" + CurrentEntityId) + "");"";")
+            Generator.WriteLine("						nNew.Text = HttpUtility.HtmlEncode(DisplayColumn);")
+            Generator.WriteLine("						nNew.NavigateUrl = ""javascript:reParent('"" + MakeTreeviewText(EncodeForScript(HttpUtility.HtmlEncode(DisplayColumn)) + ""',"" + CurrentEntityId) + "");"";")
         Else
-            Generator.WriteLine("						nNew.Text = DisplayColumn;")
-            Generator.WriteLine("						nNew.NavigateUrl = ""javascript:reParent('"" + MakeTreeviewText(DisplayColumn + ""',"" + CurrentEntityId) + "");"";")
+            Generator.WriteLine("						nNew.Text = HttpUtility.HtmlEncode(DisplayColumn);")
+            Generator.WriteLine("						nNew.NavigateUrl = ""javascript:reParent('"" + MakeTreeviewText(EncodeForScript(HttpUtility.HtmlEncode(DisplayColumn)) + ""',"" + CurrentEntityId) + "");"";")
         End If
         Generator.WriteLine("						if (HasChildren(CurrentEntityId))")
         Generator.WriteLine("						{")
@@ -1355,9 +1355,9 @@ Partial Public Class Template
         Generator.WriteLine("					{	")
         If TreeSequenceColumn <> "" Then
             Generator.WriteLine("					")
-            Generator.WriteLine("            nNew.Text = ""<a href='javascript:currentNode();' style='text-decoration:none;'>"" + DisplayColumn + ""</a>"";")
+            Generator.WriteLine("            nNew.Text = ""<a href='javascript:currentNode();' style='text-decoration:none;'>"" + HttpUtility.HtmlEncode(DisplayColumn) + ""</a>"";")
         Else
-            Generator.WriteLine("            nNew.Text = ""<a href='javascript:currentNode();' style='text-decoration:none;'>"" + DisplayColumn + ""</a>"";")
+            Generator.WriteLine("            nNew.Text = ""<a href='javascript:currentNode();' style='text-decoration:none;'>"" + HttpUtility.HtmlEncode(DisplayColumn) + ""</a>"";")
         End If
         Generator.WriteLine("						")
         Generator.WriteLine("					}")
@@ -1396,6 +1396,23 @@ Partial Public Class Template
         Generator.WriteLine("			ConvertedText = ConvertedText.Replace(""<u>"", ""@u"");")
         Generator.WriteLine("")
         Generator.WriteLine("			return ConvertedText;")
+        Generator.WriteLine("		}")
+        Generator.WriteLine("")
+        Generator.WriteLine("		private static string EncodeForScript(string NodeText)")
+        Generator.WriteLine("		{")
+        Generator.WriteLine("			System.Text.StringBuilder sb = new System.Text.StringBuilder();")
+        Generator.WriteLine("			foreach (char c in NodeText)")
+        Generator.WriteLine("			{")
+        Generator.WriteLine("				if (char.IsLetterOrDigit(c) || c == ' ')")
+        Generator.WriteLine("				{")
+        Generator.WriteLine("					sb.Append(c);")
+        Generator.WriteLine("				}")
+        Generator.WriteLine("				else")
+        Generator.WriteLine("				{")
+        Generator.WriteLine("					sb.Append(""\\u"" + ((int)c).ToString(""x4""));")
+        Generator.WriteLine("				}")
+        Generator.WriteLine("			}")
+        Generator.WriteLine("			return sb.ToString();")
         Generator.WriteLine("		}")
         Generator.WriteLine("")
         Generator.WriteLine("		/// <summary>")
