@@ -57,8 +57,14 @@ Partial Public Class Template
                 SourceColumn = Generator.GetXMLElement(LoadState, "StateSourceColumn")
                 CascadeCode = ""
                 WhereClause = ""
+                ' Quoting follows the CascadeColumn's type when it is in this table, else this column's.
+                Dim objValueColumn As ADOColumn = objColumn
+                For Each objCandidate As ADOColumn In objTable.Columns
+                    If objCandidate.ColumnName.ToUpper = CascadeColumn.ToUpper Then objValueColumn = objCandidate
+                Next
                 If (ColumnValue = "DropDown") And (IsFixedList <> "True") And (CascadeColumn <> "") Then
                     CascadeCode = vbTab + vbTab + vbTab + "// Cascade the changes to the " & "cbo" & objColumn.PascalCaseName & " ComboBox" & Environment.NewLine
+                    CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "{" + Environment.NewLine
                     CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "string ColumnValue = """";" + Environment.NewLine
 
                     CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "if (cbo" & objColumn.PascalCaseName + ".SelectedItem != null && cbo" & objColumn.PascalCaseName + ".SelectedItem.Value.ToString().Length != 0)" + Environment.NewLine
@@ -72,14 +78,14 @@ Partial Public Class Template
                         WhereClause = WhereClause & Condition & " " & TableColumnValue & " And "
                     End If
                     WhereClause = WhereClause & CascadeColumn & " = "
-                    If Not objColumn.IsNumeric Then
+                    If Not objValueColumn.IsNumeric Then
                         WhereClause = WhereClause & "'"
                     End If
                     WhereClause = """" & WhereClause & """"
-                    If objColumn.IsNumeric Then
+                    If objValueColumn.IsNumeric Then
                         WhereClause = WhereClause & " + CascadeColumnValue"
                     Else
-                        WhereClause = WhereClause & " + CascadeColumnValue""'"""
+                        WhereClause = WhereClause & " + CascadeColumnValue + ""'"""
                     End If
 
                     CascadeCode = CascadeCode & WhereClause
@@ -88,6 +94,7 @@ Partial Public Class Template
                     Else
                         CascadeCode = CascadeCode & ",false,"""");"
                     End If
+                    CascadeCode = CascadeCode & Environment.NewLine & vbTab & vbTab & vbTab & "}"
 
                 ElseIf ColumnValue = "Popup" Then
                     CascadeCode = CascadeCode & vbTab & vbTab & vbTab & "// set up " & objColumn.PascalCaseName & " lookup" & Environment.NewLine
@@ -100,9 +107,9 @@ Partial Public Class Template
                     CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "lkb" & objColumn.PascalCaseName & ".KeyField = """ & LookupColumn & """;" + Environment.NewLine
                     If UseQueryString Then
                         CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "// Load the lkb" & objColumn.PascalCaseName & " From The URL QueryString" + Environment.NewLine
-                        CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "if(Request["""" + objColumn.PascalCaseName + """"] != null)" + Environment.NewLine
+                        CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "if(Request[""" & objColumn.PascalCaseName & """] != null)" + Environment.NewLine
                         CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "{" + Environment.NewLine
-                        CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "lkb" & objColumn.PascalCaseName & ".SelectedItem = Request["" + objColumn.PascalCaseName + ""].ToString();" + Environment.NewLine
+                        CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "lkb" & objColumn.PascalCaseName & ".SelectedItem = Request[""" & objColumn.PascalCaseName & """].ToString();" + Environment.NewLine
                         CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "}" + Environment.NewLine
                     ElseIf UseStateEngine Then
                         CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "// Load the lkb" & objColumn.PascalCaseName & " From The Session State Engine" + Environment.NewLine
@@ -125,16 +132,16 @@ Partial Public Class Template
                     If Generator.GetXMLElement(ColumnType, "PopupGridPageSize") <> "" Then
                         CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "lkb" & objColumn.PascalCaseName & ".PageSize = " & Generator.GetXMLElement(ColumnType, "PopupGridPageSize") & ";" + Environment.NewLine
                     End If
-                    CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "if (CascadeColumnValue.Length != 00"")" + Environment.NewLine
+                    CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "if (CascadeColumnValue.Length != 0)" + Environment.NewLine
                     CascadeCode = CascadeCode + vbTab + vbTab + vbTab + "{" + Environment.NewLine
-                    CascadeCode = CascadeCode + vbTab + vbTab + vbTab + vbTab + "lkb" & objColumn.PascalCaseName & ".Filter = """ & CascadeColumn & "="""
-                    If Not objColumn.IsNumeric Then
+                    CascadeCode = CascadeCode + vbTab + vbTab + vbTab + vbTab + "lkb" & objColumn.PascalCaseName & ".Filter = """ & CascadeColumn & "="
+                    If Not objValueColumn.IsNumeric Then
                         WhereClause = WhereClause & "'"
                     End If
-                    If objColumn.IsNumeric Then
-                        WhereClause = WhereClause & " + CascadeColumnValue"
+                    If objValueColumn.IsNumeric Then
+                        WhereClause = WhereClause & """ + CascadeColumnValue"
                     Else
-                        WhereClause = WhereClause & " + CascadeColumnValue""'"""
+                        WhereClause = WhereClause & """ + CascadeColumnValue + ""'"""
                     End If
                     CascadeCode = CascadeCode & WhereClause & ";" & Environment.NewLine
 
