@@ -77,6 +77,9 @@ Public Class Template
         If Generator.ParametersBoolean("FrameworkException") Then
             Generator.WriteLine("using Microsoft.Practices.EnterpriseLibrary.ExceptionHandling;")
         End If
+        If dbPrefix = "SqlCe" Then
+            Generator.WriteLine("using System.Data.SqlServerCe;")
+        End If
         Generator.WriteLine("")
         Generator.Write("namespace ")
         Generator.Write(Generator.Parameters("Namespace"))
