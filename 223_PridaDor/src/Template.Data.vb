@@ -198,7 +198,7 @@ Public Class Template
                 Generator.Write(objColumn.SqlEncodedColumnNameEscapedVB)
                 Generator.Write(" <= '"" + StringHandling.MakeSqlServerDateOnly(")
                 Generator.Write(objColumn.CamelCaseName)
-                Generator.WriteLine(".ToString()) + "" 23:59.999'""")
+                Generator.WriteLine(".ToString()) + "" 23:59:59.999'""")
             ElseIf objColumn.IsNumeric Then
                 Generator.Write("			 strWhere += """)
                 Generator.Write(osp)
@@ -422,7 +422,7 @@ Public Class Template
                     Generator.Write(objColumn.SqlEncodedColumnNameEscapedVB)
                     Generator.Write(" <= '"" + StringHandling.MakeSqlServerDateOnly(obj.")
                     Generator.Write(objColumn.PascalCaseName)
-                    Generator.WriteLine(") + "" 23:59.999'"")")
+                    Generator.WriteLine(") + "" 23:59:59.999'"")")
                 Else
                     Generator.Write("				strSql.Append(""")
                     Generator.Write(pos)
@@ -478,7 +478,7 @@ Public Class Template
                     Generator.Write(objColumn.SqlEncodedColumnNameEscapedVB)
                     Generator.Write(" <= '"" + StringHandling.MakeSqlServerDateOnly(obj.")
                     Generator.Write(objColumn.PascalCaseName)
-                    Generator.WriteLine(") + "" 23:59.999'"")")
+                    Generator.WriteLine(") + "" 23:59:59.999'"")")
                 Else
                     Generator.Write("				strSql.Append(""")
                     Generator.Write(pos)
@@ -531,7 +531,7 @@ Public Class Template
                     Generator.Write("				strSql.Append(""")
                     Generator.Write(pos)
                     Generator.Write(objColumn.SqlEncodedColumnNameEscapedVB)
-                    Generator.Write(" >= '"" + StringHandling.MakeSqlServerDate(")
+                    Generator.Write(" >= '"" + StringHandling.MakeSqlServerDateOnly(")
                     Generator.Write(objColumn.CamelCaseName)
                     Generator.WriteLine(".ToString()) + ""'"")")
                     pos = " AND "
