@@ -1,7 +1,9 @@
 Imports System.Collections.Generic
+Imports System.Data
 Imports System.IO
 Imports System.Reflection
 Imports PelnoBex.BaseServices
+Imports PelnoBex.BaseServices.ConnectionItem
 Imports PelnoBex.BaseServices.Parameters
 Imports PelnoBex.SchemaHandler.SchemaHandlerADO
 Imports Xunit
@@ -127,6 +129,58 @@ Public Class TemplateRunTests
         Dim bufferPath As String = Path.Combine(OutputDir, "buffer.txt")
         generator.RenderToFile(bufferPath)
         Assert.EndsWith(Environment.NewLine & "// Class Name:   ", File.ReadAllText(bufferPath))
+    End Sub
+
+    ''' <summary>
+    ''' Generated files that did not compile or run: each template, given plain parameters
+    ''' ("key=value;..."), now writes the line its output needs and no longer the line that broke it.
+    ''' </summary>
+    <Theory>
+    <InlineData("PridaDor007", "ADONETDatabaseClient=SqlServerCe", "using System.Data.SqlServerCe;", "")>
+    <InlineData("PridaDor007", "ADONETDatabaseClient=SqlClient", "if (grdPageTabsDataSet != null && lblSystemError.Text.Length == 0)", "")>
+    <InlineData("PridaDor033", "ADONETDatabaseClient=SqlServerCe", "using System.Data.SqlServerCe;", "return false;")>
+    <InlineData("PridaDor042", "PageLanguage=VB;PageSuffix=vb", "", "this.")>
+    <InlineData("PridaDor061", "Namespace=Acme.Orders", "Public Sub New(ByVal message As String, ByVal inner As System.Exception)", "")>
+    <InlineData("PridaDor084", "NameSpace=Acme.Orders", "CatResourceTypeEntity objCATR = CatResourceTypeData.Load(DbConnectionName, KeyResourceTypeID);", "")>
+    <InlineData("PridaDor099", "FrameworkConfiguration=False;ConfigBlockRegistryNode=Software\Acme;ConfigBlockRegistryRoot=HKEY_CURRENT_USER", "", "ConfigurationManager.Initialize();")>
+    <InlineData("PridaDor162", "PageLanguage=VB;PageSuffix=vb", "", "(bool)")>
+    <InlineData("PridaDor195", "Namespace=Acme.Orders", "NodeIndex.Value = Request(""NI"")", "")>
+    <InlineData("PridaDor201", "SystemDescription=Order entry", "<assembly: AssemblyTitle(""Order entry"")>", "")>
+    Public Sub Template_WritesCodeThatCompilesAndRuns(templateAssembly As String, parameters As String, expectedLine As String, brokenText As String)
+        For Each parameter As String In parameters.Split(";"c)
+            ParamCache.GlobalWizardParams.AddCustomParam(parameter.Split("="c)(0), parameter.Split("="c)(1))
+        Next
+        Dim generator As SchemaGenerator = NewGenerator()
+        Dim outputPath As String = Path.Combine(OutputDir, templateAssembly & ".txt")
+
+        Run(generator, templateAssembly, outputPath)
+
+        Dim lines As String() = File.ReadAllLines(outputPath)
+        If expectedLine <> "" Then Assert.Contains(expectedLine, Array.ConvertAll(lines, Function(line) line.Trim()))
+        If brokenText <> "" Then Assert.DoesNotContain(lines, Function(line) line.Contains(brokenText))
+    End Sub
+
+    ''' <summary>
+    ''' Two connections saved as the connection editor saves them: the first under the name
+    ''' dataConfiguration reads, the other under its own key, so the configuration loads.
+    ''' </summary>
+    <Fact>
+    Public Sub ConfigTemplate_NamesEachConnectionEntryByItsKey()
+        Dim items As New DataSet()
+        items.ReadXmlSchema(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "../../../../../PelnoBex.BaseServices/ConnectionItem/ConnectionItem.xsd"))
+        ConnectionItemHelper.SaveToDataSet("", "ADO", "SQL Server", True, True, False, True, False, True, False, True, items,
+            "", "", "", "Data Source=srv;Initial Catalog=Shop", "", "", "", "", "", "", "1", "")
+        ConnectionItemHelper.SaveToDataSet("", "ADO", "SQL Server", True, False, False, True, False, True, False, True, items,
+            "", "", "Sales", "Data Source=srv;Initial Catalog=Sales", "", "", "", "", "", "", "1", "")
+        Dim generator As SchemaGenerator = NewGenerator()
+        ParamCache.GlobalWizardParams.AddCustomParam(Constants.METADATA_CONNECTION_ITEMS, CObj(Nothing))
+        Dim outputPath As String = Path.Combine(OutputDir, "web.config")
+
+        Run(generator, "PridaDor206", outputPath)
+
+        Dim entries As String() = Array.FindAll(File.ReadAllLines(outputPath), Function(line) line.Contains("<add name=""") AndAlso line.Contains("connectionString="))
+        ' The saved connections come first, before the fixed client and security entries.
+        Assert.Equal(New String() {"ConnectionString", "SalesConnectionString"}, Array.ConvertAll(entries, Function(line) line.Split(""""c)(1)).Take(2))
     End Sub
 
     Public Sub Dispose() Implements IDisposable.Dispose
