@@ -124,7 +124,7 @@ Partial Public Class Template
             End If
 
             NewString = NewString & _
-                         "			<ajaxToolkit:Rating ID=""" & ControlName & """ runat=""server""" & VisibleString & " BehaviorID=""RatingBehavior1""" & MaxString & " StarCssClass=""ratingStar"" WaitingStarCssClass=""savedRatingStar"" FilledStarCssClass=""filledRatingStar"" EmptyStarCssClass=""emptyRatingStar"" style=""float: left;"" />" & _
+                         "			<ajaxToolkit:Rating ID=""" & ControlName & """ runat=""server""" & VisibleString & " BehaviorID=""RatingBehavior" & ControlName & """" & MaxString & " StarCssClass=""ratingStar"" WaitingStarCssClass=""savedRatingStar"" FilledStarCssClass=""filledRatingStar"" EmptyStarCssClass=""emptyRatingStar"" style=""float: left;"" />" & _
                          Environment.NewLine
             Return NewString
         End Function
@@ -515,14 +515,14 @@ Partial Public Class Template
                     Case "SYSTEM DATE"
                         definition = "DateTime.Today.ToString(Settings.DateFormat)"
                     Case "SYSTEM DATETIME"
-                        definition = "DateTime.Today.ToString(Settings.DateTimeFormat)"
+                        definition = "DateTime.Now.ToString(Settings.DateTimeFormat)"
                     Case "MIN DATE"
                         definition = "DateTime.MinValue.ToString(Settings.DateFormat)"
                     Case "MAX DATE"
                         definition = "DateTime.MaxValue.ToString(Settings.DateFormat)"
                 End Select
             Else
-                definition = """" & literal & """"
+                definition = """" & literal.Replace("""", """ + '""' + """) & """"
             End If
 
             ' Loading from the state engine overrides both the system and literal settings. The
@@ -603,7 +603,7 @@ Partial Public Class Template
                     Case "SYSTEM DATE"
                         definition = "DateTime.Today.ToString(Settings.DateFormat)"
                     Case "SYSTEM DATETIME"
-                        definition = "DateTime.Today.ToString(Settings.DateTimeFormat)"
+                        definition = "DateTime.Now.ToString(Settings.DateTimeFormat)"
                     Case "MIN DATE"
                         definition = "DateTime.MinValue.ToString(Settings.DateFormat)"
                     Case "MAX DATE"
@@ -611,8 +611,9 @@ Partial Public Class Template
                 End Select
             Else
                 ' The literal is wrapped in quotes. For example, with ObjectName "obj.Name" and
-                ' literal abc, the result is obj.Name = "abc";.
-                definition = """" & literal & """"
+                ' literal abc, the result is obj.Name = "abc";. A double quote in the literal is
+                ' emitted as a concatenated '"' char, so no backslash is involved.
+                definition = """" & literal.Replace("""", """ + '""' + """) & """"
             End If
             ' This is only empty when the system value matched no case above. The method then
             ' returns an empty string instead of an assignment with no right-hand side.
