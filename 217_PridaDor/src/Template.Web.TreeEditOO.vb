@@ -133,14 +133,14 @@ Partial Public Class Template
                 Case "SYSTEM DATE"
                     DefaultControlValue = "DateTime.Today.ToString(Settings.DateFormat)"
                 Case "SYSTEM DATETIME"
-                    DefaultControlValue = "DateTime.Today.ToString(Settings.DateTimeFormat)"
+                    DefaultControlValue = "DateTime.Now.ToString(Settings.DateTimeFormat)"
                 Case "MIN DATE"
-                    DefaultControlValue = "DateTime.MinDate.ToString(Settings.DateFormat)"
+                    DefaultControlValue = "DateTime.MinValue.ToString(Settings.DateFormat)"
                 Case "MAX DATE"
-                    DefaultControlValue = "DateTime.MaxDate.ToString(Settings.DateFormat)"
+                    DefaultControlValue = "DateTime.MaxValue.ToString(Settings.DateFormat)"
             End Select
         Else
-            DefaultControlValue = """" & RulesAddLiteralValue & """"
+            DefaultControlValue = """" & RulesAddLiteralValue.Replace("""", """ + '""' + """) & """"
         End If
 
         ' A state-engine load overrides any add rule. For example, an int? column with connection
@@ -199,14 +199,14 @@ Partial Public Class Template
                 Case "SYSTEM DATE"
                     RuleString = "DateTime.Today.ToString(Settings.DateFormat)"
                 Case "SYSTEM DATETIME"
-                    RuleString = "DateTime.Today.ToString(Settings.DateTimeFormat)"
+                    RuleString = "DateTime.Now.ToString(Settings.DateTimeFormat)"
                 Case "MIN DATE"
-                    RuleString = "DateTime.MinDate.ToString(Settings.DateFormat)"
+                    RuleString = "DateTime.MinValue.ToString(Settings.DateFormat)"
                 Case "MAX DATE"
-                    RuleString = "DateTime.MaxDate.ToString(Settings.DateFormat)"
+                    RuleString = "DateTime.MaxValue.ToString(Settings.DateFormat)"
             End Select
         Else
-            RuleString = """" & RulesUpdateLiteralValue & """"
+            RuleString = """" & RulesUpdateLiteralValue.Replace("""", """ + '""' + """) & """"
         End If
         ' A system value that matches no case leaves RuleString empty, so no assignment is
         ' emitted; an empty literal still yields `ObjectName = "";`.
