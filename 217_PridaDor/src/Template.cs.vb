@@ -218,10 +218,11 @@ Partial Public Class Template
             End If
 
             ' Validation flags are worked out only for controls that take a typed or picked
-            ' value. Label, CheckBox, Rating, ImageField and BinaryField get none.
+            ' value. Label, CheckBox, Rating, ImageField and BinaryField get none, nor does a
+            ' RadioButton column: its display type stays empty and no control is rendered for it.
             If TempColumnDisplayType <> "Rating" And TempColumnDisplayType <> "Label" And _
                 TempColumnDisplayType <> "CheckBox" And TempColumnDisplayType <> "ImageField" _
-                    And TempColumnDisplayType <> "BinaryField" Then
+                    And TempColumnDisplayType <> "BinaryField" And TempColumnDisplayType <> "" Then
 
                 ' A non-nullable column is required only when visible. The two checks below
                 ' can make it required regardless of visibility.
