@@ -323,7 +323,7 @@ Public Class Template
             Generator.WriteLine("Business.AddNew(""ConnectionString"", objDB);")
             For Each column As ADOColumn In Generator.Table.Columns
                 If column.IsAutoIncrement Then
-                    Generator.Write(vbTab & vbTab & vbTab & vbTab & "return obj.")
+                    Generator.Write(vbTab & vbTab & vbTab & vbTab & "return objDB.")
                     Generator.Write(column.PascalCaseName)
                     Generator.WriteLine(".ToString();")
                 End If
