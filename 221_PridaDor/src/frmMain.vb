@@ -324,10 +324,10 @@ Public Class Template
 		For Each objTable As ADOTable In Generator.Tables
 			If objTable.TableType = "TABLE" Then
 				' The menu text is the table's Description parameter, or its TableName when none
-				' is set. It is passed through EscapedVB because it is written inside a C# string
+				' is set. It is passed through EscapedCS because it is written inside a C# string
 				' literal. The same expression is repeated for the click handlers, the tree nodes
 				' and AfterSelect, and all copies must agree or the tag lookups stop matching.
-				Dim strMenuText As String = Generator.EscapedVB(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
+				Dim strMenuText As String = Generator.EscapedCS(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
 				Generator.WriteLine("			// ")
 				Generator.Write("			// menu")
 				Generator.Write(objTable.PascalCaseName)
@@ -356,7 +356,7 @@ Public Class Template
 		intCounter = 0
 		For Each objTable As ADOTable In Generator.Tables
 			If objTable.TableType = "VIEW" Then
-				Dim strMenuText As String = Generator.EscapedVB(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
+				Dim strMenuText As String = Generator.EscapedCS(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
 				Generator.WriteLine("			// ")
 				Generator.Write("			// menu")
 				Generator.Write(objTable.PascalCaseName)
@@ -526,6 +526,7 @@ Public Class Template
 		Generator.WriteLine("					}")
 		Generator.WriteLine("					catch {}")
 		Generator.WriteLine("				}")
+		Generator.WriteLine("				arlWindows.Clear();")
 		Generator.WriteLine("				UIPManager.StartTask(""NavExceptionManagement"");")
 		Else
 		' The new form is built and given its MDI parent before the old windows are closed.
@@ -542,6 +543,7 @@ Public Class Template
 		Generator.WriteLine("					}")
 		Generator.WriteLine("					catch {}")
 		Generator.WriteLine("				}")
+		Generator.WriteLine("				arlWindows.Clear();")
 		Generator.WriteLine("				arlWindows.Add(frm);")
 		Generator.WriteLine("				frm.Show();")
 		Generator.WriteLine("				frm.Dock = System.Windows.Forms.DockStyle.Fill;")
@@ -586,6 +588,7 @@ Public Class Template
 		Generator.WriteLine("					}")
 		Generator.WriteLine("					catch {}")
 		Generator.WriteLine("				}")
+		Generator.WriteLine("				arlWindows.Clear();")
 		Generator.WriteLine("				UIPManager.StartTask(""NavConfigurationManagement"");")
 		Else
 		Generator.WriteLine("				frmConfigurationManagement frm = new frmConfigurationManagement();")
@@ -599,6 +602,7 @@ Public Class Template
 		Generator.WriteLine("					}")
 		Generator.WriteLine("					catch {}")
 		Generator.WriteLine("				}")
+		Generator.WriteLine("				arlWindows.Clear();")
 		Generator.WriteLine("				arlWindows.Add(frm);")
 		Generator.WriteLine("				frm.Show();")
 		Generator.WriteLine("				frm.Dock = System.Windows.Forms.DockStyle.Fill;")
@@ -624,7 +628,7 @@ Public Class Template
 		End If
 		' A click handler is written for every entry in Generator.Tables, whatever its TableType.
 		For Each objTable As ADOTable In Generator.Tables
-			Dim strMenuText As String = Generator.EscapedVB(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
+			Dim strMenuText As String = Generator.EscapedCS(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
 			Generator.WriteLine("		/// <summary>")
 			Generator.Write("		/// ")
 			Generator.Write(objTable.TableName)
@@ -650,6 +654,7 @@ Public Class Template
 			Generator.WriteLine("					}")
 			Generator.WriteLine("					catch {}")
 			Generator.WriteLine("				}")
+			Generator.WriteLine("				arlWindows.Clear();")
 			' The task name is Nav plus PascalCaseName plus List. For a PascalCaseName of Customer
 			' this is NavCustomerList, and the form created in the other branch is
 			' frmCustomerList.
@@ -672,6 +677,7 @@ Public Class Template
 			Generator.WriteLine("					}")
 			Generator.WriteLine("					catch {}")
 			Generator.WriteLine("				}")
+			Generator.WriteLine("				arlWindows.Clear();")
 			Generator.WriteLine("				arlWindows.Add(frm);")
 			Generator.WriteLine("				frm.Show();")
 			Generator.WriteLine("				frm.Dock = System.Windows.Forms.DockStyle.Fill;")
@@ -722,7 +728,7 @@ Public Class Template
 		Generator.WriteLine("			if (e.Node != null && e.Node.Tag != null)")
 		Generator.WriteLine("			{")
 		For Each objTable As ADOTable In Generator.Tables
-			Dim strMenuText As String = Generator.EscapedVB(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
+			Dim strMenuText As String = Generator.EscapedCS(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
 			' These are separate ifs, not else-ifs. When two tables share the same Description,
 			' every matching block runs in turn.
 			Generator.Write("				if (e.Node.Tag.ToString() == """)
@@ -738,6 +744,7 @@ Public Class Template
 			Generator.WriteLine("						}")
 			Generator.WriteLine("						catch {}")
 			Generator.WriteLine("					}")
+			Generator.WriteLine("					arlWindows.Clear();")
 			Generator.Write("					UIPManager.StartTask(""Nav")
 			Generator.Write(objTable.PascalCaseName)
 			Generator.WriteLine("List"");")
@@ -757,6 +764,7 @@ Public Class Template
 			Generator.WriteLine("						}")
 			Generator.WriteLine("						catch {}")
 			Generator.WriteLine("					}")
+			Generator.WriteLine("					arlWindows.Clear();")
 			Generator.WriteLine("					arlWindows.Add(frm);")
 			Generator.WriteLine("					frm.Show();")
 			Generator.WriteLine("					frm.Dock = System.Windows.Forms.DockStyle.Fill;")
@@ -775,6 +783,7 @@ Public Class Template
 		Generator.WriteLine("						}")
 		Generator.WriteLine("						catch {}")
 		Generator.WriteLine("					}")
+		Generator.WriteLine("					arlWindows.Clear();")
 		Generator.WriteLine("					UIPManager.StartTask(""NavExceptionManagement"");")
 		Else
 		Generator.WriteLine("					frmExceptionManagement frm = new frmExceptionManagement();")
@@ -788,6 +797,7 @@ Public Class Template
 		Generator.WriteLine("						}")
 		Generator.WriteLine("						catch {}")
 		Generator.WriteLine("					}")
+		Generator.WriteLine("					arlWindows.Clear();")
 		Generator.WriteLine("					arlWindows.Add(frm);")
 		Generator.WriteLine("					frm.Show();")
 		Generator.WriteLine("					frm.Dock = System.Windows.Forms.DockStyle.Fill;")
@@ -806,6 +816,7 @@ Public Class Template
 		Generator.WriteLine("						}")
 		Generator.WriteLine("						catch {}")
 		Generator.WriteLine("					}")
+		Generator.WriteLine("					arlWindows.Clear();")
 		Generator.WriteLine("					UIPManager.StartTask(""NavConfigurationManagement"");")
 		Else
 		Generator.WriteLine("					frmConfigurationManagement frm = new frmConfigurationManagement();")
@@ -819,6 +830,7 @@ Public Class Template
 		Generator.WriteLine("						}")
 		Generator.WriteLine("						catch {}")
 		Generator.WriteLine("					}")
+		Generator.WriteLine("					arlWindows.Clear();")
 		Generator.WriteLine("					arlWindows.Add(frm);")
 		Generator.WriteLine("					frm.Show();")
 		Generator.WriteLine("					frm.Dock = System.Windows.Forms.DockStyle.Fill;")
@@ -851,7 +863,7 @@ Public Class Template
 		Generator.WriteLine("				tnViews = new TreeNode(""Views"");")
 		Generator.WriteLine("				tnTables = new TreeNode(""Tables"");")
 		For Each objTable As ADOTable In Generator.Tables
-			Dim strMenuText As String = Generator.EscapedVB(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
+			Dim strMenuText As String = Generator.EscapedCS(Generator.ParametersWithDefault(objTable.ConnectionName, objTable.Schema, objTable.TableName, "Description", objTable.TableName))
 			' Text and Tag hold the same menu text, and the Tag is what AfterSelect and FindNode
 			' compare against. Entries whose TableType is TABLE go under Tables, and every other
 			' type goes under Views.
