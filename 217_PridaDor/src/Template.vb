@@ -609,8 +609,9 @@ Partial Public Class Template
             End If
 
             Generator.WriteLine("				cmdUpdate.Text = PageMetaData.GetObjectAttribute(""EditUpdateButtonText"", cmdUpdate.Text);")
-            ' Defaults to "Add" when the metadata has no EditAddButtonText.
-            Generator.WriteLine("				EditAddButtonText = PageMetaData.GetObjectAttribute(""EditAddButtonText"", ""Add"");")
+            ' Keeps the EditAddButtonText custom parameter (default "Add") when the metadata has none.
+            Generator.WriteLine("				EditAddButtonText = PageMetaData.GetObjectAttribute(""EditAddButtonText"", EditAddButtonText);")
+            Generator.WriteLine("				if (_txtAddMode.Text == ""true"") cmdUpdate.Text = EditAddButtonText;")
             Generator.WriteLine("				cmdUpdate.CssClass = PageMetaData.GetObjectAttribute(""EditUpdateButtonStyle"", cmdUpdate.CssClass);")
             Generator.WriteLine("				cmdDelete.Visible = PageMetaData.GetObjectAttributeBoolean(""EditDeleteButton"", true);")
             Generator.WriteLine("				cmdDelete.Text = PageMetaData.GetObjectAttribute(""EditDeleteButtonText"", cmdDelete.Text);")
@@ -863,7 +864,7 @@ Partial Public Class Template
             Generator.WriteLine("			// Hide the delete button")
             Generator.WriteLine("			cmdDelete.Visible = false;")
         End If
-        Generator.WriteLine("			cmdUpdate.Text = ""Add"";")
+        Generator.WriteLine("			cmdUpdate.Text = EditAddButtonText;")
 
         Generator.Write(InitRecord)
         Generator.WriteLine("")
@@ -1136,6 +1137,7 @@ Partial Public Class Template
         ' The arguments pass the table, the display column, the child column and this row's
         ' parent value. The resulting label text is copied to OldParentName.
         Generator.Write("					UISupport.PopulateLabel(""ConnectionString"", ParentName, """) : Generator.Write(Generator.EscapedCS(Generator.Table.FullTableName)) : Generator.Write(""", """) : Generator.Write(TreeDisplayColumn) : Generator.Write(""", """) : Generator.Write(TreeChildColumn) : Generator.Write(""", obj.") : Generator.Write(GetResolvedPascalCaseName(Generator, Generator.Table, TreeParentColumnPascalCase)) : Generator.WriteLine(".ToString(), """", -1);")
+        Generator.WriteLine("					ParentName.Text = HttpUtility.HtmlEncode(ParentName.Text);")
         Generator.WriteLine("					OldParentName.Value = ParentName.Text;")
         Generator.WriteLine("				}")
         Generator.WriteLine("				else")
