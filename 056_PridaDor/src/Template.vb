@@ -62,6 +62,7 @@ Public Class Template
     Generator.Write(".")
     Generator.Write(Generator.Parameters("DLNamespace"))
     Generator.WriteLine("")
+    If DBPrefix = "SqlCe" Then Generator.WriteLine("Imports System.Data.SqlServerCe")
     Generator.Write("Namespace ")
     Generator.Write(Generator.Parameters("Namespace"))
     Generator.WriteLine(" ")
