@@ -454,6 +454,7 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (obj.ParentResourceCategoryId.Length != 0)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "UISupport.PopulateLabel(""ConnectionString"", ParentName, ""dbo.CatResourceCategory"", ""ResourceCategoryName"", ""ResourceCategoryId"", obj.ParentResourceCategoryId, """", -1);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "ParentName.Text = HttpUtility.HtmlEncode(ParentName.Text);")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "OldParentName.Value = ParentName.Text;")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "else")
