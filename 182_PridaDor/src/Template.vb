@@ -722,6 +722,7 @@ Public Class Template
         Generator.WriteLine("				if (obj.ParentMenuId != null)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					UISupport.PopulateLabel(""ConnectionString"", ParentName, ""CatMenu"", ""Label"", ""MenuId"", obj.ParentMenuId.ToString(), """", -1);")
+        Generator.WriteLine("					ParentName.Text = EncodeNodeLabel(ParentName.Text);")
         Generator.WriteLine("					OldParentName.Value = ParentName.Text;")
         Generator.WriteLine("				}")
         Generator.WriteLine("				else")
