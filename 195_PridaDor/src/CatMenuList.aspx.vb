@@ -348,6 +348,7 @@ Public Class Template
     Generator.WriteLine("       lblMenuId.Text = obj.MenuId ")
     Generator.WriteLine("       If Not (obj.ParentMenuId = """") Then ")
     Generator.WriteLine("         UISupport.PopulateLabel(""ConnectionString"", ParentName, ""CatMenu"", ""Label"", ""MenuId"", obj.ParentMenuId, """", -1) ")
+    Generator.WriteLine("         ParentName.Text = EncodeNodeLabel(ParentName.Text) ")
     Generator.WriteLine("         OldParentName.Value = ParentName.Text ")
     Generator.WriteLine("       Else ")
     Generator.WriteLine("         ParentName.Text = ""Root"" ")
