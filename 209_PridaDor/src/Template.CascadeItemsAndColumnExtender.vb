@@ -423,8 +423,8 @@ Partial Public Class Template
             End If
 
             ' Display-only and binary controls, ratings and check boxes never get required or type
-            ' validators.
-            If Not NewDefaultControlType = "Rating" And Not NewDefaultControlType = "Label" And Not NewDefaultControlType = "CheckBox" And Not NewDefaultControlType = "ImageField" And Not NewDefaultControlType = "BinaryField" Then
+            ' validators, nor does a RadioButton column: its type stays empty and no control is rendered.
+            If Not NewDefaultControlType = "Rating" And Not NewDefaultControlType = "Label" And Not NewDefaultControlType = "CheckBox" And Not NewDefaultControlType = "ImageField" And Not NewDefaultControlType = "BinaryField" And Not NewDefaultControlType = "" Then
                 ' A column is required when it is visible and not nullable, when metadata is used,
                 ' or when RulesMandatoryField is set.
                 If Not UseMetaData And Not AllowDBNull And Visible Then
