@@ -140,12 +140,14 @@ Public Class TemplateRunTests
     <InlineData("PridaDor007", "ADONETDatabaseClient=SqlClient", "if (grdPageTabsDataSet != null && lblSystemError.Text.Length == 0)", "")>
     <InlineData("PridaDor033", "ADONETDatabaseClient=SqlServerCe", "using System.Data.SqlServerCe;", "return false;")>
     <InlineData("PridaDor042", "PageLanguage=VB;PageSuffix=vb", "", "this.")>
+    <InlineData("PridaDor056", "ADONETDatabaseClient=SqlServerCe", "Imports System.Data.SqlServerCe", "")>
     <InlineData("PridaDor061", "Namespace=Acme.Orders", "Public Sub New(ByVal message As String, ByVal inner As System.Exception)", "")>
     <InlineData("PridaDor084", "NameSpace=Acme.Orders", "CatResourceTypeEntity objCATR = CatResourceTypeData.Load(DbConnectionName, KeyResourceTypeID);", "")>
     <InlineData("PridaDor099", "FrameworkConfiguration=False;ConfigBlockRegistryNode=Software\Acme;ConfigBlockRegistryRoot=HKEY_CURRENT_USER", "", "ConfigurationManager.Initialize();")>
     <InlineData("PridaDor162", "PageLanguage=VB;PageSuffix=vb", "", "(bool)")>
     <InlineData("PridaDor195", "Namespace=Acme.Orders", "NodeIndex.Value = Request(""NI"")", "")>
     <InlineData("PridaDor201", "SystemDescription=Order entry", "<assembly: AssemblyTitle(""Order entry"")>", "")>
+    <InlineData("PridaDor220", "ADONETDatabaseClient=SqlClient", "Dim lngSecurityTimeout As Long = Session.Timeout", "Context.User.Identity.Name")>
     Public Sub Template_WritesCodeThatCompilesAndRuns(templateAssembly As String, parameters As String, expectedLine As String, brokenText As String)
         For Each parameter As String In parameters.Split(";"c)
             ParamCache.GlobalWizardParams.AddCustomParam(parameter.Split("="c)(0), parameter.Split("="c)(1))
