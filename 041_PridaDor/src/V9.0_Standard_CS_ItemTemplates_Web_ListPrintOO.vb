@@ -80,8 +80,8 @@ Public Class Template
         Generator.WriteLine(";")
         Generator.WriteLine("using Cyralor.Framework;")
         Generator.WriteLine("using Cyralor.Framework.Web;")
-        Dim ContainsCbo As Boolean
-        ContainsCbo = ListRequiresStateEngine(Generator, Generator.Table)
+        Dim RequiresStateEngine As Boolean
+        RequiresStateEngine = ListRequiresStateEngine(Generator, Generator.Table)
         Generator.Write("namespace ")
         Generator.Write(Generator.Parameters("Namespace"))
         Generator.WriteLine("")
@@ -239,7 +239,7 @@ Public Class Template
             Generator.Write(Generator.CodePreservationRegion("PageLoadAfterAuthenticate"))
             Generator.WriteLine("")
             Generator.WriteLine("			lblSystemError.Text = """";")
-            If ContainsCbo Then
+            If RequiresStateEngine Then
                 Generator.WriteLine("			// Get the State Engine Object")
                 Generator.WriteLine("			StateEngine objStateEngine = Settings.SessionStateEngine;")
             End If
@@ -1309,7 +1309,7 @@ Public Class Template
         Public Sub New(ByRef Generator As SchemaHandlerADO.SchemaGenerator, ByVal objTable As SchemaHandlerADO.ADOTable)
             Dim FilterColumn As String
             Dim PopupLookupColumn As String
-            Dim CascadeFromColumn As String
+            Dim CascadeToColumn As String
             Dim CascadeCode As String
             Dim ControlType As String
             Dim LookupConnectionDefault As String
@@ -1351,7 +1351,7 @@ Public Class Template
                 'collate the item for which the contol is cacading 'to'
                 FilterColumn = Generator.GetXMLElement(ColumnDisplayType, "CascadeColumn")
 
-                CascadeFromColumn = objColumn.ColumnName
+                CascadeToColumn = objColumn.ColumnName
 
                 ListLoadState = objColumn.FindCustomParam("ListLoadState")
                 LoadStateFrom = Generator.GetXMLElement(ListLoadState, "LoadStateFrom")
@@ -1503,7 +1503,7 @@ Public Class Template
                     CascadeCode += "				}" & Environment.NewLine
                 End If
 
-                CascadeItemsArray.Add(New CascadeItem(FilterColumn, CascadeFromColumn, CascadeCode))
+                CascadeItemsArray.Add(New CascadeItem(FilterColumn, CascadeToColumn, CascadeCode))
 
             Next
         End Sub
