@@ -165,7 +165,7 @@ namespace PelnoBex.BaseServices.UserControls
 						System.Data.DataSet ds = (System.Data.DataSet)ParameterValue;
 						// DataSets go through the object overload and are stored as objects, not
 						// as text.
-						BaseServices.Parameters.ParamCache.GlobalWizardParams.AddCustomParam(strParamTag, (object)ds);
+						BaseServices.Parameters.ParamCache.GlobalWizardParams.AddCustomParam(strParamTag, ds);
 					}
 				}
 			}
@@ -305,7 +305,7 @@ namespace PelnoBex.BaseServices.UserControls
             bool isTrue = false;
             // Case-insensitive: "true", "True" and "TRUE" are all true; anything else, including a
             // missing tag, is false.
-            string strTrue = GetControlTagValueString(TagName).ToString().ToUpper();
+            string strTrue = GetControlTagValueString(TagName).ToUpper();
             if (strTrue == Constants.UpperCaseTrue()) isTrue = true;
             return isTrue;
         }

@@ -354,7 +354,7 @@ namespace PelnoBex.BaseServices.UserControls
                 DataTable objTable = objDataSet.Tables[0];
                 foreach (DataColumn objColumn in objTable.Columns)
                 {
-                    strColumnName = objColumn.ColumnName.ToString();
+                    strColumnName = objColumn.ColumnName;
                     strColumnType = objColumn.DataType.ToString();
                     // The full type name from DataType.ToString() is compared with the constant.
                     // Only the first table of the bound DataSet is looked at.
@@ -400,7 +400,7 @@ namespace PelnoBex.BaseServices.UserControls
                 DataTable objTable = objDataSet.Tables[0];
                 foreach (DataColumn objColumn in objTable.Columns)
                 {
-                    strColumnName = objColumn.ColumnName.ToString();
+                    strColumnName = objColumn.ColumnName;
                     strColumnType = objColumn.DataType.ToString();
                     // A name that matches no column, or a column that is not the checkbox type,
                     // leaves the list empty and nothing changes.
@@ -446,7 +446,7 @@ namespace PelnoBex.BaseServices.UserControls
                 DataTable objTable = objDataSet.Tables[0];
                 foreach (DataColumn objColumn in objTable.Columns)
                 {
-                    strColumnName = objColumn.ColumnName.ToString();
+                    strColumnName = objColumn.ColumnName;
                     strColumnType = objColumn.DataType.ToString();
                     if (strColumnType == TypeHelper.DataGridCheckBoxType)
                     {

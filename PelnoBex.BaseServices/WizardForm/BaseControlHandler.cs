@@ -275,9 +275,9 @@ namespace PelnoBex.BaseServices.WizardForm
 		{
 			bool bReturn = false;
 
-			string sValue = GetControlTagValueString(TagName).ToString().ToUpper();
+			string sValue = GetControlTagValueString(TagName).ToUpper();
 
-			if (sValue == Constants.cTRUE.ToString().ToUpper())
+			if (sValue == Constants.cTRUE.ToUpper())
 			{
 				bReturn = true;
 			}

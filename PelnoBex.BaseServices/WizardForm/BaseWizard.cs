@@ -353,7 +353,7 @@ namespace PelnoBex.BaseServices.WizardForm
                     // in the grid show up in the parameter.
                     DataSet WizClassesForShapelets = (DataSet)DataGridItems.DataSource;
 
-                    ParamCache.GlobalWizardParams.AddCustomParam(TagValue, (object)WizClassesForShapelets);
+                    ParamCache.GlobalWizardParams.AddCustomParam(TagValue, WizClassesForShapelets);
                 }
 
                 // User Controls
@@ -522,7 +522,7 @@ namespace PelnoBex.BaseServices.WizardForm
                     DataGrid DataGridItems = (DataGrid)ChildControl;
                     // The same DataSet instance that was saved is rebound to the grid.
                     DataSet WizClassesForShapelets = (DataSet)ParamCache.GlobalWizardParams.FindCustomParamObject(TagValue);
-                    DataGridItems.DataSource = (object)WizClassesForShapelets;
+                    DataGridItems.DataSource = WizClassesForShapelets;
                 }
 
                 // User Controls
@@ -745,7 +745,7 @@ namespace PelnoBex.BaseServices.WizardForm
             {
                 // Matching ignores case, because both names are upper-cased. The search is
                 // depth-first and returns the first match in control order.
-                if ((FoundControl = Find_Control(ControlName.ToString().ToUpper(), objControl)) != null)
+                if ((FoundControl = Find_Control(ControlName.ToUpper(), objControl)) != null)
                 {
                     break;
                 }
@@ -766,7 +766,7 @@ namespace PelnoBex.BaseServices.WizardForm
 
             foreach (Control objControl in this.Controls)
             {
-                if ((FoundControl = Find_Control(ControlName.ToString().ToUpper(), objControl)) != null)
+                if ((FoundControl = Find_Control(ControlName.ToUpper(), objControl)) != null)
                 {
                     return true;
                 }
@@ -833,7 +833,7 @@ namespace PelnoBex.BaseServices.WizardForm
                 string ColType;
                 foreach (DataColumn tmpDataColumn in tblItems.Columns)
                 {
-                    ColName = tmpDataColumn.ColumnName.ToString();
+                    ColName = tmpDataColumn.ColumnName;
                     ColType = tmpDataColumn.DataType.ToString();
                     // The column type is compared by its full type name.
                     if (ColType == "System.Boolean")
@@ -887,7 +887,7 @@ namespace PelnoBex.BaseServices.WizardForm
                 string ColType;
                 foreach (DataColumn tmpDataColumn in tblItems.Columns)
                 {
-                    ColName = tmpDataColumn.ColumnName.ToString();
+                    ColName = tmpDataColumn.ColumnName;
                     ColType = tmpDataColumn.DataType.ToString();
                     // The column name must match exactly, with case counting. A non-Boolean column
                     // of that name is ignored.

@@ -152,149 +152,149 @@ namespace PelnoBex.BaseServices.WizardForm
 						{
 							ButtonControlHandler objButtonControlHandler;
 							objButtonControlHandler = new ButtonControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objButtonControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objButtonControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_CATAttributesButtonControlAtt )
 						{
 							CATAttributesButtonControlHandler objCATAttributesButtonControlHandler;
 							objCATAttributesButtonControlHandler = new CATAttributesButtonControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCATAttributesButtonControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCATAttributesButtonControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_CATErrorListButtonControlAtt )
 						{
 							CATErrorListButtonControlHandler objCATErrorListButtonControlHandler;
 							objCATErrorListButtonControlHandler = new CATErrorListButtonControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCATErrorListButtonControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCATErrorListButtonControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_CATAboutUsButtonControlAtt )
 						{
 							CATAboutUsButtonControlHandler objCATAboutUsButtonControlHandler;
 							objCATAboutUsButtonControlHandler = new CATAboutUsButtonControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCATAboutUsButtonControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCATAboutUsButtonControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_CATRegisterButtonControlAtt )
 						{
 							CATRegisterButtonControlHandler objCATRegisterButtonControlHandler;
 							objCATRegisterButtonControlHandler = new CATRegisterButtonControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCATRegisterButtonControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCATRegisterButtonControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_ThemeSelectorControlAtt )
 						{
 							CATThemeSelectorControlHandler objCATThemeSelectorControlHandler;
 							objCATThemeSelectorControlHandler = new CATThemeSelectorControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCATThemeSelectorControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCATThemeSelectorControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_CATBalloonHelpButtonControlAtt )
 						{
 							CATBalloonHelpButtonControlHandler objCATBalloonHelpButtonControlHandler;
 							objCATBalloonHelpButtonControlHandler = new CATBalloonHelpButtonControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCATBalloonHelpButtonControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCATBalloonHelpButtonControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_CATLoadParamsButtonControlAtt )
 						{
 							CATLoadParamsButtonControlHandler objCATLoadParamsButtonControlHandler;
 							objCATLoadParamsButtonControlHandler = new CATLoadParamsButtonControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCATLoadParamsButtonControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCATLoadParamsButtonControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_CATCodeGenerationControlAtt )
 						{
 							CATCodeGenerationControlHandler objCATCodeGenerationControlHandler;
 							objCATCodeGenerationControlHandler = new CATCodeGenerationControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCATCodeGenerationControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCATCodeGenerationControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_CATGlobalSettingsButtonControlAtt )
 						{
 							CATGlobalSettingsButtonControlHandler objCATGlobalSettingsButtonControlHandler;
 							objCATGlobalSettingsButtonControlHandler = new CATGlobalSettingsButtonControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCATGlobalSettingsButtonControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCATGlobalSettingsButtonControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_CheckBoxControlAtt )
 						{
 							CheckBoxControlHandler objCheckBoxControlHandler;
 							objCheckBoxControlHandler = new CheckBoxControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objCheckBoxControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objCheckBoxControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_ComboBoxControlAtt )
 						{
 							ComboBoxControlHandler objComboBoxControlHandler;
 							objComboBoxControlHandler = new ComboBoxControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objComboBoxControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objComboBoxControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_DataGridControlAtt )
 						{
 							CATDataGridControlHandler objDataGridControlHandler;
 							objDataGridControlHandler = new CATDataGridControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objDataGridControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objDataGridControlHandler.CreateControl());
 						}
 
 						if ( ControlType == MagicLibrary.TextResource.Co_CATConnectionDataGridControlAtt )
 						{
 							CATConnectionDataGridControlHandler objConnectionDataGridControlHandler;
 							objConnectionDataGridControlHandler = new CATConnectionDataGridControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objConnectionDataGridControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objConnectionDataGridControlHandler.CreateControl());
 						}
 
 						if ( ControlType == MagicLibrary.TextResource.Co_CATSQLConnectionStringControlAtt )
 						{
 							CATSQLConnectionControlHandler objSQLConnectionControlHandler;
 							objSQLConnectionControlHandler = new CATSQLConnectionControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objSQLConnectionControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objSQLConnectionControlHandler.CreateControl());
 						}
 
 						if ( ControlType == MagicLibrary.TextResource.Co_CATUserRoleDataGridControlAtt )
 						{
 							CATUserRoleDataGridControlHandler objUserRoleDataGridControlHandler;
 							objUserRoleDataGridControlHandler = new CATUserRoleDataGridControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objUserRoleDataGridControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objUserRoleDataGridControlHandler.CreateControl());
 						}
 
 						if ( ControlType == MagicLibrary.TextResource.Co_GroupBoxControlAtt )
 						{
 							GroupBoxControlHandler objGroupBoxControlHandler;
 							objGroupBoxControlHandler = new GroupBoxControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objGroupBoxControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objGroupBoxControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_LabelControlAtt )
 						{
 							LabelControlHandler objLabelControlHandler;
 							objLabelControlHandler = new LabelControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objLabelControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objLabelControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_ListBoxControlAtt )
 						{
 							ListBoxControlHandler objListBoxControlHandler;
 							objListBoxControlHandler = new ListBoxControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objListBoxControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objListBoxControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_ProgressBarControlAtt )
 						{
 							ProgressBarControlHandler objProgressBarControlHandler;
 							objProgressBarControlHandler = new ProgressBarControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objProgressBarControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objProgressBarControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_RadioButtonControlAtt )
 						{
 							RadioButtonControlHandler objRadioButtonControlHandler;
 							objRadioButtonControlHandler = new RadioButtonControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objRadioButtonControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objRadioButtonControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_TextBoxControlAtt )
 						{
 							TextBoxControlHandler objTextBoxControlHandler;
 							objTextBoxControlHandler = new TextBoxControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objTextBoxControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objTextBoxControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_TreeViewControlAtt )
 						{
 							CATTreeViewControlHandler objTreeViewControlHandler;
 							objTreeViewControlHandler = new CATTreeViewControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objTreeViewControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objTreeViewControlHandler.CreateControl());
 						}
 						if ( ControlType == MagicLibrary.TextResource.Co_WizardPageControlAtt )
 						{
 							WizardPageControlHandler objWizardPageControlHandler;
 							objWizardPageControlHandler = new WizardPageControlHandler(rootForm, node, m_NameSpace);
-							wizardPageContainer.Controls.Add((Control)objWizardPageControlHandler.CreateControl());
+							wizardPageContainer.Controls.Add(objWizardPageControlHandler.CreateControl());
 						}
 					}
 				}
@@ -351,7 +351,7 @@ namespace PelnoBex.BaseServices.WizardForm
 						{
 							TabPageControlHandler objWizardPageControlHandler;
 							objWizardPageControlHandler = new TabPageControlHandler(rootForm, node, m_NameSpace);
-							UIControlCollection.Add((Control)objWizardPageControlHandler.CreateControl());
+							UIControlCollection.Add(objWizardPageControlHandler.CreateControl());
 						}
 					}
 				}
