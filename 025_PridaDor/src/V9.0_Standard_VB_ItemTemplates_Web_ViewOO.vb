@@ -256,18 +256,18 @@ Public Class Template
     If Generator.ParametersBooleanWithDefault("FrameworkUIPresentation", False) Then
       Dim first = True
       Generator.Write("				If Not (")
-      For Each colname As ADOColumn In Generator.Table.PKColumns
+      For Each column As ADOColumn In Generator.Table.PKColumns
         If first = True Then
           Generator.Write("myController.")
           Generator.Write(Generator.Table.PascalCaseName)
           Generator.Write("State.Key")
-          Generator.Write(colname.PascalCaseName)
+          Generator.Write(column.PascalCaseName)
           Generator.Write(" Is Nothing)")
         Else
           Generator.Write("AndAlso Not (myController.")
           Generator.Write(Generator.Table.PascalCaseName)
           Generator.Write("State.Key")
-          Generator.Write(colname.PascalCaseName)
+          Generator.Write(column.PascalCaseName)
           Generator.Write(" Is Nothing)")
         End If
         first = False
