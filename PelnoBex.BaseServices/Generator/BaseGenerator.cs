@@ -2484,8 +2484,8 @@ namespace PelnoBex.BaseServices.Generator
                 // folder becomes that folder name, "_Sub_T", and then the compile extension.
                 string ProjectSubDir = Constants.PELNOBEX_WIZARD_SUBDIR + PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParamWithDefault(Constants.PELNOBEX_TEMPLATE_VERSION_PARAM, Constants.PELNOBEX_TEMPLATE_VERSION_DEFAULT);
                 string ProjectSubPath = System.IO.Path.Combine(ProjectSubDir, System.IO.Path.Combine(TemplateSubDirectory, TemplatePath));
-                string Temp1 = ProjectSubPath.Replace(Constants.BACKWARD_SLASH, Constants.UNDERSCORE);
-                BaseCompileFileName = System.IO.Path.Combine(CompilePath, Temp1);
+                string FlatSubPath = ProjectSubPath.Replace(Constants.BACKWARD_SLASH, Constants.UNDERSCORE);
+                BaseCompileFileName = System.IO.Path.Combine(CompilePath, FlatSubPath);
                 BaseCompileFileName = System.IO.Path.ChangeExtension(BaseCompileFileName, Constants.PELNOBEX_TEMPLATE_COMPILE_EXTENSION);
                 return (BaseCompileFileName);
             }
@@ -2504,21 +2504,21 @@ namespace PelnoBex.BaseServices.Generator
             {
                 string TempBase = PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(Constants.PELNOBEX_TEMPLATE_DEPLOY_PATH_REGKEY);
                 string BaseDeployFileName = "";
-                string Temp2 = "";
+                string TemplateSubPath = "";
                 string ProjectSubDir = Constants.PELNOBEX_WIZARD_SUBDIR + PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParamWithDefault(Constants.PELNOBEX_TEMPLATE_VERSION_PARAM, Constants.PELNOBEX_TEMPLATE_VERSION_DEFAULT);
                 // An empty subdirectory also drops the wizard version prefix. Referenced template
                 // DLLs are resolved this way in CompileTemplate, so they must be deployed under
                 // their bare names.
                 if (TemplateSubDirectory != "")
                 {
-                    Temp2 = System.IO.Path.Combine(ProjectSubDir, System.IO.Path.Combine(TemplateSubDirectory, TemplatePath));
+                    TemplateSubPath = System.IO.Path.Combine(ProjectSubDir, System.IO.Path.Combine(TemplateSubDirectory, TemplatePath));
                 }
                 else
                 {
-                    Temp2 = System.IO.Path.Combine(TemplateSubDirectory, TemplatePath);
+                    TemplateSubPath = System.IO.Path.Combine(TemplateSubDirectory, TemplatePath);
                 }
-                string Temp1 = Temp2.Replace(Constants.BACKWARD_SLASH, Constants.UNDERSCORE);
-                BaseDeployFileName = System.IO.Path.Combine(TempBase, Temp1);
+                string FlatSubPath = TemplateSubPath.Replace(Constants.BACKWARD_SLASH, Constants.UNDERSCORE);
+                BaseDeployFileName = System.IO.Path.Combine(TempBase, FlatSubPath);
                 BaseDeployFileName = System.IO.Path.ChangeExtension(BaseDeployFileName, Constants.PELNOBEX_TEMPLATE_DLL_EXTENSION);
                 return (BaseDeployFileName);
             }
