@@ -905,7 +905,7 @@ namespace PelnoBex.BaseServices.Generator
 
                 CorrectNamespace(TempTemplatePath, PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(Constants.PROJECTINFO_NAMESPACE_PARAM));
 
-                EnvDTE.Project proj = ((EnvDTE._Solution)soln).AddFromTemplate(TempTemplatePath, FullPath, ProjectName, true);
+                EnvDTE.Project proj = soln.AddFromTemplate(TempTemplatePath, FullPath, ProjectName, true);
 
                 System.IO.File.Delete(TempTemplatePath);
                 return (proj);
@@ -943,7 +943,7 @@ namespace PelnoBex.BaseServices.Generator
                 System.IO.File.Copy(TemplateFullPath, FileDestination, true);
                 CorrectNamespace(FileDestination, PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(Constants.PROJECTINFO_NAMESPACE_PARAM));
 
-                EnvDTE.Project proj = ((EnvDTE._Solution)soln).AddFromFile(FileTarget, true);
+                EnvDTE.Project proj = soln.AddFromFile(FileTarget, true);
                 return (proj);
             }
             catch (Exception e)
@@ -989,7 +989,7 @@ namespace PelnoBex.BaseServices.Generator
 
                 // Matching ignores case. If several projects match, the last one in solution order
                 // wins, because the loop never breaks.
-                foreach (EnvDTE.Project proj in ((EnvDTE._Solution)soln).Projects)
+                foreach (EnvDTE.Project proj in soln.Projects)
                 {
                     if (proj.Name.ToUpper() == strProjectName.ToUpper())
                     {
@@ -1536,7 +1536,7 @@ namespace PelnoBex.BaseServices.Generator
                 EnvDTE.Project projReturn;
                 projReturn = null;
 
-                foreach (EnvDTE.Project proj in ((EnvDTE._Solution)soln).Projects)
+                foreach (EnvDTE.Project proj in soln.Projects)
                 {
                     if (proj.FileName == strProjectPath)
                     {

@@ -30,11 +30,11 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string strRetVal = "";
-				if (CustomParamExists(ParamKey.ToString().ToUpper()))
+				if (CustomParamExists(ParamKey.ToUpper()))
 				{
 					try
 					{
-						strRetVal = m_colCustomParams[ParamKey.ToString().ToUpper()].ToString();
+						strRetVal = m_colCustomParams[ParamKey.ToUpper()].ToString();
 					}
 					catch
 					{
@@ -138,11 +138,11 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string strRetVal = DefaultValue;
-				if (CustomParamExists(ParamKey.ToString().ToUpper()))
+				if (CustomParamExists(ParamKey.ToUpper()))
 				{
 					try
 					{
-						strRetVal = m_colCustomParams[ParamKey.ToString().ToUpper()].ToString();
+						strRetVal = m_colCustomParams[ParamKey.ToUpper()].ToString();
 					}
 					catch
 					{
@@ -246,11 +246,11 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				object objRetVal = null;
-				if (CustomParamExists(ParamKey.ToString().ToUpper()))
+				if (CustomParamExists(ParamKey.ToUpper()))
 				{
 					try
 					{
-						objRetVal = m_colCustomParams[ParamKey.ToString().ToUpper()];
+						objRetVal = m_colCustomParams[ParamKey.ToUpper()];
 					}
 					catch
 					{
@@ -351,11 +351,11 @@ namespace PelnoBex.BaseServices.Parameters
 			{
 				bool blnRetVal = false;
 				string StrValue = "";
-				if (CustomParamExists(ParamKey.ToString().ToUpper()))
+				if (CustomParamExists(ParamKey.ToUpper()))
 				{
 					try
 					{
-						StrValue = m_colCustomParams[ParamKey.ToString().ToUpper()].ToString();
+						StrValue = m_colCustomParams[ParamKey.ToUpper()].ToString();
 						if (StrValue.ToUpper() == PelnoBex.BaseServices.Constants.TAG_TRUE)
 						{
 							blnRetVal = true;
@@ -464,11 +464,11 @@ namespace PelnoBex.BaseServices.Parameters
 			{
 				bool blnRetVal = DefaultValue;
 				string StrValue = "";
-				if (CustomParamExists(ParamKey.ToString().ToUpper()))
+				if (CustomParamExists(ParamKey.ToUpper()))
 				{
 					try
 					{
-						StrValue = m_colCustomParams[ParamKey.ToString().ToUpper()].ToString();
+						StrValue = m_colCustomParams[ParamKey.ToUpper()].ToString();
 						if (StrValue.ToUpper() == PelnoBex.BaseServices.Constants.TAG_TRUE)
 						{
 							blnRetVal = true;
@@ -582,7 +582,7 @@ namespace PelnoBex.BaseServices.Parameters
 				bool blnRetVal = false;
 				try
 				{
-					blnRetVal = m_colCustomParams.ContainsKey(ParamKey.ToString().ToUpper());
+					blnRetVal = m_colCustomParams.ContainsKey(ParamKey.ToUpper());
 				}
 				catch
 				{
@@ -676,7 +676,7 @@ namespace PelnoBex.BaseServices.Parameters
 		{
 			try
 			{
-				m_colCustomParams.Remove(ParamKey.ToString().ToUpper());
+				m_colCustomParams.Remove(ParamKey.ToUpper());
 			}
 			catch (System.Exception ex)
 			{
@@ -764,15 +764,15 @@ namespace PelnoBex.BaseServices.Parameters
 		{
 			try
 			{
-				m_colCustomParams.Remove(ParamKey.ToString().ToUpper());
-				m_colCustomParams.Add(ParamKey.ToString().ToUpper(), ParamValue);
+				m_colCustomParams.Remove(ParamKey.ToUpper());
+				m_colCustomParams.Add(ParamKey.ToUpper(), ParamValue);
 
 				if (ParamKey.IndexOf(PelnoBex.BaseServices.Constants.XPROP_APPLICATION_COMMAND_LINE) != -1)
 				{
 					System.Windows.Forms.MessageBox.Show(ParamKey);
 				}
 
-				if (ParamKey.ToString().ToUpper() == PelnoBex.BaseServices.Constants.TAG_XPROPS)
+				if (ParamKey.ToUpper() == PelnoBex.BaseServices.Constants.TAG_XPROPS)
 				{
 					AddCustomParam(PelnoBex.BaseServices.Constants.TAG_XARTIFACTS, XArtifactsInParams(ParamValue));
 				}
@@ -791,7 +791,7 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string strParamKey = ParamKey1.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey2.ToString();
-				AddCustomParam(strParamKey.ToString().ToUpper(), ParamValue);
+				AddCustomParam(strParamKey.ToUpper(), ParamValue);
 			}
 			catch (System.Exception ex)
 			{
@@ -806,7 +806,7 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string ParamKey = ParamKey1.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey2.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey3.ToString();
-				AddCustomParam(ParamKey.ToString().ToUpper(), ParamValue);
+				AddCustomParam(ParamKey.ToUpper(), ParamValue);
 			}
 			catch (System.Exception ex)
 			{
@@ -821,7 +821,7 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string ParamKey = ParamKey1.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey2.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey3.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey4.ToString();
-				AddCustomParam(ParamKey.ToString().ToUpper(), ParamValue);
+				AddCustomParam(ParamKey.ToUpper(), ParamValue);
 			}
 			catch (System.Exception ex)
 			{
@@ -836,7 +836,7 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string ParamKey = ParamKey1.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey2.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey3.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey4.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey5.ToString();
-				AddCustomParam(ParamKey.ToString().ToUpper(), ParamValue);
+				AddCustomParam(ParamKey.ToUpper(), ParamValue);
 			}
 			catch (System.Exception ex)
 			{
@@ -850,8 +850,8 @@ namespace PelnoBex.BaseServices.Parameters
 		{
 			try
 			{
-				m_colCustomParams.Remove(ParamKey.ToString().ToUpper());
-				m_colCustomParams.Add(ParamKey.ToString().ToUpper(), ParamValue);
+				m_colCustomParams.Remove(ParamKey.ToUpper());
+				m_colCustomParams.Add(ParamKey.ToUpper(), ParamValue);
 			}
 			catch (System.Exception ex)
 			{
@@ -866,7 +866,7 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string strParamKey = ParamKey1.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey2.ToString();
-				AddCustomParam(strParamKey.ToString().ToUpper(), ParamValue);
+				AddCustomParam(strParamKey.ToUpper(), ParamValue);
 			}
 			catch (System.Exception ex)
 			{
@@ -881,7 +881,7 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string ParamKey = ParamKey1.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey2.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey3.ToString();
-				AddCustomParam(ParamKey.ToString().ToUpper(), ParamValue);
+				AddCustomParam(ParamKey.ToUpper(), ParamValue);
 			}
 			catch (System.Exception ex)
 			{
@@ -896,7 +896,7 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string ParamKey = ParamKey1.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey2.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey3.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey4.ToString();
-				AddCustomParam(ParamKey.ToString().ToUpper(), ParamValue);
+				AddCustomParam(ParamKey.ToUpper(), ParamValue);
 			}
 			catch (System.Exception ex)
 			{
@@ -911,7 +911,7 @@ namespace PelnoBex.BaseServices.Parameters
 			try
 			{
 				string ParamKey = ParamKey1.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey2.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey3.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey4.ToString() + PelnoBex.BaseServices.Constants.TAG_FIELD_SEPARATOR + ParamKey5.ToString();
-				AddCustomParam(ParamKey.ToString().ToUpper(), ParamValue);
+				AddCustomParam(ParamKey.ToUpper(), ParamValue);
 			}
 			catch (System.Exception ex)
 			{
@@ -933,7 +933,7 @@ namespace PelnoBex.BaseServices.Parameters
 				{
 					XPropName = FullParam.Substring(0, Pos).Trim();
 					XPropValue = FullParam.Substring(Pos + 1, FullParam.Length - Pos - 1).Trim();
-					AddCustomParam(XPropName.ToString().ToUpper(), XPropValue);
+					AddCustomParam(XPropName.ToUpper(), XPropValue);
 				}
 				else
 				{
@@ -972,7 +972,7 @@ namespace PelnoBex.BaseServices.Parameters
 					if (Fields.Length == 2)
 					{
 						XPropName = Fields.GetValue(0).ToString();
-						XPropNameUpper = XPropName.ToString().ToUpper().Trim();
+						XPropNameUpper = XPropName.ToUpper().Trim();
 						XPropValue = Fields.GetValue(1).ToString();
 						if ((XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_COMPOSITE)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_COMPOSITE_PARTITION)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_COMPOSITE_REFERENCES)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_COMPOSITE_SERVICE)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_COMPOSITE_WIRES)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_PAGELET)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_PAGELET_CUSTOM)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_PAGELET_DEFAULT)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_PAGELETS)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_PAGE_COMPOSITION)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_PAGE_DEFINITION)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_PATTERN)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_SMARTRULE)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_STAGE_DEFINITION)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_STEP_DEFINITION)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_TARGET_NAMESPACE)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_TARGET_NAMESPACE_GLOBAL)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_TARGET_NAMESPACE_PERSPECTIVE))
 							|| (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_01)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_02)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_03)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_04)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_05)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_06)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_07)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_08)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_09)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_10)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_11)) || (XPropNameUpper.Equals(PelnoBex.BaseServices.Constants.XARTIFACT_ADDITIONAL_12)))
@@ -1577,14 +1577,14 @@ namespace PelnoBex.BaseServices.Parameters
 							string strProjectName = FindCustomParam(PelnoBex.BaseServices.Constants.TAG_NAMESPACE);
 							string strCATVersion = FindCustomParam(PelnoBex.BaseServices.Constants.XPROP_WIZARD_CAT_VERSION);
 
-							if (PelnoBex.BaseServices.SQLRepository.ProjectBusiness.RecordExists(CATTRansaction, (object)strCATProjectId))
+							if (PelnoBex.BaseServices.SQLRepository.ProjectBusiness.RecordExists(CATTRansaction, strCATProjectId))
 							{
-								PelnoBex.BaseServices.SQLRepository.ProjectBusiness.Update(CATTRansaction, (object)strCATProjectId, (object)strCATProjectId, (object)strProjectName, (object)strCATVersion, System.DateTime.Now);
+								PelnoBex.BaseServices.SQLRepository.ProjectBusiness.Update(CATTRansaction, strCATProjectId, strCATProjectId, strProjectName, strCATVersion, System.DateTime.Now);
 								PelnoBex.BaseServices.SQLRepository.ProjectPropertyBusiness.DeleteAllByProject(CATTRansaction, strCATProjectId);
 							}
 							else
 							{
-								PelnoBex.BaseServices.SQLRepository.ProjectBusiness.AddNew(CATTRansaction, (object)strCATProjectId, (object)strProjectName, (object)strCATVersion, System.DateTime.Now);
+								PelnoBex.BaseServices.SQLRepository.ProjectBusiness.AddNew(CATTRansaction, strCATProjectId, strProjectName, strCATVersion, System.DateTime.Now);
 							}
 
 							DataSet MyPropDataSet = PelnoBex.BaseServices.SQLRepository.ProjectPropertyBusiness.LoadAll(CATTRansaction, PelnoBex.BaseServices.Constants.ASTERISK);
