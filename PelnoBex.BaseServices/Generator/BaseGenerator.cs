@@ -943,8 +943,7 @@ namespace PelnoBex.BaseServices.Generator
                 System.IO.File.Copy(TemplateFullPath, FileDestination, true);
                 CorrectNamespace(FileDestination, PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(Constants.PROJECTINFO_NAMESPACE_PARAM));
 
-                EnvDTE.Project proj = soln.AddFromFile(FileTarget, true);
-                return (proj);
+                return (soln.AddFromFile(FileTarget, true));
             }
             catch (Exception e)
             {
@@ -2461,8 +2460,7 @@ namespace PelnoBex.BaseServices.Generator
             try
             {
                 string SourcePath = PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.FindCustomParam(Constants.PELNOBEX_TEMPLATE_SOURCE_PATH_PARAM);
-                string BaseSourceFileName = System.IO.Path.Combine(SourcePath, System.IO.Path.Combine(TemplateSubDirectory, TemplatePath));
-                return (BaseSourceFileName);
+                return (System.IO.Path.Combine(SourcePath, System.IO.Path.Combine(TemplateSubDirectory, TemplatePath)));
             }
             catch (Exception e)
             {
@@ -2907,9 +2905,7 @@ namespace PelnoBex.BaseServices.Generator
         /// </summary>
         public string CodePreservationRegion(string RegionTag)
         {
-            string RegionText;
-            RegionText = TextPreservation.CodePreservationRegion(RegionTag, _OutputPathExtension, _PreservedRegionList);
-            return (RegionText);
+            return (TextPreservation.CodePreservationRegion(RegionTag, _OutputPathExtension, _PreservedRegionList));
         }
 
         private void LoadPreservedRegionSection(string OutputPath)

@@ -1327,8 +1327,7 @@ namespace PelnoBex.BaseServices.MetaData
             {
                 string strSql = "SELECT * FROM CatMenu";
                 strSql = strSql + " WHERE PROJECTNAME = " + SqlString(ProjectName);
-                DataSet ds = OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
-                return ds;
+                return OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
             }
             catch (Exception exOuter)
             {
@@ -1684,8 +1683,7 @@ namespace PelnoBex.BaseServices.MetaData
                 string strSql = "SELECT * FROM CATSETTINGS";
                 strSql += " WHERE 1 = 1";
                 strSql = strSql + " AND PROJECTNAME = " + SqlString(ProjectName);
-                DataSet ds = OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
-                return ds;
+                return OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
             }
             catch (Exception exOuter)
             {
@@ -1895,8 +1893,7 @@ namespace PelnoBex.BaseServices.MetaData
 			{
 				string strSql = "SELECT * FROM CATMETADATAATTRIBUTE";
                 strSql = strSql + " WHERE PROJECTNAME = " + SqlString(ProjectName);
-                DataSet ds = PelnoBex.BaseServices.SQLRepository.OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
-				return ds;
+				return PelnoBex.BaseServices.SQLRepository.OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
 			}
 			catch (Exception exOuter)
 			{
@@ -2027,8 +2024,7 @@ namespace PelnoBex.BaseServices.MetaData
 			{
 				string strSql = "SELECT * FROM CATMETADATACOLUMN";
 				strSql = strSql + " WHERE PROJECTNAME = " + SqlString(ProjectName);
-                DataSet ds = PelnoBex.BaseServices.SQLRepository.OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
-				return ds;
+				return PelnoBex.BaseServices.SQLRepository.OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
 			}
 			catch (Exception exOuter)
 			{
@@ -2203,8 +2199,7 @@ namespace PelnoBex.BaseServices.MetaData
 			{
                 string strSql = "SELECT * FROM CATMETADATATABLE";
 				strSql = strSql + " WHERE PROJECTNAME = " + SqlString(ProjectName);
-                DataSet ds = PelnoBex.BaseServices.SQLRepository.OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
-				return ds;
+				return PelnoBex.BaseServices.SQLRepository.OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
 			}
 			catch (Exception exOuter)
 			{
@@ -2341,8 +2336,7 @@ namespace PelnoBex.BaseServices.MetaData
 			{
 				string strSql = "SELECT * FROM CATMETADATATABLELIST";
 				strSql = strSql + " WHERE PROJECTNAME = " + SqlString(ProjectName);
-                DataSet ds = PelnoBex.BaseServices.SQLRepository.OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
-				return ds;
+				return PelnoBex.BaseServices.SQLRepository.OleDbHelper.ExecuteDataset(conn, CommandType.Text, strSql);
 			}
 			catch (Exception exOuter)
 			{

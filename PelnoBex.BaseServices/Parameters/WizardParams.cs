@@ -1805,8 +1805,7 @@ namespace PelnoBex.BaseServices.Parameters
 		{
 			try
 			{
-				System.Collections.IList MyKeyList = m_colCustomParams.GetKeyList();
-				return MyKeyList;
+				return m_colCustomParams.GetKeyList();
 			}
 			catch (System.Exception ex)
 			{
