@@ -30,8 +30,8 @@ Public Class Template
         ' ************************************************************************************************************************************************
         ' Get userName of the developer
         ' ************************************************************************************************************************************************
-        Dim name As String = Generator.Parameters("UserName") & "                    "
-        name = name.Substring(0, 20)
+        Dim userName As String = Generator.Parameters("UserName") & "                    "
+        userName = userName.Substring(0, 20)
 
         ' ************************************************************************************************************************************************
         ' File Header
@@ -57,7 +57,7 @@ Public Class Template
         Generator.Write("// ")
         Generator.Write(System.DateTime.Today.ToString("dd-MMM-yyyy"))
         Generator.Write("          ")
-        Generator.Write(name)
+        Generator.Write(userName)
         Generator.WriteLine(" Initial release")
         Generator.WriteLine("//")
         Generator.WriteLine("// ===============================================================================")

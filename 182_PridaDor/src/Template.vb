@@ -13,7 +13,7 @@ Public Class Template
     Sub GenerateCode(ByRef Generator As SchemaGenerator)
         ' Standard template code
         Dim IsWebApplication As Boolean = Generator.ParametersBooleanWithDefault("WebApplication", False)
-        Dim Namespace1 As String
+        Dim DbPrefix As String
         Dim FrameworkException As Boolean
         Dim CatchBlockLogic As String
         Dim BusinessName As String
@@ -24,17 +24,17 @@ Public Class Template
         AddMenuRecord(Generator, "Maintain Menu", "admin/CatMenuEdit.aspx")
 
         ' Get Prefix 
-        Namespace1 = Generator.Parameters("ADONETDatabaseClient")
-        If Namespace1 = "SqlClient" Then
-            Namespace1 = "Sql"
+        DbPrefix = Generator.Parameters("ADONETDatabaseClient")
+        If DbPrefix = "SqlClient" Then
+            DbPrefix = "Sql"
         End If
-        If Namespace1 = "SqlServerCe" Then
-            Namespace1 = "SqlCe"
+        If DbPrefix = "SqlServerCe" Then
+            DbPrefix = "SqlCe"
         End If
 
         FrameworkException = Generator.ParametersBooleanWithDefault("FrameworkException", False)
 
-        CatchBlockLogic = StandardCatchBlock(Generator.Parameters("Namespace"), Namespace1, Generator.ParametersBooleanWithDefault("FrameworkException", False))
+        CatchBlockLogic = StandardCatchBlock(Generator.Parameters("Namespace"), DbPrefix, Generator.ParametersBooleanWithDefault("FrameworkException", False))
 
         BusinessName = "CatMenuEntity"
 
@@ -89,7 +89,7 @@ Public Class Template
         If Generator.ParametersBoolean("FrameworkException") Then
             Generator.WriteLine("using Microsoft.Practices.EnterpriseLibrary.ExceptionHandling;")
         End If
-        If Namespace1 = "SqlCe" Then
+        If DbPrefix = "SqlCe" Then
             Generator.WriteLine("using System.Data.SqlServerCe;")
         End If
         Generator.WriteLine("")
@@ -1028,9 +1028,9 @@ Public Class Template
 
             ThisEntity = Generator.GlobalEntities.GetEntity("MENU", 103)
             If Not ThisEntity Is Nothing Then
-                Dim AttributeCatMenu1 As String
-                AttributeCatMenu1 = ThisEntity.GetAttribute("MenuId")
-                Generator.AddMenuRecord(AttributeCatMenu1, Description, "treeview\File32.gif", True, PageName, "")
+                Dim ParentMenuId As String
+                ParentMenuId = ThisEntity.GetAttribute("MenuId")
+                Generator.AddMenuRecord(ParentMenuId, Description, "treeview\File32.gif", True, PageName, "")
             End If
         Catch
         End Try

@@ -24,33 +24,33 @@ Partial Public Class Template
 					' The variable name comes from the control name, so two image fields on one
 					' page do not declare the same variable.
 					strOutput += "				string " + DisplayTypeName(ColumnDisplayType) + "WhereClause = """";" + Environment.NewLine
-					Dim x As String = ""
+					Dim strSeparator As String = ""
 					Dim column As ADOColumn
 
-					' Builds a WHERE clause over every primary key column. x holds the separator:
+					' Builds a WHERE clause over every primary key column. strSeparator holds the separator:
 					' it is empty before the first condition and " AND " after it.
 					For Each column In adoTable.PKColumns
 						If column.DefaultControlType = "checkbox" Then
-							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + x + column.SqlEncodedColumnNameEscapedCS + " = '"" + StringHandling.EncodeSqlBoolean(" + column.PascalCaseName + ") + ""'"";" + Environment.NewLine
+							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + strSeparator + column.SqlEncodedColumnNameEscapedCS + " = '"" + StringHandling.EncodeSqlBoolean(" + column.PascalCaseName + ") + ""'"";" + Environment.NewLine
 						ElseIf column.DefaultControlType = "DatePicker" Then
 							' A date key is matched as a whole calendar day: from the stored value
 							' up to 23:59:59.999 of the same date. A time part on the record is
 							' covered by that range.
-							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + x + column.SqlEncodedColumnNameEscapedCS + " >= '"" + StringHandling.MakeSqlServerDate(" & column.PascalCaseName & ".ToString()) + ""'"";" & Environment.NewLine
-							' x is set to " AND " here so the upper-bound condition is always
+							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + strSeparator + column.SqlEncodedColumnNameEscapedCS + " >= '"" + StringHandling.MakeSqlServerDate(" & column.PascalCaseName & ".ToString()) + ""'"";" & Environment.NewLine
+							' strSeparator is set to " AND " here so the upper-bound condition is always
 							' joined to the lower one, even when this date column is the first key
 							' column.
-							x = " AND "
-							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + x + column.SqlEncodedColumnNameEscapedCS + " <= '"" + StringHandling.MakeSqlServerDateOnly(" & column.PascalCaseName & ".ToString()) + "" 23:59:59.999'"";" + Environment.NewLine
+							strSeparator = " AND "
+							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + strSeparator + column.SqlEncodedColumnNameEscapedCS + " <= '"" + StringHandling.MakeSqlServerDateOnly(" & column.PascalCaseName & ".ToString()) + "" 23:59:59.999'"";" + Environment.NewLine
 						ElseIf column.IsNumeric Then
 							' Numeric keys are written unquoted and formatted with the invariant
 							' culture, so a value of 1,5 under a comma-decimal culture is emitted
 							' as 1.5.
-							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + x + column.SqlEncodedColumnNameEscapedCS + " = "" + System.Convert.ToDecimal(" & column.PascalCaseName & ", System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture);" & Environment.NewLine
+							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + strSeparator + column.SqlEncodedColumnNameEscapedCS + " = "" + System.Convert.ToDecimal(" & column.PascalCaseName & ", System.Globalization.CultureInfo.InvariantCulture).ToString(System.Globalization.CultureInfo.InvariantCulture);" & Environment.NewLine
 						Else
-							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + x + column.SqlEncodedColumnNameEscapedCS + " = '"" + StringHandling.EncodeSql(" + column.PascalCaseName + ") + ""'"";" & Environment.NewLine
+							strOutput += "				" + DisplayTypeName(ColumnDisplayType) + "WhereClause += """ + strSeparator + column.SqlEncodedColumnNameEscapedCS + " = '"" + StringHandling.EncodeSql(" + column.PascalCaseName + ") + ""'"";" & Environment.NewLine
 						End If
-						x = " AND "
+						strSeparator = " AND "
 					Next
 
 					' The connection name is the default name with "ConnectionString" appended,

@@ -3,7 +3,7 @@ Imports PelnoBex.SchemaHandler.SchemaHandlerADO
 Public Class Template
     Public Sub GenerateCode(ByRef Generator As SchemaGenerator)
         Dim pos As String
-        Dim osp As String
+        Dim strWhereSeparator As String
         Dim modifypk As Boolean
         modifypk = Generator.ParametersBooleanWithDefault("ModifyPrimaryKey", False)
         Dim addrels As Boolean = False
@@ -176,45 +176,45 @@ Public Class Template
         Generator.WriteLine("       Dim arr As ArrayList ")
         Generator.WriteLine("       Dim strWhere As String = """" ")
         Generator.WriteLine("       ")
-        osp = " "
+        strWhereSeparator = " "
         For Each objColumn As ADOColumn In Generator.Table.PKColumns
             If objColumn.DefaultControlType = "checkbox" Then
                 Generator.Write("			 strWhere += """)
-                Generator.Write(osp)
+                Generator.Write(strWhereSeparator)
                 Generator.Write(objColumn.SqlEncodedColumnNameEscapedVB)
                 Generator.Write(" = '"" + StringHandling.EncodeSqlBoolean(")
                 Generator.Write(objColumn.CamelCaseName)
                 Generator.WriteLine(") + ""'""")
             ElseIf objColumn.DefaultControlType = "DatePicker" Then
                 Generator.Write("			 strWhere += """)
-                Generator.Write(osp)
+                Generator.Write(strWhereSeparator)
                 Generator.Write(objColumn.SqlEncodedColumnNameEscapedVB)
                 Generator.Write(" >= '"" + StringHandling.MakeSqlServerDateOnly(")
                 Generator.Write(objColumn.CamelCaseName)
                 Generator.WriteLine(".ToString()) + "" 00:00.000'""")
-                osp = " AND "
+                strWhereSeparator = " AND "
                 Generator.Write("			 strWhere += """)
-                Generator.Write(osp)
+                Generator.Write(strWhereSeparator)
                 Generator.Write(objColumn.SqlEncodedColumnNameEscapedVB)
                 Generator.Write(" <= '"" + StringHandling.MakeSqlServerDateOnly(")
                 Generator.Write(objColumn.CamelCaseName)
                 Generator.WriteLine(".ToString()) + "" 23:59:59.999'""")
             ElseIf objColumn.IsNumeric Then
                 Generator.Write("			 strWhere += """)
-                Generator.Write(osp)
+                Generator.Write(strWhereSeparator)
                 Generator.Write(objColumn.SqlEncodedColumnNameEscapedVB)
                 Generator.Write(" = "" + TypeConversion.SqlConvertNumeric(")
                 Generator.Write(objColumn.CamelCaseName)
                 Generator.WriteLine(")")
             Else
                 Generator.Write("			 strWhere += """)
-                Generator.Write(osp)
+                Generator.Write(strWhereSeparator)
                 Generator.Write(objColumn.SqlEncodedColumnNameEscapedVB)
                 Generator.Write(" = '"" + StringHandling.EncodeSql(")
                 Generator.Write(objColumn.CamelCaseName)
                 Generator.WriteLine(") + ""'""")
             End If
-            osp = " AND "
+            strWhereSeparator = " AND "
         Next
         Generator.WriteLine("       ")
         Generator.WriteLine("       arr = LoadAll(connectionString, strWhere, withChildren) ")
@@ -611,16 +611,16 @@ Public Class Template
             For Each objRelationship As ADORelationship In Generator.Table.ChildRelationships
                 If TableExists(objRelationship.FKTableName, Generator.Tables) Then
                     Generator.WriteLine("			sqlWhere = """"")
-                    osp = " "
+                    strWhereSeparator = " "
                     For Each objColumn As ADORelationshipColumn In objRelationship.RelationshipColumns
                         pos = Generator.PascalCaseName(objColumn.PascalCasePKColumnName)
                         Generator.Write("			sqlWhere += """)
-                        Generator.Write(osp)
+                        Generator.Write(strWhereSeparator)
                         Generator.Write(objColumn.PascalCaseFKColumnName)
                         Generator.Write(" = '"" + StringHandling.EncodeSql(obj.")
                         Generator.Write(pos)
                         Generator.WriteLine(".ToString()) + ""'""")
-                        osp = " AND "
+                        strWhereSeparator = " AND "
                     Next
                     Generator.Write("			obj.")
                     Generator.Write(objRelationship.PascalCaseFKTableName)
@@ -663,16 +663,16 @@ Public Class Template
             For Each objRelationship As ADORelationship In Generator.Table.ChildRelationships
                 If TableExists(objRelationship.FKTableName, Generator.Tables) Then
                     Generator.WriteLine("			sqlWhere = """"")
-                    osp = " "
+                    strWhereSeparator = " "
                     For Each objColumn As ADORelationshipColumn In objRelationship.RelationshipColumns
                         pos = Generator.PascalCaseName(objColumn.PascalCasePKColumnName)
                         Generator.Write("			sqlWhere += """)
-                        Generator.Write(osp)
+                        Generator.Write(strWhereSeparator)
                         Generator.Write(objColumn.PascalCaseFKColumnName)
                         Generator.Write(" = '"" + StringHandling.EncodeSql(obj.")
                         Generator.Write(pos)
                         Generator.WriteLine(".ToString()) + ""'""")
-                        osp = " AND "
+                        strWhereSeparator = " AND "
                     Next
                     Generator.Write("			obj.")
                     Generator.Write(objRelationship.PascalCaseFKTableName)
