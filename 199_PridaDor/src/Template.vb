@@ -78,7 +78,7 @@ Public Class Template
             ' procedures. Without a key, the WHERE loops below would emit no condition and the
             ' Delete, Select and Update bodies would hit every row. Despite its name,
             ' bIsTableWithoutUpdatableFields is True when the table does have updatable columns.
-            If objTable.TableType.ToString.ToUpper = "TABLE" And objTable.PKColumns.Count > 0 And bIsTableWithoutUpdatableFields Then
+            If objTable.TableType.ToUpper = "TABLE" And objTable.PKColumns.Count > 0 And bIsTableWithoutUpdatableFields Then
 
                 '  Create DELETE section if selected
                 If Generator.ParametersBooleanWithDefault("DeleteProcedure", False) Then

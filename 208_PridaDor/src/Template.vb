@@ -220,7 +220,7 @@ Partial Public Class Template
             ' Process the displaycolumns
             ' Extract the column attributes to determine if this is a display column and if so, what format
             If SkipColumnName <> objColumn.ColumnName Then
-                Dim SelectString As String = objColumn.FindCustomParam(SelectStringTag).ToString.ToUpper
+                Dim SelectString As String = objColumn.FindCustomParam(SelectStringTag).ToUpper
 
                 NewColumn = New ColumnExtender(Generator, objTable, objColumn, SelectString, UseMetaData)
 

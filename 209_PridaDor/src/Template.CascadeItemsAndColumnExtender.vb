@@ -343,7 +343,7 @@ Partial Public Class Template
             DbPrefix = Generator.Parameters("ADONETDatabaseClient")
 
             ' Uppercased so the HIDDEN, DISPLAY ONLY and EDITABLE checks ignore case.
-            Dim EditSelect As String = FindCustomParam("EditSelect").ToString().ToUpper()
+            Dim EditSelect As String = FindCustomParam("EditSelect").ToUpper()
 
             ' If Using MetaData - always allow editing
             If UseMetaData Then

@@ -328,7 +328,7 @@ Partial Public Class Template
       If SkipColumnName <> ObjColumn.ColumnName Then
         ' The column's custom parameter under SelectStringTag is upper-cased before ColumnExtender
         ' sees it, so "yes" and "YES" are treated alike.
-        strSelect = ObjColumn.FindCustomParam(SelectStringTag).ToString().ToUpper()
+        strSelect = ObjColumn.FindCustomParam(SelectStringTag).ToUpper()
         objColumnExtender = New ColumnExtender(Generator, objTable, ObjColumn, strSelect, UseMetaData)
         ' Fragments are appended in the order of objTable.Columns, which fixes the order of fields
         ' in the generated form and code.

@@ -65,7 +65,7 @@ Public Class Template
         ' web members further down, which use HttpContext and RoleManagerSection. Those
         ' members compile only with the System.Web imports written here, so both tests must
         ' stay identical.
-        If Generator.Parameters("Project_Type").ToString.ToUpper() = "CSWEBPROJ" Then
+        If Generator.Parameters("Project_Type").ToUpper() = "CSWEBPROJ" Then
             Generator.WriteLine("using System.Web;")
             Generator.WriteLine("using System.Web.SessionState;")
             Generator.WriteLine("using System.Web.Configuration;")
@@ -224,7 +224,7 @@ Public Class Template
 
         ' Non-web projects get only ProjectName, DatabaseName, ConnectionString and
         ' ConnectionName. Everything from here on uses HttpContext and session state.
-        If Generator.Parameters("Project_Type").ToString.ToUpper() = "CSWEBPROJ" Then
+        If Generator.Parameters("Project_Type").ToUpper() = "CSWEBPROJ" Then
 
             ' Four session keys are used by this class: "MySettings", "StateEngine",
             ' "CURRENT_USER" and "CURRENT_ROLE". Other code that writes these keys must store

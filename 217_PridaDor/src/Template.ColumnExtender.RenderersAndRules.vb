@@ -228,7 +228,7 @@ Partial Public Class Template
             End If
             ' This is a substring test on the SqlDbType name, so any type whose name contains
             ' MONEY gets Double, even if earlier checks chose Integer.
-            If Me.SqlDbType.ToString.ToUpper.IndexOf("MONEY") > -1 Then
+            If Me.SqlDbType.ToUpper.IndexOf("MONEY") > -1 Then
                 TypeString = "Double"
             End If
 

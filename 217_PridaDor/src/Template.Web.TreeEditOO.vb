@@ -374,7 +374,7 @@ Partial Public Class Template
             If SkipColumnName <> objColumn.ColumnName Then
                 ' Upper-cased so the select value arrives in one case regardless of how it was
                 ' stored.
-                Dim SelectValue As String = objColumn.FindCustomParam(SelectStringTag).ToString.ToUpper()
+                Dim SelectValue As String = objColumn.FindCustomParam(SelectStringTag).ToUpper()
 
                 Dim ColumnRender As New Template.ColumnExtender(Generator, objTable, objColumn, SelectValue, UseMetaData)
                 RenderControls &= ColumnRender.RenderControlCS()

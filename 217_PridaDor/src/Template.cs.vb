@@ -121,7 +121,7 @@ Partial Public Class Template
             DbPrefix = Generator.Parameters("ADONETDatabaseClient")
 
             ' Upper-cased so the "HIDDEN" and "DISPLAY ONLY" checks below ignore case.
-            ColumnDisplayGroup = FindCustomParam("EditSelect").ToString.ToUpper
+            ColumnDisplayGroup = FindCustomParam("EditSelect").ToUpper
 
             ' Metadata mode overrides EditSelect, so hidden and display-only settings never
             ' apply then.
