@@ -601,7 +601,7 @@ namespace PelnoBex.BaseServices
 		public const string table18Part12 = "/* table18Part12 */ ";
 
 		/// <summary>
-		/// Hidden string pool: its data is not part of the sources (see GUIDE), so every accessor fails at run time.
+		/// Hidden string pool: its data is not part of the sources, so every accessor fails at run time.
 		/// </summary>
 		internal sealed class my
 		{
