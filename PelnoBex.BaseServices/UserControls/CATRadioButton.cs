@@ -18,7 +18,7 @@ namespace PelnoBex.BaseServices.UserControls
 		/// This is the wizard passed to every event that runs, so it must be the form that hosts
 		/// this button.
 		/// </summary>
-		BaseWizard m_objRootForm1;
+		BaseWizard m_objRootForm;
         
 
 		ArrayList m_objControlEvents;
@@ -47,7 +47,7 @@ namespace PelnoBex.BaseServices.UserControls
 		/// <param name="objRootForm"></param>
 		public CATRadioButton(BaseWizard objRootForm)
 		{
-			m_objRootForm1 = objRootForm;
+			m_objRootForm = objRootForm;
 		}
 		protected override void OnClick(EventArgs e)
 		{
@@ -66,7 +66,7 @@ namespace PelnoBex.BaseServices.UserControls
 					// including duplicates.
 					if(objControlEvent.EventName.ToLower() ==  PelnoBex.BaseServices.R.cck())
 					{
-						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm1);
+						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm);
 					}
 				}
 			}		
@@ -84,7 +84,7 @@ namespace PelnoBex.BaseServices.UserControls
 				{
 					if(objControlEvent.EventName.ToLower() == PelnoBex.BaseServices.R.ccj())
 					{
-						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm1);
+						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm);
 					}
 				}
 			}
@@ -100,7 +100,7 @@ namespace PelnoBex.BaseServices.UserControls
 				{
 					if(objControlEvent.EventName.ToLower() == PelnoBex.BaseServices.R.cci())
 					{
-						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm1);
+						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm);
 					}
 				}
 			}
@@ -118,7 +118,7 @@ namespace PelnoBex.BaseServices.UserControls
 				{
 					if(objControlEvent.EventName.ToLower() == PelnoBex.BaseServices.R.cch() )
 					{
-						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm1);
+						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm);
 					}
 				}
 			}
@@ -136,7 +136,7 @@ namespace PelnoBex.BaseServices.UserControls
 				{
 					if(objControlEvent.EventName.ToLower() == PelnoBex.BaseServices.R.ccg())
 					{
-						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm1);
+						PelnoBex.BaseServices.Parameters.EventParam.ExecuteControlEvent(objControlEvent,m_objRootForm);
 					}
 				}
 			}

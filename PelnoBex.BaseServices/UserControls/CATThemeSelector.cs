@@ -151,19 +151,19 @@ namespace PelnoBex.BaseServices.UserControls
     /// Each child node named by C_Node_Event becomes a ColumnControlHandler appended to the
     /// caller's list; other children are skipped.
     /// </summary>
-    private void ReadControlSpecificTagParameters(XmlNode e,
+    private void ReadControlSpecificTagParameters(XmlNode XmlControlNode,
       ArrayList oControlEventList)
     {
       try
       {
-        if (e.HasChildNodes)
+        if (XmlControlNode.HasChildNodes)
         {
           System.Int32 i;
           XmlNode xmlNode;
-          XmlNodeList ChildColl = e.ChildNodes;
+          XmlNodeList ChildColl = XmlControlNode.ChildNodes;
           for (i = 0; i <= ChildColl.Count - 1; i++)
           {
-            xmlNode = e.ChildNodes[i];
+            xmlNode = XmlControlNode.ChildNodes[i];
             switch (xmlNode.Name)
             {
               case C_Node_Event:

@@ -749,13 +749,13 @@ namespace PelnoBex.BaseServices.UserControls
 							else
 							{
 								//Check whether the proposed DB is suitable for table creation.
-								DataRow dataRow2 = null;
+								DataRow connectionRow = null;
 								if (OLEDBProviderList.Tables[0].Rows.Count != 0)
 								{
-									dataRow2 = OLEDBProviderList.Tables[0].Rows[0];
+									connectionRow = OLEDBProviderList.Tables[0].Rows[0];
 								}
 
-								if (!MetaDataHelper.UserHasTableCreationRights(dataRow2)) 
+								if (!MetaDataHelper.UserHasTableCreationRights(connectionRow)) 
 								{
 									MessageBox.Show(Constants.INSUFFICIENT_PRIVILEGES_THROUGH_CONFIG_TOOL ,Constants.INSUFFICIENT_PRIVILEGES_THROUGH_CONFIG_TOOL_CAPTION);
 									ShowNextPage = false;

@@ -139,10 +139,10 @@ namespace PelnoBex.BaseServices.WizardForm
 			if(objNode.HasChildNodes)
 			{
 				XmlNode node;
-				XmlNodeList strName;
+				XmlNodeList nodelist;
 				
-				strName = objNode.ChildNodes;
-				for (int i=0; i<=strName.Count-1; i++)
+				nodelist = objNode.ChildNodes;
+				for (int i=0; i<=nodelist.Count-1; i++)
 				{
 					node = objNode.ChildNodes[i];
 					if ( node.Name == MagicLibrary.TextResource.Co_ControlXMLNode )
@@ -310,10 +310,10 @@ namespace PelnoBex.BaseServices.WizardForm
 			if(objNode.HasChildNodes)
 			{
 				XmlNode node;
-				XmlNodeList strName;
+				XmlNodeList nodelist;
 				
-				strName = objNode.ChildNodes;
-				for (int i=0; i<=strName.Count-1; i++)
+				nodelist = objNode.ChildNodes;
+				for (int i=0; i<=nodelist.Count-1; i++)
 				{
 					node = objNode.ChildNodes[i];
 					if ( node.Name == MagicLibrary.TextResource.Co_ControlXMLNode )
@@ -338,10 +338,10 @@ namespace PelnoBex.BaseServices.WizardForm
 			if(objNode.HasChildNodes)
 			{
 				XmlNode node;
-				XmlNodeList strName;
+				XmlNodeList nodelist;
 				
-				strName = objNode.ChildNodes;
-				for (int i=0; i<=strName.Count-1; i++)
+				nodelist = objNode.ChildNodes;
+				for (int i=0; i<=nodelist.Count-1; i++)
 				{
 					node = objNode.ChildNodes[i];
 					if ( node.Name == MagicLibrary.TextResource.Co_ControlXMLNode )
@@ -380,10 +380,10 @@ namespace PelnoBex.BaseServices.WizardForm
 			if (objNode.HasChildNodes)
 			{
 				XmlNode node;
-				XmlNodeList strName;
+				XmlNodeList nodelist;
 			
-				strName = objNode.ChildNodes;
-				for (int i=0; i<= strName.Count-1; i++)
+				nodelist = objNode.ChildNodes;
+				for (int i=0; i<= nodelist.Count-1; i++)
 				{
 					node = objNode.ChildNodes[i];
 					// Element and attribute names are lowercased before comparison, so these match

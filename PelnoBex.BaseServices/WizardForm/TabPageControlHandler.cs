@@ -193,15 +193,15 @@ namespace PelnoBex.BaseServices.WizardForm
       //now interpret the specific control information
       ProcessXmlSpecificNode();
     }
-    private void LookForSonNodes(XmlNode e)
+    private void LookForSonNodes(XmlNode XmlControlNode)
     {
       //Watch for Child Controls---------------------
-      if (e.HasChildNodes)
+      if (XmlControlNode.HasChildNodes)
       {
-        XmlNodeList p = e.ChildNodes;
-        for (int i=0; i<=p.Count-1; i++)
+        XmlNodeList collChildNodes = XmlControlNode.ChildNodes;
+        for (int i=0; i<=collChildNodes.Count-1; i++)
         {
-          XmlNode myNode = e.ChildNodes[i];
+          XmlNode myNode = XmlControlNode.ChildNodes[i];
           // The last matching container node among the direct children is the one that is kept.
           if (myNode.Name == Constants.my.cux())
           {
@@ -270,15 +270,15 @@ namespace PelnoBex.BaseServices.WizardForm
       return (retTabPage);
     }
 
-    private void AddSonControls(XmlNode e, Control g)
+    private void AddSonControls(XmlNode parentNode, Control parentControl)
     {
-      if (e != null && e.HasChildNodes)
+      if (parentNode != null && parentNode.HasChildNodes)
       {
         XmlNode myNode;
-        XmlNodeList p = e.ChildNodes;
-        for (int i=0; i<=p.Count-1; i++)
+        XmlNodeList collChildNodes = parentNode.ChildNodes;
+        for (int i=0; i<=collChildNodes.Count-1; i++)
         {
-          myNode = e.ChildNodes[i];
+          myNode = parentNode.ChildNodes[i];
           // Only nodes named as controls are built; all other child nodes are ignored.
           if (myNode.Name == Constants.my.ctw())
           {
@@ -286,120 +286,120 @@ namespace PelnoBex.BaseServices.WizardForm
             if (controlType == Constants.my.ctx()) 
             {
               ButtonControlHandler myControlHandler = new ButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cty()) 
             {
               CATAttributesButtonControlHandler myControlHandler = new CATAttributesButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.ctz()) 
             {
               CATErrorListButtonControlHandler myControlHandler = new CATErrorListButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cau()) 
             {
               CATAboutUsButtonControlHandler myControlHandler = new CATAboutUsButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cua()) 
             {
               CATRegisterButtonControlHandler myControlHandler = new CATRegisterButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cub()) 
             {
               CATBalloonHelpButtonControlHandler myControlHandler = new CATBalloonHelpButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuc()) 
             {
               CATLoadParamsButtonControlHandler myControlHandler = new CATLoadParamsButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cgn()) 
             {
               CATThemeSelectorControlHandler myControlHandler = new CATThemeSelectorControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cud()) 
             {
               CATCodeGenerationControlHandler myControlHandler = new CATCodeGenerationControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cue()) 
             {
               CATGlobalSettingsButtonControlHandler myControlHandler = new CATGlobalSettingsButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuf()) 
             {
               CheckBoxControlHandler myControlHandler = new CheckBoxControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cug()) 
             {
               ComboBoxControlHandler myControlHandler = new ComboBoxControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             // The grid receives the flag before it is built, because CreateControl uses it then.
             if (controlType == Constants.my.cuh()) 
             {
               CATDataGridControlHandler myControlHandler = new CATDataGridControlHandler(this.objRootForm, myNode, parentName);
               myControlHandler.CreateDataGridColumns = this.CreateDataGridColumns;
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.bmr()) 
             {
               CATConnectionDataGridControlHandler myControlHandler = new CATConnectionDataGridControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.bny()) 
             {
               CATUserRoleDataGridControlHandler myControlHandler = new CATUserRoleDataGridControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cui()) 
             {
               CATSQLConnectionControlHandler myControlHandler = new CATSQLConnectionControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuj()) 
             {
               GroupBoxControlHandler myControlHandler = new GroupBoxControlHandler(this.objRootForm, myNode, parentName);
               myControlHandler.CreateDataGridColumns = this.CreateDataGridColumns;
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuk()) 
             {
               LabelControlHandler myControlHandler = new LabelControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cul()) 
             {
               ListBoxControlHandler myControlHandler = new ListBoxControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cum()) 
             {
               ProgressBarControlHandler myControlHandler = new ProgressBarControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cun()) 
             {
               RadioButtonControlHandler myControlHandler = new RadioButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuo()) 
             {
               TextBoxControlHandler myControlHandler = new TextBoxControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cup()) 
             {
               CATTreeViewControlHandler myControlHandler = new CATTreeViewControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             // Nested pages of this type recurse as TabPages. The list here leaves out nothing
             // compared with the wizard page version except the ordering of the load-params and
@@ -407,7 +407,7 @@ namespace PelnoBex.BaseServices.WizardForm
             if (controlType == Constants.my.cuq()) 
             {
               TabPageControlHandler myControlHandler = new TabPageControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
           }
         }

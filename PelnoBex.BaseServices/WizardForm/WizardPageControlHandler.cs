@@ -256,18 +256,18 @@ namespace PelnoBex.BaseServices.WizardForm
     /// <summary>
     /// Looking for Controls (SonNodes)
     /// </summary>
-    /// <param name="e">the Child object</param>
-    private void LookForSonNodes(XmlNode e)
+    /// <param name="XmlControlNode">the Child object</param>
+    private void LookForSonNodes(XmlNode XmlControlNode)
     {
       //Watch for Child Controls---------------------
-      if (e.HasChildNodes)
+      if (XmlControlNode.HasChildNodes)
       {
-        XmlNodeList p = e.ChildNodes;
+        XmlNodeList collChildNodes = XmlControlNode.ChildNodes;
         // Every direct child is inspected, so if more than one container node matches, the last
         // one wins.
-        for (int i=0; i<=p.Count-1; i++)
+        for (int i=0; i<=collChildNodes.Count-1; i++)
         {
-          XmlNode myNode = e.ChildNodes[i];
+          XmlNode myNode = XmlControlNode.ChildNodes[i];
           // Only nodes whose name matches the container name are kept; all other children are
           // ignored here.
           if (myNode.Name == Constants.my.cux())
@@ -367,19 +367,19 @@ namespace PelnoBex.BaseServices.WizardForm
     /// <summary>
     /// recursive function: Add Son Controls
     /// </summary>
-    /// <param name="e">Child Node Object</param>
-    /// <param name="g">the parent Control</param>
-    private void AddSonControls(XmlNode e, Control g)
+    /// <param name="parentNode">Child Node Object</param>
+    /// <param name="parentControl">the parent Control</param>
+    private void AddSonControls(XmlNode parentNode, Control parentControl)
     {
       // When the container node is missing, _childNodes is null and the page is built with no
       // children.
-      if (e != null && e.HasChildNodes)
+      if (parentNode != null && parentNode.HasChildNodes)
       {
         XmlNode myNode;
-        XmlNodeList p = e.ChildNodes;
-        for (int i=0; i<=p.Count-1; i++)
+        XmlNodeList collChildNodes = parentNode.ChildNodes;
+        for (int i=0; i<=collChildNodes.Count-1; i++)
         {
-          myNode = e.ChildNodes[i];
+          myNode = parentNode.ChildNodes[i];
           // Only child elements named as controls are built; other nodes such as whitespace or
           // comments are skipped.
           if (myNode.Name == Constants.my.ctw())
@@ -392,62 +392,62 @@ namespace PelnoBex.BaseServices.WizardForm
               // Every child handler receives this page's parent name, not the page itself, so the
               // workbench check passes through unchanged to any depth.
               ButtonControlHandler myControlHandler = new ButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cty()) 
             {
               CATAttributesButtonControlHandler myControlHandler = new CATAttributesButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.ctz()) 
             {
               CATErrorListButtonControlHandler myControlHandler = new CATErrorListButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cau()) 
             {
               CATAboutUsButtonControlHandler myControlHandler = new CATAboutUsButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cua()) 
             {
               CATRegisterButtonControlHandler myControlHandler = new CATRegisterButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cub()) 
             {
               CATBalloonHelpButtonControlHandler myControlHandler = new CATBalloonHelpButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cgn()) 
             {
               CATThemeSelectorControlHandler myControlHandler = new CATThemeSelectorControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuc()) 
             {
               CATLoadParamsButtonControlHandler myControlHandler = new CATLoadParamsButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cud()) 
             {
               CATCodeGenerationControlHandler myControlHandler = new CATCodeGenerationControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cue()) 
             {
               CATGlobalSettingsButtonControlHandler myControlHandler = new CATGlobalSettingsButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuf()) 
             {
               CheckBoxControlHandler myControlHandler = new CheckBoxControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cug()) 
             {
               ComboBoxControlHandler myControlHandler = new ComboBoxControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuh()) 
             {
@@ -455,22 +455,22 @@ namespace PelnoBex.BaseServices.WizardForm
               // The column-creation setting has to be set before CreateControl, because that call
               // builds the grid.
               myControlHandler.CreateDataGridColumns = this.CreateDataGridColumns;
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.bmr()) 
             {
               CATConnectionDataGridControlHandler myControlHandler = new CATConnectionDataGridControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.bny()) 
             {
               CATUserRoleDataGridControlHandler myControlHandler = new CATUserRoleDataGridControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cui()) 
             {
               CATSQLConnectionControlHandler myControlHandler = new CATSQLConnectionControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuj()) 
             {
@@ -478,44 +478,44 @@ namespace PelnoBex.BaseServices.WizardForm
               // Group boxes receive the flag too, so grids nested inside them follow the same
               // setting.
               myControlHandler.CreateDataGridColumns = this.CreateDataGridColumns;
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuk()) 
             {
               LabelControlHandler myControlHandler = new LabelControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cul()) 
             {
               ListBoxControlHandler myControlHandler = new ListBoxControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cum()) 
             {
               ProgressBarControlHandler myControlHandler = new ProgressBarControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cun()) 
             {
               RadioButtonControlHandler myControlHandler = new RadioButtonControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cuo()) 
             {
               TextBoxControlHandler myControlHandler = new TextBoxControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             if (controlType == Constants.my.cup()) 
             {
               CATTreeViewControlHandler myControlHandler = new CATTreeViewControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
             // A nested page of the same type recurses through a new handler; the depth is limited
             // only by how deeply the XML is nested.
             if (controlType == Constants.my.cuq()) 
             {
               WizardPageControlHandler myControlHandler = new WizardPageControlHandler(this.objRootForm, myNode, parentName);
-              g.Controls.Add(myControlHandler.CreateControl());
+              parentControl.Controls.Add(myControlHandler.CreateControl());
             }
           }
         }
