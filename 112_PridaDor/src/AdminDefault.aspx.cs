@@ -21,16 +21,16 @@ namespace PridaDor
 // The code-file name is "AdminDefault.aspx." plus PageSuffix, so a suffix of "cs" gives
 // AdminDefault.aspx.cs; it must name the code-behind file that is emitted alongside.
 Generator.Write("<%@ Page CodeFile=\"AdminDefault.aspx.");
-Generator.Write(Generator.Parameters("PageSuffix").ToString());
+Generator.Write(Generator.Parameters("PageSuffix"));
 Generator.Write("\" MasterPageFile=\"~/MasterPage.master\" Language=\"");
-Generator.Write(Generator.Parameters("PageLanguage").ToString());
+Generator.Write(Generator.Parameters("PageLanguage"));
 // Inherits is the namespace plus ".AdminDefault", which must match the class declared in that
 // code-behind file or the page fails to compile.
 Generator.Write("\" AutoEventWireup=\"false\" Inherits=\"");
-Generator.Write(Generator.Parameters("NameSpace").ToString());
+Generator.Write(Generator.Parameters("NameSpace"));
 Generator.WriteLine(".AdminDefault\" %>");
 Generator.Write("<%@ MasterType TypeName=\"");
-Generator.Write(Generator.Parameters("Namespace").ToString());
+Generator.Write(Generator.Parameters("Namespace"));
 Generator.WriteLine(".CATBaseMaster\" %>");
 // The "Include" prefix registered here is what line 38 uses; renaming one requires renaming the
 // other.
@@ -38,7 +38,7 @@ Generator.WriteLine("<%@ Register TagPrefix=\"Include\" TagName=\"PageGroupTabs\
 // The Import lets the page's inline expressions refer to Settings without qualifying it by the
 // namespace.
 Generator.Write("<%@ Import Namespace=\"");
-Generator.Write(Generator.Parameters("NameSpace").ToString());
+Generator.Write(Generator.Parameters("NameSpace"));
 Generator.WriteLine("\" %>");
 // ContentPlaceHolderid must match a placeholder declared in MasterPage.master.
 Generator.WriteLine("<asp:Content id=\"Content1\" ContentPlaceHolderid=\"PageContent\" Runat=\"Server\">");

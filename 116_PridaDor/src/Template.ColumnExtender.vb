@@ -37,7 +37,7 @@ Partial Public Class Template
         For Each objCol In objTable.Columns
             ' Upper-casing here lets GetColumnDisplayType compare against "HIDDEN" and "DISPLAY
             ' ONLY" without regard to case.
-            Dim currentSelectString As String = objCol.FindCustomParam(SelectStringTag).ToString.ToUpper
+            Dim currentSelectString As String = objCol.FindCustomParam(SelectStringTag).ToUpper
 
             ' A fresh extender per column keeps each column's display type, visibility and
             ' required flag separate.

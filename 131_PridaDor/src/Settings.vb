@@ -53,7 +53,7 @@ Public Class Template
 		' The project type is compared case-insensitively. The same test gates the
 		' session-based members further down, and both tests must stay in step: those members
 		' use HttpContext and need the System.Web imports written here.
-		If Generator.Parameters("Project_Type").ToString().ToUpper() = "VBWEBPROJ" Then
+		If Generator.Parameters("Project_Type").ToUpper() = "VBWEBPROJ" Then
 			Generator.WriteLine("Imports System.Web ")
 			Generator.WriteLine("Imports System.Web.SessionState ")
 		End If
@@ -156,7 +156,7 @@ Public Class Template
 		Next
 		' Everything up to the matching End If is emitted only for web projects. It depends on
 		' HttpContext, session state and the imports added above.
-		If Generator.Parameters("Project_Type").ToString().ToUpper() = "VBWEBPROJ" Then
+		If Generator.Parameters("Project_Type").ToUpper() = "VBWEBPROJ" Then
 			Generator.WriteLine(vbTab & vbTab & "Private Shared ReadOnly Property MySettings() As CatSettingsEntity")
 			Generator.WriteLine(vbTab & vbTab & vbTab & "Get")
 			Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "Dim objSettings As CatSettingsEntity")

@@ -796,7 +796,7 @@ Public Class Template
 
         For Each Column In objTable.Columns
             ' Check for selection tags
-            strSelectString = Column.FindCustomParam(SelectStringTag).ToString.ToUpper
+            strSelectString = Column.FindCustomParam(SelectStringTag).ToUpper
             objColumn = New ColumnExtender(Generator, Column, strSelectString)
 
             DisplayTypeDefinition += objColumn.DisplayTypeDefinitionCS

@@ -71,7 +71,7 @@ Public Class Template
         Generator.Write("SET @UserID = '")
         ' Single quotes are doubled so a user such as a'b stays inside the T-SQL literal as
         ' 'a''b'.
-        Generator.Write(Replace(CStr(Generator.Parameters("DatabaseUser")), "'", "''"))
+        Generator.Write(Replace(Generator.Parameters("DatabaseUser"), "'", "''"))
         Generator.WriteLine("'")
         Generator.WriteLine("EXEC [dbo].[up_LoginPermissions_Grant] @UserID")
 

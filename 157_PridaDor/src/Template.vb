@@ -93,7 +93,7 @@ Public Class Template
 		End If
 		' Unlike the other checks, this one has no default. The value is upper-cased before
 		' the compare, so "Registry", "registry" and "REGISTRY" all match.
-		If Generator.Parameters("ConfigBlockType").ToString.ToUpper = "REGISTRY" Then
+		If Generator.Parameters("ConfigBlockType").ToUpper = "REGISTRY" Then
 			Generator.WriteLine("			<li><a href=""http://www.microsoft.com/technet/treeview/default.asp?url=/technet/prodtechnol/windowsserver2003/proddocs/standard/regedit_assign_specacc.asp"">How To: Maintain Registry Security</a>.</li>")
 		End If
 		If Generator.ParametersBooleanWithDefault("FrameworkSecurity", False) Then

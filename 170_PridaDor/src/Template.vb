@@ -584,7 +584,7 @@ Public Sub ProcessDisplayColumns(ByRef Generator As PelnoBex.SchemaHandler.Schem
 	For Each Column In objTable.Columns
 		' Upper-casing here is what lets ColumnExtender compare against HIDDEN and DISPLAY ONLY no
 		' matter how the setting was typed.
-		columnSelectString = Column.FindCustomParam(SelectStringTag).ToString.ToUpper
+		columnSelectString = Column.FindCustomParam(SelectStringTag).ToUpper
 
 		' Create a ColumnExtender class
 		ColumnExtend = New ColumnExtender(Generator, Column, columnSelectString)
