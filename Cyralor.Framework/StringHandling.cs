@@ -463,9 +463,9 @@ namespace Cyralor.Framework
         #region Password Handling
         public static string EncryptPassword(string cleanString)
         {
-            //Hash the value in array UTF8Encoded to MD5
-            byte[] UTF8Encoded = new UnicodeEncoding().GetBytes(cleanString);
-            byte[] encryptedBytes = ((HashAlgorithm)CryptoConfig.CreateFromName("MD5")).ComputeHash(UTF8Encoded);
+            //Hash the value in array unicodeBytes to MD5
+            byte[] unicodeBytes = new UnicodeEncoding().GetBytes(cleanString);
+            byte[] encryptedBytes = ((HashAlgorithm)CryptoConfig.CreateFromName("MD5")).ComputeHash(unicodeBytes);
             //return the hashed value as a hexadecimal string.
             return BitConverter.ToString(encryptedBytes);
         }
