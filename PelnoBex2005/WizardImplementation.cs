@@ -268,12 +268,12 @@ namespace PelnoBex2005
 
                 
 
-                foreach (KeyValuePair<string, string> param1 in replacementsDictionary)
+                foreach (KeyValuePair<string, string> replacement in replacementsDictionary)
                 {
                     // Every occurrence of REPLACEMENT_SUFFIX is stripped from each key, so
                     // template parameters are stored under their bare names. A stripped key equal
                     // to FORCE_PARAM can set the force flag read below.
-                    PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.AddCustomParam(param1.Key.Replace(Properties.Resources.REPLACEMENT_SUFFIX, ""), param1.Value);
+                    PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.AddCustomParam(replacement.Key.Replace(Properties.Resources.REPLACEMENT_SUFFIX, ""), replacement.Value);
                 }
 
                 PelnoBex.BaseServices.RegistryHelper.RegistryAccessor.LoadRegistrySubKeyToWizardParams();
