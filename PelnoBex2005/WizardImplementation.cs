@@ -614,7 +614,7 @@ namespace PelnoBex2005
             // the solution has no projects.
             EnvDTE.Project newProj = sol.Projects.Item(1);
 
-            return newProj.FullName.ToString();
+            return newProj.FullName;
         }
 
         /// <summary>
