@@ -43,7 +43,7 @@ namespace PelnoBex.BaseServices.UI.Tests
 			{
 				saved.Rows.Add("Shop", "dbo", table);
 			}
-			ParamCache.GlobalWizardParams.AddCustomParam("TableSettings", (object)settings);
+			ParamCache.GlobalWizardParams.AddCustomParam("TableSettings", settings);
 			XmlDocument doc = new XmlDocument();
 			doc.LoadXml("<Control><NAME>dgOptions</NAME><SizeX>400</SizeX><SizeY>200</SizeY><Columns><Column><NAME>Generate</NAME>"
 				+ "<Tag>Generate</Tag><HeaderText>Generate</HeaderText><ColumnType>System.Boolean</ColumnType>"
