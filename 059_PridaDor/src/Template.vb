@@ -12,11 +12,11 @@ Public Class Template
             strADO = "SqlCe"
         End If
         
-        Dim strTemp As String
+        Dim strUserName As String
         ' Pads to at least 20 characters and cuts to exactly 20 so the name fills the fixed-width
         ' "By" column; "Ann" becomes "Ann" plus 17 spaces, and longer names are truncated.
-        strTemp = Generator.Parameters("UserName") & "                    "
-        strTemp = strTemp.Substring(0, 20)
+        strUserName = Generator.Parameters("UserName") & "                    "
+        strUserName = strUserName.Substring(0, 20)
 
         Generator.WriteLine("// ===============================================================================")
         Generator.Write ("// Class Name:   ")
@@ -40,7 +40,7 @@ Public Class Template
         Generator.Write ("// ")
         Generator.Write (Date.Today.ToString("dd-MMM-yyyy"))
         Generator.Write ("          ")
-        Generator.Write (strTemp)
+        Generator.Write (strUserName)
         Generator.WriteLine (" Initial release")
         Generator.WriteLine ("//")
         Generator.WriteLine ("// ===============================================================================")

@@ -15,9 +15,9 @@ Public Class Template
 
         'Strip off the parameters
         Dim TableDescription As String = Generator.EscapedCS(Generator.Table.FindCustomParamWithDefault("Description", Generator.Table.TableName))
-        Dim p As New CascadeItems(Generator, Generator.Table)
+        Dim Cascades As New CascadeItems(Generator, Generator.Table)
 
-        If p.CascadeItemsArray.Count = 0 Then
+        If Cascades.CascadeItemsArray.Count = 0 Then
             Throw New GenerateAbortException("No Cascade Items where found")
         End If
 
@@ -119,7 +119,7 @@ Public Class Template
         Generator.WriteLine("		{")
         Generator.WriteLine("		}")
         Generator.WriteLine("		")
-        For Each CascadeItemCol As CascadeItem In p.CascadeItemsArray
+        For Each CascadeItemCol As CascadeItem In Cascades.CascadeItemsArray
             Generator.WriteLine("// CascadeItemsArray")
             Generator.Write("// CascadeFromColumn = ")
             Generator.Write(CascadeItemCol.CascadeFromColumn)
@@ -170,7 +170,7 @@ Public Class Template
             ParameterColumn = Generator.GetXMLElement(ColumnDisplayType, "ParameterColumn")
             ParameterCondition = Generator.GetXMLElement(ColumnDisplayType, "ParameterCondition")
 
-            If ControlType = "DropDown" And p.IsCascadeToColumn(col.ColumnName) Then
+            If ControlType = "DropDown" And Cascades.IsCascadeToColumn(col.ColumnName) Then
 
                 Generator.WriteLine("		/// <summary>")
                 Generator.Write("		/// Load the ")
@@ -409,8 +409,8 @@ Public Class Template
 
             Dim FoundCascaseItem As Boolean = False
 
-            For Each p As CascadeItem In CascadeItemsArray
-                If p.CascadeFromColumn.ToUpper = ColumnName.ToUpper And p.CascadeToColumn.Trim.Length > 0 Then
+            For Each item As CascadeItem In CascadeItemsArray
+                If item.CascadeFromColumn.ToUpper = ColumnName.ToUpper And item.CascadeToColumn.Trim.Length > 0 Then
                     FoundCascaseItem = True
                 End If
             Next
@@ -422,8 +422,8 @@ Public Class Template
 
             Dim FoundCascaseItem As Boolean = False
 
-            For Each p As CascadeItem In CascadeItemsArray
-                If p.CascadeToColumn.ToUpper = ColumnName.ToUpper And p.CascadeFromColumn.Trim.Length > 0 Then
+            For Each item As CascadeItem In CascadeItemsArray
+                If item.CascadeToColumn.ToUpper = ColumnName.ToUpper And item.CascadeFromColumn.Trim.Length > 0 Then
                     FoundCascaseItem = True
                 End If
             Next
@@ -435,9 +435,9 @@ Public Class Template
 
             Dim Code As String = ""
 
-            For Each p As CascadeItem In CascadeItemsArray
-                If p.CascadeFromColumn.ToUpper = ColumnName.ToUpper Then
-                    Code = Code & p.CascadeCode
+            For Each item As CascadeItem In CascadeItemsArray
+                If item.CascadeFromColumn.ToUpper = ColumnName.ToUpper Then
+                    Code = Code & item.CascadeCode
                 End If
             Next
 

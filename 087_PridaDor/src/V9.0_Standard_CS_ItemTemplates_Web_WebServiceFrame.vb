@@ -14,10 +14,10 @@ Public Class Template
     Public Sub GenerateCode( _
             ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerADO.SchemaGenerator)
 
-        Dim FrameworkUIPresentation As Boolean
+        Dim isWebApplication As Boolean
         ' This decides whether the PageGroupTabs1 and hNavTo fields are emitted into the generated
         ' class.
-        FrameworkUIPresentation = Generator.ParametersBooleanWithDefault("WebApplication", False)
+        isWebApplication = Generator.ParametersBooleanWithDefault("WebApplication", False)
 
         Dim PageName = Generator.Table.PascalCaseName & "WebServiceFrame.aspx"
         Dim PageDescription As String
@@ -70,7 +70,7 @@ Public Class Template
         Generator.Write(Generator.Table.PascalCaseName)
         Generator.WriteLine("WebServiceFrame : System.Web.UI.Page")
         Generator.WriteLine("	{")
-        If FrameworkUIPresentation Then
+        If isWebApplication Then
             Generator.WriteLine("        ")
             Generator.WriteLine("        /// <summary>")
             Generator.WriteLine("        /// PageGroupTabs1 control.")
@@ -119,8 +119,8 @@ Public Class Template
         ' set.
         Generator.WriteLine("			if (IsPostBack && hNavTo != null && hNavTo.Value != null && hNavTo.Value.Length != 0)")
         Generator.WriteLine("			{")
-        ' This branch reads the FrameworkUIPresentation parameter. That is a different parameter
-        ' from the WebApplication value held in the local of the same name.
+        ' This branch reads the FrameworkUIPresentation parameter, not the WebApplication value
+        ' held in isWebApplication.
         If Generator.ParametersBooleanWithDefault("FrameworkUIPresentation", False) Then
             Generator.WriteLine("				if (hNavTo.Value.IndexOf(""UIBlock:"") > -1)")
             Generator.WriteLine("				{")
@@ -243,7 +243,7 @@ Public Class Template
     ''' first column's primary-key column is ColumnName.
     ''' </summary>
     Public Function IsTableSelfReferenced(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerADO.SchemaGenerator, ByVal TableName As String, ByVal ColumnName As String) As Boolean
-        Dim whereIsSelfRef As Boolean = False
+        Dim IsSelfRef As Boolean = False
 
         Dim ChildRel As ADORelationship
         Dim ChildRelCol As ADORelationshipColumn
@@ -255,13 +255,13 @@ Public Class Template
                 ' are ignored, and a relationship with no columns throws.
                 ChildRelCol = ChildRel.RelationshipColumns(0)
                 If ChildRelCol.PKColumnName = ColumnName Then
-                    whereIsSelfRef = True
+                    IsSelfRef = True
                 End If
             End If
         Next
         ' The loop does not stop at the first match. The result is True if any relationship
         ' matched.
-        Return whereIsSelfRef
+        Return IsSelfRef
     End Function
 
 

@@ -639,26 +639,26 @@ Public Class Template
  End Sub
  
  Public Function StandardCatchBlock(ProjectNamespace as String, DbPrefix As String, FrameworkException As Boolean) As String
-  dim StartOfCatchBlock as new System.Text.StringBuilder 
+  dim CatchBlock as new System.Text.StringBuilder 
   If DbPrefix = "SqlCe" Then
-   StartOfCatchBlock.Append("			Catch ex As SqlCeException" + System.Environment.NewLine)
-   StartOfCatchBlock.Append("				ExceptionPublisher.PublishEx(ex, true)" + System.Environment.NewLine)
-   StartOfCatchBlock.Append("				Throw ex" + System.Environment.NewLine)
-   StartOfCatchBlock.Append("			Catch ex As Exception" + System.Environment.NewLine)
-   StartOfCatchBlock.Append("				ExceptionPublisher.PublishEx(ex, true)" + System.Environment.NewLine)
-   StartOfCatchBlock.Append("				Throw ex" + System.Environment.NewLine)
+   CatchBlock.Append("			Catch ex As SqlCeException" + System.Environment.NewLine)
+   CatchBlock.Append("				ExceptionPublisher.PublishEx(ex, true)" + System.Environment.NewLine)
+   CatchBlock.Append("				Throw ex" + System.Environment.NewLine)
+   CatchBlock.Append("			Catch ex As Exception" + System.Environment.NewLine)
+   CatchBlock.Append("				ExceptionPublisher.PublishEx(ex, true)" + System.Environment.NewLine)
+   CatchBlock.Append("				Throw ex" + System.Environment.NewLine)
   Else
-   StartOfCatchBlock.Append("			   Catch ex As Exception" + System.Environment.NewLine)
+   CatchBlock.Append("			   Catch ex As Exception" + System.Environment.NewLine)
    If FrameworkException Then
-    StartOfCatchBlock.Append("			     Dim exPublish As " & ProjectNamespace & "Exception = New " & ProjectNamespace & "Exception(ex.Message)" & System.Environment.NewLine)
-    StartOfCatchBlock.Append("			ExceptionManager.Publish(exPublish)" + System.Environment.NewLine)
-    StartOfCatchBlock.Append("			Throw exPublish" + System.Environment.NewLine)
+    CatchBlock.Append("			     Dim exPublish As " & ProjectNamespace & "Exception = New " & ProjectNamespace & "Exception(ex.Message)" & System.Environment.NewLine)
+    CatchBlock.Append("			ExceptionManager.Publish(exPublish)" + System.Environment.NewLine)
+    CatchBlock.Append("			Throw exPublish" + System.Environment.NewLine)
    Else
-    StartOfCatchBlock.Append("			Throw ex" + System.Environment.NewLine)
+    CatchBlock.Append("			Throw ex" + System.Environment.NewLine)
    End If
  End If
-  StartOfCatchBlock.Append("			End Try" + System.Environment.NewLine)
-  return StartOfCatchBlock.ToString
+  CatchBlock.Append("			End Try" + System.Environment.NewLine)
+  return CatchBlock.ToString
  End Function
  
 End Class

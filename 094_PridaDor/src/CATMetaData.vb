@@ -8,19 +8,19 @@ Public Class Template
     ''' order of the output.
     ''' </summary>
     Sub GenerateCode(ByRef Generator As SchemaGenerator)
-        Dim LayerName As String = "Entity"
-        Dim SELFBUSINESS As Boolean = False
+        Dim entitySuffix As String = "Entity"
+        Dim isLinqToSql As Boolean = False
         ' Under "LINQ To SQL" the generated casts use CATMetadataTable, CATMetadataColumn and
         ' CATMetadataAttribute without the "Entity" suffix.
         If Generator.ParametersWithDefault("LayerArchitecture", "") = "LINQ To SQL" Then
-            LayerName = ""
-            SELFBUSINESS = True
+            entitySuffix = ""
+            isLinqToSql = True
         End If
         ' Padding to 20 characters and then cutting to 20 keeps the "By" column of the header
         ' aligned. "Ann" becomes "Ann" plus 17 spaces, and a longer name is cut to its first 20
         ' characters.
-        Dim FirstName As String = Generator.Parameters("UserName") & "                    "
-        FirstName = FirstName.Substring(0, 20)
+        Dim paddedUserName As String = Generator.Parameters("UserName") & "                    "
+        paddedUserName = paddedUserName.Substring(0, 20)
         Generator.WriteLine("// ===============================================================================")
         Generator.WriteLine("// Class Name:   CATMetaData")
         Generator.WriteLine("//")
@@ -34,7 +34,7 @@ Public Class Template
 
         ' The dd-MMM-yyyy date is 11 characters. After "// " and ten spaces, the name starts at
         ' column 24, under "By" in the header line.
-        Generator.Write("// ") : Generator.Write(System.DateTime.Today.ToString("dd-MMM-yyyy")) : Generator.Write("          ") : Generator.Write(FirstName) : Generator.WriteLine(" Initial release")
+        Generator.Write("// ") : Generator.Write(System.DateTime.Today.ToString("dd-MMM-yyyy")) : Generator.Write("          ") : Generator.Write(paddedUserName) : Generator.WriteLine(" Initial release")
         Generator.WriteLine("//")
         Generator.WriteLine("// ===============================================================================")
         'Namespaces
@@ -428,9 +428,9 @@ Public Class Template
         Generator.WriteLine("			{")
         Generator.WriteLine("				for (int i = 0; i < TableAttributesList.Count; i++)")
         Generator.WriteLine("				{")
-        ' Expands to CATMetadataTableEntity by default, or to CATMetadataTable when LayerName is
+        ' Expands to CATMetadataTableEntity by default, or to CATMetadataTable when entitySuffix is
         ' empty. List items must be of that type or the cast throws.
-        Generator.Write("					CATMetadataTable") : Generator.Write(LayerName) : Generator.Write(" obj = (CATMetadataTable") : Generator.Write(LayerName) : Generator.WriteLine(")TableAttributesList[i];")
+        Generator.Write("					CATMetadataTable") : Generator.Write(entitySuffix) : Generator.Write(" obj = (CATMetadataTable") : Generator.Write(entitySuffix) : Generator.WriteLine(")TableAttributesList[i];")
         Generator.WriteLine("					if (obj.AttributeName.ToUpper() == AttributeName.ToUpper())")
         Generator.WriteLine("					{")
         Generator.WriteLine("						AttributeValue = obj.AttributeValue;")
@@ -442,7 +442,7 @@ Public Class Template
         Generator.WriteLine("			{")
         Generator.WriteLine("				for (int i = 0; i < ColumnAttributesList.Count; i++)")
         Generator.WriteLine("				{")
-        Generator.Write("					CATMetadataColumn") : Generator.Write(LayerName) : Generator.Write(" obj = (CATMetadataColumn") : Generator.Write(LayerName) : Generator.WriteLine(")ColumnAttributesList[i];")
+        Generator.Write("					CATMetadataColumn") : Generator.Write(entitySuffix) : Generator.Write(" obj = (CATMetadataColumn") : Generator.Write(entitySuffix) : Generator.WriteLine(")ColumnAttributesList[i];")
         Generator.WriteLine("					if (obj.AttributeName.ToUpper() == AttributeName.ToUpper() && obj.ColumnName.ToUpper() == ColumnName.ToUpper())")
         Generator.WriteLine("					{")
         ' A column row whose value is "*INHERITED*", in any case, redirects to another attribute
@@ -457,7 +457,7 @@ Public Class Template
         ' a filter, so definitions from every table take part.
         Generator.WriteLine("							for (int j = 0; j < AttributesList.Count; j++)")
         Generator.WriteLine("							{")
-        Generator.Write("								CATMetadataAttribute") : Generator.Write(LayerName) : Generator.Write(" objAttributes = (CATMetadataAttribute") : Generator.Write(LayerName) : Generator.WriteLine(")AttributesList[j];")
+        Generator.Write("								CATMetadataAttribute") : Generator.Write(entitySuffix) : Generator.Write(" objAttributes = (CATMetadataAttribute") : Generator.Write(entitySuffix) : Generator.WriteLine(")AttributesList[j];")
         Generator.WriteLine("								if (objAttributes.AttributeName.ToUpper() == AttributeName.ToUpper() && objAttributes.AttributeScope.ToUpper() == AttributeScope.ToUpper())")
         Generator.WriteLine("								{")
         ' Each hop recurses with the InheritFrom name. An inheritance chain must therefore end at

@@ -3,10 +3,10 @@ Public Class Template
     End Sub
 
     Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerADO.SchemaGenerator)
-        Dim DatabaseClient, TruncatedString As String
+        Dim DatabaseClient, paddedUserName As String
         Dim WebApplication As Boolean = Generator.ParametersBooleanWithDefault("WebApplication", False)
-        TruncatedString = Generator.Parameters("UserName") & "                    "
-        TruncatedString = TruncatedString.Substring(0, 20)
+        paddedUserName = Generator.Parameters("UserName") & "                    "
+        paddedUserName = paddedUserName.Substring(0, 20)
         DatabaseClient = Generator.Parameters("ADONETDatabaseClient")
         If DatabaseClient = "SqlClient" Then
             DatabaseClient = "Sql"
@@ -29,7 +29,7 @@ Public Class Template
         Generator.Write("// ")
         Generator.Write(Date.Today.ToString("dd-MMM-yyyy"))
         Generator.Write("          ")
-        Generator.Write(TruncatedString)
+        Generator.Write(paddedUserName)
         Generator.WriteLine(" Initial release")
         Generator.WriteLine("//")
         Generator.WriteLine("// ===============================================================================")
