@@ -221,19 +221,19 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
         public override void OnWizardPageEnter(WizardPage wp, WizardControl wc)
         {
-            if (((Control)wp).Name == StringTable.ReadStringAt5422Len20())
+            if (wp.Name == StringTable.ReadStringAt5422Len20())
             {
                 wc.ButtonNextText = StringTable.ReadStringAt782Len16();
             }
 
             //Add custom Namespace option to single Table
-            if (((Control)wp).Name == StringTable.ReadStringAt4690Len26())
+            if (wp.Name == StringTable.ReadStringAt4690Len26())
             {
                CheckCustomDefaultNamespace();
             }
 
 
-            PopulateWizardPage_OnEnter_Recurse((Control)wp);
+            PopulateWizardPage_OnEnter_Recurse(wp);
 
         }
 
@@ -270,7 +270,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                     }
 
                 }
-                if (((Control)wp).Name == StringTable.ReadStringAt15206Len30())
+                if (wp.Name == StringTable.ReadStringAt15206Len30())
                 {
                     if (ControlExists(StringTable.ReadStringAt3610Len34()) && ControlExists(StringTable.ReadStringAt2970Len42()))
                     {
@@ -341,14 +341,14 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
 
                 //-- page 3 options
-                if (((Control)wp).Name == StringTable.ReadStringAt5422Len20())
+                if (wp.Name == StringTable.ReadStringAt5422Len20())
                 {
                     wc.ButtonNextText = StringTable.ReadStringAt27574Len12();
 
                 }
                 // The child controls are notified after the page-specific handling above, so any
                 // values they persist on leave come after the project names were written.
-                PopulateWizardPage_OnLeave_Recurse((Control)wp);
+                PopulateWizardPage_OnLeave_Recurse(wp);
                
             }
             catch (Exception ex)

@@ -167,7 +167,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 				if (! blnNeedsConnection)
 					{
 					//We do not want to use a data dictionary so do not open a connection to the data dictionary
-					EnrichWithDataDictionaryResults((OleDbConnection) null, selecteditem);
+					EnrichWithDataDictionaryResults(null, selecteditem);
 					}
 				else
 					{
@@ -197,13 +197,13 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                         else
                             {
                             //Not connected to the Data Dictionary in this call
-                            EnrichWithDataDictionaryResults((OleDbConnection) null, selecteditem);
+                            EnrichWithDataDictionaryResults(null, selecteditem);
                             }
 						}
 					else
 						{
 						//Not connected to the Data Dictionary in this call
-						EnrichWithDataDictionaryResults((OleDbConnection) null, selecteditem);
+						EnrichWithDataDictionaryResults(null, selecteditem);
 						}
 					}
 				}
@@ -2058,7 +2058,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             try
 				{
 				//Look through the db connections and return a schema ADOTables object
-				Tables = new  ADOTables((DataRow) null);
+				Tables = new  ADOTables(null);
 				DataSet dsDatabase = (DataSet) ParamCache.GlobalWizardParams.FindCustomParamObject(StringTable.ReadStringAt37064Len30());
 				foreach (DataRow dr in dsDatabase.Tables[0].Rows)
 					{
@@ -2104,7 +2104,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
             //Read the schema for an entire connection
             try
                 {
-                Tables = new  ADOTables((DataRow) null);
+                Tables = new  ADOTables(null);
                 if (Connection != null)
                     {
                     string[] asp = new string[5];
