@@ -1104,9 +1104,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 
                 // A second generator instance is created for the output step, so only this
                 // instance reports progress through the handler.
-                SchemaGenerator moSchemaGen_1 = new SchemaGenerator();
+                SchemaGenerator moOutputSchemaGen = new SchemaGenerator();
 
-                moSchemaGen_1.GenerateEvent += new BaseGenerator.GenerateEventHandler(handler);
+                moOutputSchemaGen.GenerateEvent += new BaseGenerator.GenerateEventHandler(handler);
 
 
                 //-- advance the phase counter
@@ -1118,11 +1118,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 // nothing, and the method still moves to the last wizard page.
                 if (ParamCache.GlobalWizardParams.FindCustomParam(StringTable.ReadStringAt27864Len20()) == StringTable.ReadStringAt27418Len20())
                 {
-                    moSchemaGen_1.CreateSolution();
+                    moOutputSchemaGen.CreateSolution();
                 }
                 if (ParamCache.GlobalWizardParams.FindCustomParam(StringTable.ReadStringAt27864Len20()) == StringTable.ReadStringAt27112Len14())
                 {
-                    moSchemaGen_1.AddItemToSolution();
+                    moOutputSchemaGen.AddItemToSolution();
                 }
 
                 frmWizard.SetLastWizardPage();

@@ -921,14 +921,14 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 							bolKeepExisting = true;
 						}
 						Table = (ADOTable)objItemRequest.BoundObject;
-						string strAppConfigFilePath1 = StringTable.ReadStringAt3332Len16();
+						string strTemplateSubDirectory = StringTable.ReadStringAt3332Len16();
 						// Every custom template directory is checked in order, so the last
 						// non-empty directory containing the template wins. When none contains it,
 						// the default value from the table is kept.
 						foreach ( string strLName in objGenerateSolutionRequest.CustomTemplateDirectories ) 
 						{
 							if (strLName.Length != 0 && TemplateFileExists(strTemplatePath,strLName)) 
-							{	strAppConfigFilePath1 = strLName;	}
+							{	strTemplateSubDirectory = strLName;	}
 						}
 						//Send status
 						if (strStatusMessage.Length != 0 ) base.StatusChanged(strStatusMessage,base.PercentageComplete(intStatusCount++));
@@ -945,7 +945,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 						}
 						if (blSkip == false)
 						{
-							base.ExecuteTemplate(proj,soln,objReferencedAssemblies,objImportNamespaces,strTemplateScope,strTemplatePath,strOutputPath,strAppConfigFilePath1,bolAddItemsToProject,bolFormatDocument);
+							base.ExecuteTemplate(proj,soln,objReferencedAssemblies,objImportNamespaces,strTemplateScope,strTemplatePath,strOutputPath,strTemplateSubDirectory,bolAddItemsToProject,bolFormatDocument);
 						}
 						System.Windows.Forms.Application.DoEvents();
 					}

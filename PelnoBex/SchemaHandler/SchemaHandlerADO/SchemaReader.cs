@@ -1187,7 +1187,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 				{
 				int posStart = 0;
 				int posEnd = 0;
-				int posLength1 = 0;
+				int elementLength = 0;
 				string oReturned = "";
 	
 				// IndexOf with a string argument uses culture-sensitive comparison, so marker
@@ -1202,14 +1202,14 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 					posEnd = input.IndexOf(StringTable.ReadStringAt3406Len4() + element + StringTable.ReadStringAt3442Len2());
 					if (posEnd != -1)
 						{
-						posLength1 = element.Length;
+						elementLength = element.Length;
 						try
 							{
 							// The start skips the element name plus two characters of marker, and
 							// the length runs up to the closing marker. For example, with posStart
 							// 10, an element of length 5 and posEnd 30, the value starts at 17 and
 							// is 13 characters long.
-							oReturned = input.Substring(posStart + posLength1 + 2, posEnd - posStart - posLength1 - 2);
+							oReturned = input.Substring(posStart + elementLength + 2, posEnd - posStart - elementLength - 2);
 							return oReturned;
 							}
 						catch
