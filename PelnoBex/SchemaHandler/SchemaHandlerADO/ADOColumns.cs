@@ -655,9 +655,9 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                 ADOColumn found = null;
                 for (int i = 0; i < Count; i++)
                 {
-                    ADOColumn s = (ADOColumn)base[i];
-                    if (s.ConnectionName == ConnectionName && s.Schema == Schema && s.TableName == TableName && s.ColumnName == ColumnName)
-                        found = s;
+                    ADOColumn column = (ADOColumn)base[i];
+                    if (column.ConnectionName == ConnectionName && column.Schema == Schema && column.TableName == TableName && column.ColumnName == ColumnName)
+                        found = column;
                 }
                 if (found == null)
                     throw new IndexOutOfRangeException();

@@ -1159,7 +1159,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 		private bool IsParentRelationMatch(ADOTable table, string customparamstargetentity, string AttributeName)
 			{
 			//Checks whether the column is the key column of a child relationship to the given table
-			bool functionReturnValue = false;
+			bool isMatch = false;
 			foreach (ADORelationship childRelationship in table.ChildRelationships)
 				{
 				if (childRelationship.FKSchema + StringTable.ReadStringAt272Len2() + childRelationship.FKTableName == customparamstargetentity)
@@ -1167,11 +1167,11 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 					ADORelationshipColumn firstColumn = childRelationship.RelationshipColumns[0];
 					if (firstColumn.PKColumnName == AttributeName)
 						{
-						functionReturnValue = true;
+						isMatch = true;
 						}
 					}
 				}
-			return functionReturnValue;
+			return isMatch;
 		}
 
 		/// <summary>
