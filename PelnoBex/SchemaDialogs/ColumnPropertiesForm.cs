@@ -401,18 +401,18 @@ namespace SchemaDialogs
 		/// <summary>
 		/// The text between the key's start and end elements, "" when absent
 		/// </summary>
-		private string extractFromString(string OptioningString, string Key)
+		private string extractFromString(string OptionsString, string Key)
 		{
 			string varSettingData = "";
 			if (Key != null && Key != "")
 			{
-				int Start = OptioningString.IndexOf(StringTable.ReadStringAt3406Len2() + Key + StringTable.ReadStringAt3442Len2());
-				int End = OptioningString.IndexOf(StringTable.ReadStringAt3406Len4() + Key + StringTable.ReadStringAt3442Len2());
+				int Start = OptionsString.IndexOf(StringTable.ReadStringAt3406Len2() + Key + StringTable.ReadStringAt3442Len2());
+				int End = OptionsString.IndexOf(StringTable.ReadStringAt3406Len4() + Key + StringTable.ReadStringAt3442Len2());
 				if (Start > -1 && End > -1)
 				{
 					int len = End - Start - Key.Length - 2;
 					if (len > 0)
-						varSettingData = OptioningString.Substring(Start + Key.Length + 2, len);
+						varSettingData = OptionsString.Substring(Start + Key.Length + 2, len);
 				}
 			}
 			return varSettingData;

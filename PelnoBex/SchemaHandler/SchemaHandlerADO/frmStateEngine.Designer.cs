@@ -522,18 +522,18 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 					extractFromString(OptionsString,t.Controls[i]);
 			}
 		}
-		private string extractFromString(string OptioningString, string Key)
+		private string extractFromString(string OptionsString, string Key)
 		{
 			string varSettingData = "";
 			if (Key != null && Key != "")
 			{
-				int Start = OptioningString.IndexOf(StringTable.ReadStringAt3406Len2() + Key + StringTable.ReadStringAt3442Len2());
-				int End = OptioningString.IndexOf(StringTable.ReadStringAt3406Len4() + Key + StringTable.ReadStringAt3442Len2());
+				int Start = OptionsString.IndexOf(StringTable.ReadStringAt3406Len2() + Key + StringTable.ReadStringAt3442Len2());
+				int End = OptionsString.IndexOf(StringTable.ReadStringAt3406Len4() + Key + StringTable.ReadStringAt3442Len2());
 				if (Start > -1 && End > -1)
 				{
 					int len = End - Start - Key.Length - 2;
 					if (len > 0)
-						varSettingData = OptioningString.Substring(Start + Key.Length + 2, len);
+						varSettingData = OptionsString.Substring(Start + Key.Length + 2, len);
 				}
 			}
 			return varSettingData; 			
