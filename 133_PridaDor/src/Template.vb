@@ -721,7 +721,6 @@ Public Class Template
         Dim F_String As String = ""
         Dim F_Name As String = ""
         Dim F_Desc As String = ""
-        Dim Fieldname As String
         Dim FieldType As Object
         Dim FieldObj As Object
 
@@ -748,8 +747,7 @@ Public Class Template
         If F_String.Length <> 0 Then strSortColumnName = F_String
         If F_Name.Length <> 0 Then strSortColumnName = F_Name
         If F_Desc.Length <> 0 Then strSortColumnName = F_Desc
-        Fieldname = strSortColumnName
-        Return Fieldname
+        Return strSortColumnName
     End Function
 
     ''' <summary>
