@@ -1006,10 +1006,10 @@ Public Class Template
 
         For Each objRelationship As SchemaHandler.SchemaHandlerADO.ADORelationship In Generator.Table.ChildRelationships
             If TableExists(objRelationship.FKTableName, Generator.Tables) Then
-                Dim MyFindCustomParam = objRelationship.FindCustomParam("SelectRelationship")
-                If Generator.GetXMLElement(MyFindCustomParam, "RelationshipSelect", "True") = "True" Then
+                Dim SelectRelationship = objRelationship.FindCustomParam("SelectRelationship")
+                If Generator.GetXMLElement(SelectRelationship, "RelationshipSelect", "True") = "True" Then
                     Generator.WriteLine("		")
-                    If Generator.GetXMLElement(MyFindCustomParam, "RelationshipChildCollection", "True") = "True" Then ChildRelationship = True
+                    If Generator.GetXMLElement(SelectRelationship, "RelationshipChildCollection", "True") = "True" Then ChildRelationship = True
                 End If
             End If
         Next
@@ -1055,10 +1055,10 @@ Public Class Template
             Generator.WriteLine("				string sqlWhere;")
             For Each objRelationship As SchemaHandler.SchemaHandlerADO.ADORelationship In Generator.Table.ChildRelationships
                 If TableExists(objRelationship.FKTableName, Generator.Tables) Then
-                    Dim MyFindCustomParam = objRelationship.FindCustomParam("SelectRelationship")
-                    If Generator.GetXMLElement(MyFindCustomParam, "RelationshipSelect", "True") = "True" Then
+                    Dim SelectRelationship = objRelationship.FindCustomParam("SelectRelationship")
+                    If Generator.GetXMLElement(SelectRelationship, "RelationshipSelect", "True") = "True" Then
                         Generator.WriteLine("		")
-                        If Generator.GetXMLElement(MyFindCustomParam, "RelationshipChildCollection", "True") = "True" Then
+                        If Generator.GetXMLElement(SelectRelationship, "RelationshipChildCollection", "True") = "True" Then
                             Generator.WriteLine("				sqlWhere = """";")
                             Where = " "
                             For Each objcolumn1 As SchemaHandler.SchemaHandlerADO.ADORelationshipColumn In objRelationship.RelationshipColumns
@@ -1131,10 +1131,10 @@ Public Class Template
             Generator.WriteLine("				string sqlWhere;")
             For Each objRelationship As SchemaHandler.SchemaHandlerADO.ADORelationship In Generator.Table.ChildRelationships
                 If TableExists(objRelationship.FKTableName, Generator.Tables) Then
-                    Dim MyFindCustomParam = objRelationship.FindCustomParam("SelectRelationship")
-                    If Generator.GetXMLElement(MyFindCustomParam, "RelationshipSelect", "True") = "True" Then
+                    Dim SelectRelationship = objRelationship.FindCustomParam("SelectRelationship")
+                    If Generator.GetXMLElement(SelectRelationship, "RelationshipSelect", "True") = "True" Then
                         Generator.WriteLine("		")
-                        If Generator.GetXMLElement(MyFindCustomParam, "RelationshipChildCollection", "True") = "True" Then
+                        If Generator.GetXMLElement(SelectRelationship, "RelationshipChildCollection", "True") = "True" Then
                             Generator.WriteLine("				sqlWhere = """";")
                             Where = " "
                             For Each objcolumn1 As SchemaHandler.SchemaHandlerADO.ADORelationshipColumn In objRelationship.RelationshipColumns

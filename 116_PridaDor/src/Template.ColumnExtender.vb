@@ -140,15 +140,15 @@ Partial Public Class Template
             ' created and added, but no header or required label.
             If Me.SelectString <> "HIDDEN" Then
 
-                Dim tmpS As String, ControlType As String
+                Dim strColumnDisplayType As String, ControlType As String
                 Dim LookupTable As String, LookupColumn As String, DateControl As String
 
 
-                tmpS = FindCustomParam("ColumnDisplayType")
-                ControlType = Me.Generator.GetXMLElement(tmpS, "ControlType")
-                LookupTable = Me.Generator.GetXMLElement(tmpS, "LookupTable")
-                LookupColumn = Me.Generator.GetXMLElement(tmpS, "LookupColumn")
-                DateControl = Me.Generator.GetXMLElement(tmpS, "DateControl")
+                strColumnDisplayType = FindCustomParam("ColumnDisplayType")
+                ControlType = Me.Generator.GetXMLElement(strColumnDisplayType, "ControlType")
+                LookupTable = Me.Generator.GetXMLElement(strColumnDisplayType, "LookupTable")
+                LookupColumn = Me.Generator.GetXMLElement(strColumnDisplayType, "LookupColumn")
+                DateControl = Me.Generator.GetXMLElement(strColumnDisplayType, "DateControl")
 
 
                 ' A DatePicker column is decided by DateControl alone, ahead of any ControlType
@@ -330,13 +330,13 @@ Partial Public Class Template
 
             Dim buffer As String = ""
 
-            Dim tmpS As String, LookupTable As String, LookupColumn As String, FalseValue As String, TrueValue As String
+            Dim strColumnDisplayType As String, LookupTable As String, LookupColumn As String, FalseValue As String, TrueValue As String
 
-            tmpS = FindCustomParam("ColumnDisplayType")
-            LookupTable = Me.Generator.GetXMLElement(tmpS, "LookupTable")
-            LookupColumn = Me.Generator.GetXMLElement(tmpS, "LookupColumn")
-            FalseValue = Me.Generator.GetXMLElement(tmpS, "FalseValue")
-            TrueValue = Me.Generator.GetXMLElement(tmpS, "TrueValue")
+            strColumnDisplayType = FindCustomParam("ColumnDisplayType")
+            LookupTable = Me.Generator.GetXMLElement(strColumnDisplayType, "LookupTable")
+            LookupColumn = Me.Generator.GetXMLElement(strColumnDisplayType, "LookupColumn")
+            FalseValue = Me.Generator.GetXMLElement(strColumnDisplayType, "FalseValue")
+            TrueValue = Me.Generator.GetXMLElement(strColumnDisplayType, "TrueValue")
 
             Select Case ColumnDisplayType
                 Case "MonthCalendar"

@@ -34,7 +34,7 @@ Partial Public Class Template
         Dim strSSet As String
         Dim strWhereCondition As String
         Dim bEditDelete As Boolean
-        Dim responses As String
+        Dim strCatchBlock As String
         Dim paramDescription As String
         Dim UserName As String
         ' The description is escaped for C# because it is written inside double-quoted string
@@ -53,7 +53,7 @@ Partial Public Class Template
         ' This text is written directly after the closing brace of every generated try block,
         ' so it must start with a catch or finally clause. Changing it changes the error
         ' handling of every generated method at once.
-        responses = StandardCatchBlock(Generator.Parameters("Namespace"), _
+        strCatchBlock = StandardCatchBlock(Generator.Parameters("Namespace"), _
                                        Generator.ParametersBooleanWithDefault("FrameworkException", False))
 
 
@@ -206,7 +206,7 @@ Partial Public Class Template
             Generator.WriteLine("				InitForm();")
         End If
         Generator.WriteLine("			}")
-        Generator.Write(responses)
+        Generator.Write(strCatchBlock)
         Generator.WriteLine("")
         Generator.WriteLine("		}")
 
@@ -252,7 +252,7 @@ Partial Public Class Template
             Next
             Generator.WriteLine("AllowDelete);")
             Generator.WriteLine("			}")
-            Generator.Write(responses)
+            Generator.Write(strCatchBlock)
             Generator.WriteLine("")
             Generator.WriteLine("		}")
         End If
@@ -274,7 +274,7 @@ Partial Public Class Template
         Generator.WriteLine("				}")
         Generator.WriteLine("				base.Dispose( disposing );")
         Generator.WriteLine("			}")
-        Generator.Write(responses)
+        Generator.Write(strCatchBlock)
         Generator.WriteLine("")
         Generator.WriteLine("		}")
         Generator.WriteLine("")
@@ -503,7 +503,7 @@ Partial Public Class Template
         ' setting them do not leave a fresh form marked dirty.
         Generator.WriteLine("				m_FormDataDirty = false;")
         Generator.WriteLine("			}")
-        Generator.Write(responses)
+        Generator.Write(strCatchBlock)
         Generator.WriteLine("")
         Generator.WriteLine("		}")
         Generator.WriteLine("")
@@ -596,7 +596,7 @@ Partial Public Class Template
         Generator.WriteLine("				m_FormDataDirty = false;")
         Generator.WriteLine("")
         Generator.WriteLine("			}")
-        Generator.Write(responses)
+        Generator.Write(strCatchBlock)
         Generator.WriteLine("")
         Generator.WriteLine("		}")
         Generator.WriteLine("")
@@ -664,7 +664,7 @@ Partial Public Class Template
         Generator.WriteLine("Business.Update(""ConnectionString"", obj);")
         Generator.WriteLine("				}")
         Generator.WriteLine("			}")
-        Generator.Write(responses)
+        Generator.Write(strCatchBlock)
         Generator.WriteLine("")
         Generator.WriteLine("			return true;")
         Generator.WriteLine("		}")
@@ -703,7 +703,7 @@ Partial Public Class Template
         Generator.Write(Generator.Table.PascalCaseName)
         Generator.WriteLine("Business.Delete(""ConnectionString"", obj);")
         Generator.WriteLine("			}")
-        Generator.Write(responses)
+        Generator.Write(strCatchBlock)
         Generator.WriteLine("")
         Generator.WriteLine("			return true;")
         Generator.WriteLine("		}")
@@ -856,7 +856,7 @@ Partial Public Class Template
         Generator.WriteLine("					this.Close();")
         Generator.WriteLine("				}")
         Generator.WriteLine("			}")
-        Generator.Write(responses)
+        Generator.Write(strCatchBlock)
         Generator.WriteLine("")
         Generator.WriteLine("		}")
         Generator.WriteLine("")
@@ -961,7 +961,7 @@ Partial Public Class Template
         Generator.WriteLine("					this.Close();")
         Generator.WriteLine("				}")
         Generator.WriteLine("			}")
-        Generator.Write(responses)
+        Generator.Write(strCatchBlock)
         Generator.WriteLine("")
         Generator.WriteLine("		}")
         ' The handler exists only when the button does, because InitializeComponent wires
@@ -1011,7 +1011,7 @@ Partial Public Class Template
             End If
             Generator.WriteLine("				}")
             Generator.WriteLine("			}")
-            Generator.Write(responses)
+            Generator.Write(strCatchBlock)
             Generator.WriteLine("")
             Generator.WriteLine("		}")
         End If
@@ -1053,7 +1053,7 @@ Partial Public Class Template
             Generator.WriteLine("				this.FormBorderStyle = System.Windows.Forms.FormBorderStyle.None;")
             Generator.WriteLine("				this.Dock = System.Windows.Forms.DockStyle.Fill;")
             Generator.WriteLine("			}")
-            Generator.Write(responses)
+            Generator.Write(strCatchBlock)
             Generator.WriteLine("")
         End If
         Generator.WriteLine("		}")

@@ -21,13 +21,13 @@ Public Class Template
     Dim strUser As String = Generator.Parameters("UserName") & Space(20)
     strUser = strUser.Substring(0, 20)
 
-    Dim dataAdapter As String = Generator.Parameters("ADONETDatabaseClient")
+    Dim DbPrefix As String = Generator.Parameters("ADONETDatabaseClient")
 
-      If dataAdapter = "SqlClient" Then
-        dataAdapter = "Sql"
+      If DbPrefix = "SqlClient" Then
+        DbPrefix = "Sql"
       End If
-      If dataAdapter = "SqlServerCe" Then
-        dataAdapter = "SqlCe"
+      If DbPrefix = "SqlServerCe" Then
+        DbPrefix = "SqlCe"
       End If
       Generator.WriteLine("' ===============================================================================")
       Generator.WriteLine("' Class Name:   Lookup")
@@ -159,7 +159,7 @@ Public Class Template
         Generator.WriteLine("           strSql.Append("" WHERE "" + Filter) ")
         Generator.WriteLine("         End If ")
         Generator.Write("         Dim ds As DataSet = ")
-        Generator.Write(dataAdapter)
+        Generator.Write(DbPrefix)
         Generator.WriteLine("Helper.ExecuteDataset(""ConnectionString"", CommandType.Text, strSql.ToString) ")
         Generator.WriteLine("         If ds.Tables(0).Rows.Count > 0 Then ")
         Generator.WriteLine("           If ds.Tables(0).Columns.Count > 3 Then ")

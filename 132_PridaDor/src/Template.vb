@@ -386,8 +386,8 @@ Public Class Template
         ' PURPOSE: To generate simple business validation rules for all table columns
         Dim strCodeToAdd As String = ""
 
-        Dim strRuleType As String
-        Dim strSystemText As String
+        Dim strAddSystemValue As String
+        Dim strUpdateSystemValue As String
         Dim strDefaultSystemValue As String
         Dim strDefaultLiteral As String
 
@@ -425,8 +425,8 @@ Public Class Template
             strUpperValue = column.SimpleBusinessRules.UpperValue
             strFormattedRangeValidationMessage = Replace(column.SimpleBusinessRules.FormattedRangeValidationMessage, """", """""")
 
-            strRuleType = column.SimpleBusinessRules.AddSystemValue
-            strSystemText = column.SimpleBusinessRules.UpdateSystemValue
+            strAddSystemValue = column.SimpleBusinessRules.AddSystemValue
+            strUpdateSystemValue = column.SimpleBusinessRules.UpdateSystemValue
             strDefaultSystemValue = column.SimpleBusinessRules.DefaultSystemValue
             strDefaultLiteral = column.SimpleBusinessRules.DefaultLiteralValue
 

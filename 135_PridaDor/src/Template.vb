@@ -403,49 +403,49 @@ Public Class Template
     End Sub
 
     Public Function StandardCatchBlock(ByVal ProjectNamespace As String, ByVal DbPrefix As String, ByVal FrameworkException As Boolean) As String
-        Dim mdl As New System.Text.StringBuilder
+        Dim sbCatchCode As New System.Text.StringBuilder
 
         If DbPrefix = "SqlCe" Then
-            mdl.Append("			catch (SqlCeException ex)" & System.Environment.NewLine)
-            mdl.Append("			{" & System.Environment.NewLine)
-            mdl.Append("				ExceptionPublisher.PublishEx(ex, true);" & System.Environment.NewLine)
-            mdl.Append("				throw;" & System.Environment.NewLine)
-            mdl.Append("			}" & System.Environment.NewLine)
-            mdl.Append("			catch (Exception ex)" & System.Environment.NewLine)
-            mdl.Append("			{" & System.Environment.NewLine)
-            mdl.Append("				ExceptionPublisher.PublishEx(ex, true);" & System.Environment.NewLine)
-            mdl.Append("				throw;" & System.Environment.NewLine)
-            mdl.Append("			}")
+            sbCatchCode.Append("			catch (SqlCeException ex)" & System.Environment.NewLine)
+            sbCatchCode.Append("			{" & System.Environment.NewLine)
+            sbCatchCode.Append("				ExceptionPublisher.PublishEx(ex, true);" & System.Environment.NewLine)
+            sbCatchCode.Append("				throw;" & System.Environment.NewLine)
+            sbCatchCode.Append("			}" & System.Environment.NewLine)
+            sbCatchCode.Append("			catch (Exception ex)" & System.Environment.NewLine)
+            sbCatchCode.Append("			{" & System.Environment.NewLine)
+            sbCatchCode.Append("				ExceptionPublisher.PublishEx(ex, true);" & System.Environment.NewLine)
+            sbCatchCode.Append("				throw;" & System.Environment.NewLine)
+            sbCatchCode.Append("			}")
         Else
-            mdl.Append("			catch (ArgumentException ex)" & System.Environment.NewLine)
-            mdl.Append("			{" & System.Environment.NewLine)
-            mdl.Append("				" & ProjectNamespace & "ExceptionProcessor.ProcessException(ex);" & System.Environment.NewLine)
+            sbCatchCode.Append("			catch (ArgumentException ex)" & System.Environment.NewLine)
+            sbCatchCode.Append("			{" & System.Environment.NewLine)
+            sbCatchCode.Append("				" & ProjectNamespace & "ExceptionProcessor.ProcessException(ex);" & System.Environment.NewLine)
             If FrameworkException Then
-                mdl.Append("				bool rethrow = ExceptionPolicy.HandleException(ex, ""Global Policy"");" & System.Environment.NewLine)
-                mdl.Append("				if (rethrow)" & System.Environment.NewLine)
-                mdl.Append("				{" & System.Environment.NewLine)
-                mdl.Append("					throw;" & System.Environment.NewLine)
-                mdl.Append("				}" & System.Environment.NewLine)
+                sbCatchCode.Append("				bool rethrow = ExceptionPolicy.HandleException(ex, ""Global Policy"");" & System.Environment.NewLine)
+                sbCatchCode.Append("				if (rethrow)" & System.Environment.NewLine)
+                sbCatchCode.Append("				{" & System.Environment.NewLine)
+                sbCatchCode.Append("					throw;" & System.Environment.NewLine)
+                sbCatchCode.Append("				}" & System.Environment.NewLine)
             Else
-                mdl.Append("				throw;" & System.Environment.NewLine)
+                sbCatchCode.Append("				throw;" & System.Environment.NewLine)
             End If
-            mdl.Append("			}" & System.Environment.NewLine)
-            mdl.Append("			catch (Exception ex)" & System.Environment.NewLine)
-            mdl.Append("			{" & System.Environment.NewLine)
-            mdl.Append("				" & ProjectNamespace & "ExceptionProcessor.ProcessException(ex);" & System.Environment.NewLine)
+            sbCatchCode.Append("			}" & System.Environment.NewLine)
+            sbCatchCode.Append("			catch (Exception ex)" & System.Environment.NewLine)
+            sbCatchCode.Append("			{" & System.Environment.NewLine)
+            sbCatchCode.Append("				" & ProjectNamespace & "ExceptionProcessor.ProcessException(ex);" & System.Environment.NewLine)
             If FrameworkException Then
-                mdl.Append("				bool rethrow = ExceptionPolicy.HandleException(ex, ""Global Policy"");" & System.Environment.NewLine)
-                mdl.Append("				if (rethrow)" & System.Environment.NewLine)
-                mdl.Append("				{" & System.Environment.NewLine)
-                mdl.Append("					throw;" & System.Environment.NewLine)
-                mdl.Append("				}" & System.Environment.NewLine)
+                sbCatchCode.Append("				bool rethrow = ExceptionPolicy.HandleException(ex, ""Global Policy"");" & System.Environment.NewLine)
+                sbCatchCode.Append("				if (rethrow)" & System.Environment.NewLine)
+                sbCatchCode.Append("				{" & System.Environment.NewLine)
+                sbCatchCode.Append("					throw;" & System.Environment.NewLine)
+                sbCatchCode.Append("				}" & System.Environment.NewLine)
             Else
-                mdl.Append("				throw;" & System.Environment.NewLine)
+                sbCatchCode.Append("				throw;" & System.Environment.NewLine)
             End If
-            mdl.Append("			}")
+            sbCatchCode.Append("			}")
         End If
 
-        Return mdl.ToString
+        Return sbCatchCode.ToString
     End Function
 
 End Class

@@ -148,13 +148,13 @@ Public Class Template
         Generator.WriteLine("		/// Array list to hold errors")
         Generator.WriteLine("		/// </summary>")
         Generator.WriteLine("		public ArrayList ErrorCollection = new ArrayList();")
-        Dim AnotherCustomParamList As String
+        Dim SelectRelationship As String
         For Each columnRelationship As SchemaHandler.SchemaHandlerADO.ADORelationship In Generator.Table.ChildRelationships
             If TableExists(columnRelationship.FKTableName, Generator.Tables) Then
-                AnotherCustomParamList = columnRelationship.FindCustomParam("SelectRelationship")
-                If Generator.GetXMLElement(AnotherCustomParamList, "RelationshipSelect", "True") = "True" Then
+                SelectRelationship = columnRelationship.FindCustomParam("SelectRelationship")
+                If Generator.GetXMLElement(SelectRelationship, "RelationshipSelect", "True") = "True" Then
                     Generator.WriteLine("		")
-                    If Generator.GetXMLElement(AnotherCustomParamList, "RelationshipChildCollection", "True") = "True" Then
+                    If Generator.GetXMLElement(SelectRelationship, "RelationshipChildCollection", "True") = "True" Then
                         Generator.WriteLine("		/// <summary>")
                         Generator.Write("		/// Array list to hold ")
                         Generator.Write(columnRelationship.PascalCaseFKTableName)

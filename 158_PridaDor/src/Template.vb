@@ -57,7 +57,7 @@ Partial Public Class Template
 
      Public Function IsTableSelfReferenced(ByRef Generator As sho.SchemaGenerator, ByVal TableName As String, ByVal ColumnName As String) As Boolean
 
-         Dim r As Boolean = False
+         Dim result As Boolean = False
          Dim objRelationship As ADORelationship
          Dim objColumn As ADORelationshipColumn
 
@@ -68,14 +68,14 @@ Partial Public Class Template
 
                  If objColumn.PKColumnName = ColumnName Then
 
-                     r = True
+                     result = True
 
                  End If
 
              End If
          Next
 
-         Return r
+         Return result
 
      End Function
 

@@ -6,7 +6,7 @@ Partial Public Class Template
     Public Sub GenerateCode(ByRef Generator As SchemaGenerator)
         Dim isFirst As Boolean
         Dim SingularObjectName As String
-        Dim HasConcurrencyChecking As Boolean
+        Dim HasGridChildren As Boolean
         Dim HasTabChildren As Boolean
         Dim HasStateEngineColumns As Boolean
         Dim ShowPrintButton As Boolean
@@ -70,7 +70,7 @@ Partial Public Class Template
         Generator.WriteLine("using System.Collections;")
         Generator.WriteLine("using System.ComponentModel;")
         Generator.WriteLine("using System.Data;")
-        HasConcurrencyChecking = False
+        HasGridChildren = False
         Generator.Write("using System.Data.")
         Generator.Write(Generator.Parameters("ADONETDatabaseClient"))
         Generator.WriteLine(";")
@@ -171,7 +171,7 @@ Partial Public Class Template
                 If Generator.GetXMLElement(RelationshipSelect, "RelationshipSelect", "True") = "True" And ChildRelation.FKTable.PKColumns.Count > 0 _
                  AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildCollection", "True") = "True" _
                  AndAlso Generator.GetXMLElement(RelationshipSelect, "RelationshipChildTabControl") = "Show As Grid" Then
-                    HasConcurrencyChecking = True
+                    HasGridChildren = True
                     Generator.WriteLine(vbTab)
                     Generator.WriteLine(vbTab & vbTab & "/// <summary>")
                     Generator.Write(vbTab & vbTab & "/// page level variable to hold dataset for grd")
@@ -292,7 +292,7 @@ Partial Public Class Template
         Next
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & If(HasTabChildren, "))", ")"))
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
-        If HasConcurrencyChecking Then
+        If HasGridChildren Then
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "// setup viewstate entries for each grid" & vbTab)
             For Each ChildRelation As ADORelationship In Generator.Table.ChildRelationships
                 If TableExists(ChildRelation.FKTableName, Generator.Tables) Then
@@ -459,7 +459,7 @@ Partial Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab)
         Generator.Write(Generator.CodePreservationRegion("PageLoadAdditionalButtonAttributes"))
         Generator.WriteLine("")
-        If HasConcurrencyChecking Then
+        If HasGridChildren Then
             Generator.WriteLine(vbTab & vbTab & vbTab)
             Generator.WriteLine(vbTab & vbTab & vbTab & "// Setup childtab control")
             Generator.WriteLine(vbTab & vbTab & vbTab & "ChildTabs1.SingleTabRow = Settings.SingleTabRow;")
@@ -681,7 +681,7 @@ Partial Public Class Template
 #End Region
 
 #Region "Grid related support code"
-        If HasConcurrencyChecking Then
+        If HasGridChildren Then
             Generator.WriteLine(vbTab & vbTab & "#region Grid related support code")
             Generator.WriteLine(vbTab & vbTab & "/// <summary>")
             Generator.WriteLine(vbTab & vbTab & "/// Binds the data to the grid. If data not present within grid variable then LoadGridData gets invoked")
@@ -782,7 +782,7 @@ Partial Public Class Template
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "switch (gridName.ID)")
             Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "{")
-            Dim first As String = ""
+            Dim whereSeparator As String = ""
             Dim opener As String = "'"
             For Each ChildRelation As ADORelationship In Generator.Table.ChildRelationships
                 If TableExists(ChildRelation.FKTableName, Generator.Tables) Then
@@ -797,10 +797,10 @@ Partial Public Class Template
                         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "switch (SortField)")
                         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "{")
                         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "default:")
-                        first = " "
+                        whereSeparator = " "
                         For Each RelationColumn As ADORelationshipColumn In ChildRelation.RelationshipColumns
                             Generator.Write(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "strWhere += """)
-                            Generator.Write(first)
+                            Generator.Write(whereSeparator)
                             Generator.Write("[")
                             Generator.Write(RelationColumn.FKColumnName)
                             Generator.Write("] = ")
@@ -810,7 +810,7 @@ Partial Public Class Template
                             Generator.Write(".Text) + """)
                             Generator.Write(opener)
                             Generator.WriteLine(""";")
-                            first = " AND "
+                            whereSeparator = " AND "
                         Next
                         Generator.Write(vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & vbTab & "strWhere += "" ORDER BY ")
                         Generator.Write(ChildRelation.SqlEncodedFKFullTableNameEscapedCS)
@@ -1283,7 +1283,7 @@ Partial Public Class Template
         Generator.WriteLine("")
         Generator.WriteLine(vbTab & vbTab & vbTab & "this.cmdOk.Click += new System.EventHandler (this.cmdOk_Click);")
         Generator.WriteLine(vbTab & vbTab & vbTab)
-        If HasConcurrencyChecking Then
+        If HasGridChildren Then
             For Each ChildRelation As ADORelationship In Generator.Table.ChildRelationships
                 If TableExists(ChildRelation.FKTableName, Generator.Tables) Then
                     Dim GridName As String = ChildRelation.PascalCaseFKTableName & ChildRelation.RelationshipTableSequenceFormatted
@@ -1747,7 +1747,7 @@ Partial Public Class Template
                     End If
                 End If
             Next
-            If HasConcurrencyChecking Then
+            If HasGridChildren Then
                 Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "// get data for grid(s)")
                 isFirst = True
                 For Each ChildRelation As ADORelationship In Generator.Table.ChildRelationships

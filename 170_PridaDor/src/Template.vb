@@ -271,15 +271,15 @@ Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerA
     Generator.Write(Generator.Table.TableName)
     Generator.WriteLine(""";")
     columnCounter = 1
-    Dim laldcolumn As PelnoBex.SchemaHandler.SchemaHandlerADO.ADOColumn
+    Dim gridColumn As PelnoBex.SchemaHandler.SchemaHandlerADO.ADOColumn
     Dim includeInGrid As Boolean
     ' Same filter and numbering again. The Description label is read for every column but used
     ' only for the included ones.
-    For Each laldcolumn In Generator.Table.Columns
-        includeInGrid = laldcolumn.FindCustomParamBooleanWithDefault("ListSelect", True)
+    For Each gridColumn In Generator.Table.Columns
+        includeInGrid = gridColumn.FindCustomParamBooleanWithDefault("ListSelect", True)
         ' Description is user text placed inside a C# string literal, so it goes through
         ' EscapedCS. The ColumnName mapping below is written as it stands.
-        strLabel = Generator.EscapedCS(laldcolumn.FindCustomParamWithDefault("Description", laldcolumn.ColumnName))
+        strLabel = Generator.EscapedCS(gridColumn.FindCustomParamWithDefault("Description", gridColumn.ColumnName))
         If includeInGrid Then
             Generator.WriteLine("			// ")
             Generator.Write("			// dataGridTextBoxColumn")
@@ -296,7 +296,7 @@ Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerA
             ' MappingName must equal the DataColumn name in the bound table, or the grid shows
             ' nothing for this column.
             Generator.Write(".MappingName = """)
-            Generator.Write(laldcolumn.ColumnName)
+            Generator.Write(gridColumn.ColumnName)
             Generator.WriteLine(""";")
             Generator.Write("			this.dataGridTextBoxColumn")
             Generator.Write(CStr(columnCounter))
