@@ -294,9 +294,9 @@ Public Class Template
 		' a connection and a table have been picked.
 		Generator.WriteLine(vbTab & vbTab & vbTab & "if (ConnectionName.Value.Length != 0 && TableName.Value.Length != 0 && AttributeCategory.Value.Length != 0)")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "{")
-		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblConnectionName.Text = ConnectionName.Value;")
-		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblTableName.Text = TableName.Value;")
-		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblAttributeCategory.Text = AttributeCategory.Value;")
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblConnectionName.Text = Server.HtmlEncode(ConnectionName.Value);")
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblTableName.Text = Server.HtmlEncode(TableName.Value);")
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblAttributeCategory.Text = Server.HtmlEncode(AttributeCategory.Value);")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "LoadGrid();")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "}")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "else")
@@ -756,7 +756,7 @@ Public Class Template
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "// If there is no data to display hide the grid and display the no records label:")
 		' The message names the category, for example "There are no 'TableItems' attributes
 		' specified".
-		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblNoResults.Text = ""There are no '"" + AttributeCategory.Value + ""' attributes specified"";")
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblNoResults.Text = ""There are no '"" + Server.HtmlEncode(AttributeCategory.Value) + ""' attributes specified"";")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "lblNoResults.Visible = true;")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "grdAttributes.Visible = false;")
 		Generator.WriteLine(vbTab & vbTab & vbTab & "}")
