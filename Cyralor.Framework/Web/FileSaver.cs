@@ -73,6 +73,11 @@ namespace Cyralor.Framework.Web
 			set{m_strFileTypes=value;}
 		}
 
+		/// <summary>
+		/// File Types that ASP.NET runs as code or reads as configuration, refused when no File Types are set
+		/// </summary>
+		private static string[] m_arrServerFileTypes = new string[]{".ASPX",".ASMX",".ASHX",".ASAX",".ASCX",".AXD",".ASP",".CONFIG",".MASTER",".SVC",".CSHTML",".VBHTML",".CS",".VB",".SOAP",".REM"};
+
 		#endregion
 		#region Appearance Properties
 		/// <summary>
@@ -332,6 +337,10 @@ namespace Cyralor.Framework.Web
 					{
 						throw new Exception("Incorrect File Type - Allowed types are: "+ m_strFileTypes);
 					}
+				}
+				else if (Array.IndexOf(m_arrServerFileTypes, System.IO.Path.GetExtension(strFileName.TrimEnd('.',' ')).ToUpperInvariant())>=0)
+				{
+					throw new Exception("Incorrect File Type - Server page, code and configuration files are not allowed");
 				}
 
 				// Validate File Size

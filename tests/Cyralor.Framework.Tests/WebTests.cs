@@ -286,6 +286,18 @@ namespace Cyralor.Framework.Tests
 		}
 
 		[Fact]
+		public void ProcessFile_with_no_file_types_set_refuses_a_server_page()
+		{
+			FileSaver saver = NewSaver();
+			HostPage page = new HostPage(saver, delegate { saver.ProcessFile(); });
+
+			WebHost.Post(page, new string[0], "FileSaver_fleinput-photo", "page.aspx", "hello");
+
+			Assert.Equal("Incorrect File Type - Server page, code and configuration files are not allowed", page.Error.Message);
+			Assert.Empty(Directory.GetFiles(folder));
+		}
+
+		[Fact]
 		public void ProcessFile_deletes_the_current_file_when_delete_is_ticked()
 		{
 			File.WriteAllText(Path.Combine(folder, "old.txt"), "old");
