@@ -725,7 +725,7 @@ Public Class Template
         Generator.WriteLine("			}")
         Generator.WriteLine("			else")
         Generator.WriteLine("			{")
-        Generator.WriteLine("				sPath = this.Page.Request.ApplicationPath + ""/"";")
+        Generator.WriteLine("				sPath = this.Page.Request.PhysicalApplicationPath;")
         Generator.WriteLine("			}")
         Generator.WriteLine("")
         Generator.WriteLine("			//Create a sub directory if required:")

@@ -441,7 +441,7 @@ namespace Cyralor.Framework.Web
 			}
 			else
 			{
-				strSaveFolder = this.Page.Request.ApplicationPath + "/";
+				strSaveFolder = this.Page.Request.PhysicalApplicationPath;
 			}
 
 			if (SaveSubDirectory!="")

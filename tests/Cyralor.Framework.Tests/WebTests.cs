@@ -298,6 +298,21 @@ namespace Cyralor.Framework.Tests
 		}
 
 		[Fact]
+		public void ProcessFile_with_no_save_directory_saves_into_the_application_folder()
+		{
+			FileSaver saver = new FileSaver();
+			saver.ID = "photo";
+			saver.AutoManageFileNames = false;
+			string name = Path.GetFileName(folder) + ".txt";
+			HostPage page = new HostPage(saver, delegate { saver.ProcessFile(); });
+
+			WebHost.Post(page, new string[0], "FileSaver_fleinput-photo", name, "hello");
+
+			Assert.Null(page.Error);
+			Assert.Equal("hello", File.ReadAllText(Path.Combine(WebHost.AppPath, name)));
+		}
+
+		[Fact]
 		public void ProcessFile_deletes_the_current_file_when_delete_is_ticked()
 		{
 			File.WriteAllText(Path.Combine(folder, "old.txt"), "old");
