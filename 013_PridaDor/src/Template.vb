@@ -173,9 +173,9 @@ Partial Public Class Template
                     End If
                     ParameterColumnFilter = """" & ParameterColumnFilter & """"
                     If objColumn.IsNumeric Then
-                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue"
+                        ParameterColumnFilter = ParameterColumnFilter & " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue + ""'""" 'This syntaxt generates CascadeColumnValue + "'"
+                        ParameterColumnFilter = ParameterColumnFilter & " + StringHandling.EncodeSql(CascadeColumnValue) + ""'""" 'This syntaxt generates StringHandling.EncodeSql(CascadeColumnValue) + "'"
                     End If
                     FrameCode = FrameCode & ParameterColumnFilter
                     If objColumn.AllowDBNull Then
@@ -232,9 +232,9 @@ Partial Public Class Template
                         ParameterColumnFilter = ParameterColumnFilter & " + ""'"""
                     End If
                     If objColumn.IsNumeric Then
-                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue"
+                        ParameterColumnFilter = ParameterColumnFilter & " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue + ""'""" 'This syntaxt generates CascadeColumnValue + "'"
+                        ParameterColumnFilter = ParameterColumnFilter & " + StringHandling.EncodeSql(CascadeColumnValue) + ""'""" 'This syntaxt generates StringHandling.EncodeSql(CascadeColumnValue) + "'"
                     End If
                     FrameCode = FrameCode & ParameterColumnFilter & System.Environment.NewLine
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "Else" & System.Environment.NewLine
@@ -283,9 +283,9 @@ Partial Public Class Template
                         ParameterColumnFilter = ParameterColumnFilter & " + ""'"""
                     End If
                     If objColumn.IsNumeric Then
-                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue"
+                        ParameterColumnFilter = ParameterColumnFilter & " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        ParameterColumnFilter = ParameterColumnFilter & " + CascadeColumnValue + ""'""" 'This syntaxt generates CascadeColumnValue + "'"
+                        ParameterColumnFilter = ParameterColumnFilter & " + StringHandling.EncodeSql(CascadeColumnValue) + ""'""" 'This syntaxt generates StringHandling.EncodeSql(CascadeColumnValue) + "'"
                     End If
                     FrameCode = FrameCode & ParameterColumnFilter & System.Environment.NewLine
                     FrameCode = FrameCode & vbTab & vbTab & vbTab & vbTab & "Else" & System.Environment.NewLine

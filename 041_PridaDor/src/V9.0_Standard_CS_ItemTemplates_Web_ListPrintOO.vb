@@ -1386,9 +1386,9 @@ Public Class Template
                     ' commandcode string contains '
                     CommandCode = """" & CommandCode & """"
                     If objColumn.IsNumeric Then
-                        CommandCode += " + CascadeColumnValue"
+                        CommandCode += " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        CommandCode += " + CascadeColumnValue""'"""
+                        CommandCode += " + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
                     End If
                     CascadeCode += CommandCode
                     If objColumn.AllowDBNull Then
@@ -1442,9 +1442,9 @@ Public Class Template
                         CommandCode += "'"
                     End If
                     If objColumn.IsNumeric Then
-                        CommandCode += " + CascadeColumnValue"
+                        CommandCode += " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        CommandCode += " + CascadeColumnValue""'"""
+                        CommandCode += " + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
                     End If
                     CascadeCode += CommandCode & ";" & Environment.NewLine
                     CascadeCode += "				}" & Environment.NewLine
@@ -1491,9 +1491,9 @@ Public Class Template
                         CommandCode += "'"
                     End If
                     If objColumn.IsNumeric Then
-                        CommandCode += " + CascadeColumnValue"
+                        CommandCode += " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        CommandCode += " + CascadeColumnValue""'"""
+                        CommandCode += " + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
                     End If
                     CascadeCode += CommandCode & ";" & Environment.NewLine
                     CascadeCode += "				}" & Environment.NewLine

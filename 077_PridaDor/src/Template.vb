@@ -388,9 +388,9 @@ Public Class Template
                     End If
                     WhereClause = """" & WhereClause & """"
                     If col.IsNumeric Then
-                        WhereClause = WhereClause & " + CascadeColumnValue"
+                        WhereClause = WhereClause & " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        WhereClause = WhereClause & " + CascadeColumnValue + ""'"""
+                        WhereClause = WhereClause & " + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
                     End If
                     Code = Code & WhereClause
                     If col.AllowDBNull Then

@@ -213,9 +213,9 @@ Public Class CascadeItems
      		end if
      		strWhereClause = """" & strWhereClause & """"
      		If Column.IsNumeric Then
-      			strWhereClause = strWhereClause & " + CascadeColumnValue"
+      			strWhereClause = strWhereClause & " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
      		else
-      			strWhereClause = strWhereClause & " + CascadeColumnValue + ""'"""
+      			strWhereClause = strWhereClause & " + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
      		end if
 			strCascadeCode = strCascadeCode & strWhereClause
 			

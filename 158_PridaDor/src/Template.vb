@@ -195,9 +195,9 @@ Partial Public Class Template
                      WhereCommand = """" & WhereCommand & """"
 
                      If objColumn.IsNumeric Then
-                         WhereCommand = WhereCommand & " + CascadeColumnValue"
+                         WhereCommand = WhereCommand & " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                      Else
-                         WhereCommand = WhereCommand & " + CascadeColumnValue + ""'"""
+                         WhereCommand = WhereCommand & " + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
                      End If
 
                      FilterCommand = FilterCommand & WhereCommand
@@ -269,9 +269,9 @@ Partial Public Class Template
                      End If
 
                      If objColumn.IsNumeric Then
-                         WhereCommand = WhereCommand & """ + CascadeColumnValue"
+                         WhereCommand = WhereCommand & """ + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                      Else
-                         WhereCommand = WhereCommand & """ + CascadeColumnValue + ""'"""
+                         WhereCommand = WhereCommand & """ + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
 
                      End If
                      FilterCommand = FilterCommand & WhereCommand & ";" & Environment.NewLine
@@ -332,9 +332,9 @@ Partial Public Class Template
                      End If
 
                      If objColumn.IsNumeric Then
-                         WhereCommand = WhereCommand & """ + CascadeColumnValue"
+                         WhereCommand = WhereCommand & """ + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                      Else
-                         WhereCommand = WhereCommand & """ + CascadeColumnValue + ""'"""
+                         WhereCommand = WhereCommand & """ + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
 
                      End If
                      FilterCommand = FilterCommand & WhereCommand & ";" & Environment.NewLine

@@ -101,12 +101,13 @@ Partial Public Class Template
                     ' Wraps the filter in quotes so it becomes a C# string expression. For
                     ' example, ParameterColumn "Active", ParameterCondition "= 1" and
                     ' CascadeColumn "RegionID" on a numeric column give "Active = 1 And RegionID =
-                    ' " + CascadeColumnValue.
+                    ' " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(
+                    ' System.Globalization.CultureInfo.InvariantCulture).
                     CascadeColumValueString = """" & CascadeColumValueString & """"
                     If objValueColumn.IsNumeric Then
-                        CascadeColumValueString &= " + CascadeColumnValue"
+                        CascadeColumValueString &= " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        CascadeColumValueString &= " + CascadeColumnValue + ""'"""
+                        CascadeColumValueString &= " + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
                     End If
                     CascadeCode &= CascadeColumValueString
                     If objColumn.AllowDBNull Then

@@ -64,7 +64,8 @@ Partial Public Class Template
 					' CascadeColumnValue variable in scope wherever this block is inserted.
 					' Example for a numeric column with ParameterColumn "Active",
 					' ParameterCondition "= 1" and CascadeColumn "RegionID": "Active = 1 And
-					' RegionID = " + CascadeColumnValue.
+					' RegionID = " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(
+					' System.Globalization.CultureInfo.InvariantCulture).
 					AdditionalFilter += CascadeColumn & " = "
 					' The quoting choice follows IsNumeric of CascadeColumn when it is in this
 					' table, else of the column being filled.
@@ -75,9 +76,9 @@ Partial Public Class Template
 					If Not objValueColumn.IsNumeric Then AdditionalFilter += "'"
 					AdditionalFilter = """" & AdditionalFilter & """"
 					If objValueColumn.IsNumeric Then
-						AdditionalFilter += " + CascadeColumnValue"
+						AdditionalFilter += " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
 					Else
-						AdditionalFilter += " + CascadeColumnValue + ""'"""
+						AdditionalFilter += " + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
 					End If
 					PopulateCode += AdditionalFilter
 					If objColumn.AllowDBNull Then

@@ -83,9 +83,9 @@ Partial Public Class Template
                     End If
                     WhereClause = """" & WhereClause & """"
                     If objValueColumn.IsNumeric Then
-                        WhereClause = WhereClause & " + CascadeColumnValue"
+                        WhereClause = WhereClause & " + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        WhereClause = WhereClause & " + CascadeColumnValue + ""'"""
+                        WhereClause = WhereClause & " + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
                     End If
 
                     CascadeCode = CascadeCode & WhereClause
@@ -139,9 +139,9 @@ Partial Public Class Template
                         WhereClause = WhereClause & "'"
                     End If
                     If objValueColumn.IsNumeric Then
-                        WhereClause = WhereClause & """ + CascadeColumnValue"
+                        WhereClause = WhereClause & """ + TypeConversion.ConvertToDecimal(CascadeColumnValue).ToString(System.Globalization.CultureInfo.InvariantCulture)"
                     Else
-                        WhereClause = WhereClause & """ + CascadeColumnValue + ""'"""
+                        WhereClause = WhereClause & """ + StringHandling.EncodeSql(CascadeColumnValue) + ""'"""
                     End If
                     CascadeCode = CascadeCode & WhereClause & ";" & Environment.NewLine
 
