@@ -2130,14 +2130,19 @@ namespace PelnoBex.BaseServices.Generator
                 _OutputPathExtension = _OutputPathExtension.Substring(1);
             }
             _PreservedRegionList = new SortedList();
-            // Preserved regions must be read before the old file is deleted. The delete is best
-            // effort, and a failed delete leaves the file in place.
+            // Preserved regions must be read before the old file is deleted. Only a file holding
+            // the generator marker is deleted, so any other file is left for the overwrite check
+            // below. The delete is best effort, and a failed delete leaves the file in place.
             if (System.IO.File.Exists(OutputPath))
             {
                 LoadPreservedRegionSection(OutputPath);
+                bool hadReadError = false;
                 try
                 {
-                    System.IO.File.Delete(OutputPath);
+                    if (GetFileContents(OutputPath, ref hadReadError, false).ToLower().IndexOf(Constants.PELNOBEX_CONTROL_ID) != -1)
+                    {
+                        System.IO.File.Delete(OutputPath);
+                    }
                 }
                 catch { }
             }
@@ -2230,8 +2235,8 @@ namespace PelnoBex.BaseServices.Generator
                 // Determine if we need to output to file or not
                 if (OutputPath != "")
                 {
-                    // An existing file here means either the earlier delete failed or the template
-                    // run created the file.
+                    // An existing file here means the earlier delete failed or was skipped for a file
+                    // without the generator marker, or the template run created the file.
                     bool flgLoadedPresentSource = false;
                     bool flgOutput = true;
                     System.IO.FileInfo fiPresent = new System.IO.FileInfo(OutputPath);

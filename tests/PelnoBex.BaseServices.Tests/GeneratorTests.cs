@@ -86,5 +86,36 @@ namespace PelnoBex.BaseServices.Tests
 			Assert.Equal(new[] { Path.Combine(site, Constants.PELNOBEX_FW_ASSEMBLY_PREFIX, "Cyralor.Framework.dll") }, copied);
 			Assert.Equal("release", File.ReadAllText(copied[0]));
 		}
+
+		// A hand-edited output file without the generator marker was deleted before the
+		// overwrite check, so a deny answer still lost the user's text.
+		[Fact]
+		public void AHandEditedOutputFileIsKeptWhenOverwritingIsDenied()
+		{
+			string output = Path.Combine(m_Folder, "Shop.cs");
+			File.WriteAllText(output, "// my own code");
+			// Edited later than created (Mono reads the creation time as the earlier of the change and write times).
+			File.SetLastWriteTime(output, DateTime.Now.AddDays(1));
+			string testAssembly = typeof(GeneratorTests).Assembly.Location;
+			ParamCache.GlobalWizardParams.AddCustomParam(Constants.PELNOBEX_TEMPLATE_SOURCE_PATH_PARAM, m_Folder);
+			ParamCache.GlobalWizardParams.AddCustomParam(Constants.PELNOBEX_TEMPLATE_DEPLOY_PATH_REGKEY, Path.GetDirectoryName(testAssembly));
+			ParamCache.GlobalWizardParams.AddCustomParam(Constants.PELNOBEX_FILEOPTION_PARAM, Constants.PELNOBEX_FILEOPTION_DENY);
+
+			new BaseGenerator().ExecuteTemplate(null, null, new string[] { }, new string[] { }, "", Path.GetFileName(testAssembly), output, "", false, false);
+
+			Assert.Equal("// my own code", File.ReadAllText(output));
+		}
+	}
+}
+
+namespace PridaDor
+{
+	// The template class ExecuteTemplate looks for, here in the test assembly.
+	public class Template
+	{
+		public void GenerateCode(BaseGenerator Generator)
+		{
+			Generator.Write("// generated");
+		}
 	}
 }
