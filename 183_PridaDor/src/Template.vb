@@ -83,7 +83,7 @@ Public Class Template
         Generator.WriteLine("		private string m_strDatabaseAccessUrl = """";")
         ' The file types that ASP.NET runs as code or reads as configuration, refused when
         ' FileTypes is empty.
-        Generator.WriteLine("		private static string[] m_aryServerFileTypes = new string[] {"".ASPX"", "".ASMX"", "".ASHX"", "".ASAX"", "".ASCX"", "".AXD"", "".ASP"", "".CONFIG"", "".MASTER"", "".SVC"", "".CSHTML"", "".VBHTML"", "".CS"", "".VB"", "".SOAP"", "".REM""};")
+        Generator.WriteLine("		private static string[] m_aryServerFileTypes = new string[] {"".ASPX"", "".ASMX"", "".ASHX"", "".ASAX"", "".AXD"", "".ASP"", "".CONFIG"", "".SVC"", "".CSHTML"", "".VBHTML"", "".SOAP"", "".REM""};")
         Generator.WriteLine("		")
         Generator.WriteLine("		/// <summary>")
         Generator.WriteLine("		/// The path to the directory to be used for saving files (must be relative to the location of the web form using the file saver)")
@@ -558,9 +558,8 @@ Public Class Template
         Generator.WriteLine("						//return ""incorrect type"";")
         Generator.WriteLine("					}")
         Generator.WriteLine("				}")
-        ' With no FileTypes any other type is accepted. Trailing dots and spaces are dropped
-        ' first, as Windows drops them when it saves the file.
-        Generator.WriteLine("				else if(Array.IndexOf(m_aryServerFileTypes, Path.GetExtension(strFile.TrimEnd('.', ' ')).ToUpperInvariant()) >= 0)")
+        ' With no FileTypes any other type is accepted.
+        Generator.WriteLine("				else if(Array.IndexOf(m_aryServerFileTypes, sExt) >= 0)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					throw new Exception(""Incorrect File Type - Server page, code and configuration files are not allowed"");")
         Generator.WriteLine("				}")

@@ -76,7 +76,7 @@ namespace Cyralor.Framework.Web
 		/// <summary>
 		/// File Types that ASP.NET runs as code or reads as configuration, refused when no File Types are set
 		/// </summary>
-		private static string[] m_arrServerFileTypes = new string[]{".ASPX",".ASMX",".ASHX",".ASAX",".ASCX",".AXD",".ASP",".CONFIG",".MASTER",".SVC",".CSHTML",".VBHTML",".CS",".VB",".SOAP",".REM"};
+		private static string[] m_arrServerFileTypes = new string[]{".ASPX",".ASMX",".ASHX",".ASAX",".AXD",".ASP",".CONFIG",".SVC",".CSHTML",".VBHTML",".SOAP",".REM"};
 
 		#endregion
 		#region Appearance Properties
@@ -338,7 +338,7 @@ namespace Cyralor.Framework.Web
 						throw new Exception("Incorrect File Type - Allowed types are: "+ m_strFileTypes);
 					}
 				}
-				else if (Array.IndexOf(m_arrServerFileTypes, System.IO.Path.GetExtension(strFileName.TrimEnd('.',' ')).ToUpperInvariant())>=0)
+				else if (Array.IndexOf(m_arrServerFileTypes, fileExt)>=0)
 				{
 					throw new Exception("Incorrect File Type - Server page, code and configuration files are not allowed");
 				}
