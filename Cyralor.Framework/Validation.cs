@@ -282,5 +282,47 @@ namespace Cyralor.Framework
             }
             return boolValid;
         }
+
+        /// <summary>
+        /// Checks that the value lies within the bounds, compared as numbers when the value and
+        /// the bound are numbers, as dates when they are dates, else as text.
+        /// </summary>
+        /// <param name="InputValue">Value to be validated.</param>
+        /// <param name="LowerValue">Lowest valid value, empty when there is none.</param>
+        /// <param name="UpperValue">Highest valid value, empty when there is none.</param>
+        /// <returns>Returns a boolean indicating if the value is within the range or not.</returns>
+        public static bool RangeValidation(object InputValue, string LowerValue, string UpperValue)
+        {
+            string InputString = InputValue.ToString();
+            string[] Bounds = { LowerValue, UpperValue };
+            for (int i = 0; i < Bounds.Length; i++)
+            {
+                if (Bounds[i].Length == 0)
+                {
+                    continue;
+                }
+                int Comparison;
+                double InputNumber, BoundNumber;
+                DateTime InputDate, BoundDate;
+                if (Double.TryParse(InputString, out InputNumber) && Double.TryParse(Bounds[i], out BoundNumber))
+                {
+                    Comparison = InputNumber.CompareTo(BoundNumber);
+                }
+                else if (DateTime.TryParse(InputString, out InputDate) && DateTime.TryParse(Bounds[i], out BoundDate))
+                {
+                    Comparison = InputDate.CompareTo(BoundDate);
+                }
+                else
+                {
+                    Comparison = String.Compare(InputString, Bounds[i]);
+                }
+                // The lower bound (i == 0) fails below it, the upper bound above it.
+                if ((i == 0 && Comparison < 0) || (i == 1 && Comparison > 0))
+                {
+                    return false;
+                }
+            }
+            return true;
+        }
     }
 }

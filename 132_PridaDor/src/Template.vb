@@ -421,8 +421,8 @@ Public Class Template
             bEnabledOnAdd = column.SimpleBusinessRules.EnabledOnAdd
             bEnabledOnUpdate = column.SimpleBusinessRules.EnabledOnUpdate
             bPerformRangeCheck = column.SimpleBusinessRules.PerformRangeCheck
-            strLowerValue = column.SimpleBusinessRules.LowerValue
-            strUpperValue = column.SimpleBusinessRules.UpperValue
+            strLowerValue = Replace(column.SimpleBusinessRules.LowerValue, """", """""")
+            strUpperValue = Replace(column.SimpleBusinessRules.UpperValue, """", """""")
             strFormattedRangeValidationMessage = Replace(column.SimpleBusinessRules.FormattedRangeValidationMessage, """", """""")
 
             strAddSystemValue = column.SimpleBusinessRules.AddSystemValue
@@ -467,14 +467,14 @@ Public Class Template
             'Check field is within valid range
             '==========================================================================================
             If column.Updatable Then
-                If bPerformRangeCheck And Not (strRegexPattern = "") Then
+                If bPerformRangeCheck Then
                     strCodeToAdd += "			If Not (obj." & column.PascalCaseName & " Is Nothing) AndAlso Not (obj." & column.PascalCaseName & " .ToString().Length = 0) Then" & Environment.NewLine
-                    strCodeToAdd += "				If Validation.RegexValidation(obj." & column.PascalCaseName & ", """ & strRegexPattern & """) Then" & Environment.NewLine
+                    strCodeToAdd += "				If Not Validation.RangeValidation(obj." & column.PascalCaseName & ", """ & strLowerValue & """, """ & strUpperValue & """) Then" & Environment.NewLine
                     strCodeToAdd += "					obj.ErrorCollection.Add(""" & strFormattedRangeValidationMessage & """)" & Environment.NewLine
                     strCodeToAdd += "				End If" & Environment.NewLine
                     strCodeToAdd += "			End If" & Environment.NewLine
                 End If
-            End If ' field is updatable and range check is selected and pattern has been specifed
+            End If ' field is updatable and range check is selected
         Next ' end of columns loop
 
         ' Set return string

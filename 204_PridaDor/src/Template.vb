@@ -991,11 +991,11 @@ Public Class Template
             End If
 
 
-            If objColumn.Updatable AndAlso PerformRangeCheck And PatternMatchingString <> "" Then
+            If objColumn.Updatable AndAlso PerformRangeCheck Then
 
                 SbStr = SbStr & "			if(this." & objColumn.PascalCaseName & " != null && this." & objColumn.PascalCaseName & " .ToString().Length != 0)" & System.Environment.NewLine
                 SbStr = SbStr & "			{" & System.Environment.NewLine
-                SbStr = SbStr & "				if (Validation.RegexValidation(this." & objColumn.PascalCaseName & ", @""" & PatternMatchingString.Replace("""", """""") & """))" & System.Environment.NewLine
+                SbStr = SbStr & "				if (!Validation.RangeValidation(this." & objColumn.PascalCaseName & ", @""" & LowerValue.Replace("""", """""") & """, @""" & UpperValue.Replace("""", """""") & """))" & System.Environment.NewLine
                 SbStr = SbStr & "				{" & System.Environment.NewLine
                 SbStr = SbStr & "					ErrorCollection.Add(""" & FormattedRangeErrorMessage & """);" & System.Environment.NewLine
                 SbStr = SbStr & "				}" & System.Environment.NewLine

@@ -56,6 +56,17 @@ namespace Cyralor.Framework.Tests
 		}
 
 		[Fact]
+		public void RangeValidation_accepts_only_values_within_the_given_bounds()
+		{
+			Assert.True(Validation.RangeValidation("9", "1", "10"));
+			Assert.False(Validation.RangeValidation("11", "1", "10"));
+			Assert.False(Validation.RangeValidation(0, "1", "10"));
+			Assert.True(Validation.RangeValidation("500", "1", ""));
+			Assert.True(Validation.RangeValidation("03/05/2007", "01/01/2007", "12/31/2007"));
+			Assert.False(Validation.RangeValidation("03/05/2008", "01/01/2007", "12/31/2007"));
+		}
+
+		[Fact]
 		public void InvalidateControl_marks_the_validator_of_that_control()
 		{
 			WebHost.Init();
