@@ -55,6 +55,7 @@ namespace PelnoBex.BaseServices
 		public const string DefaultAdminUser = "admin";
 		public const string DefaultAdminUserKey = "DefaultAdminUser";
 		public const string DefaultConnectionPassword = "";
+		public const string DefaultConnectionPasswordKey = "DefaultConnectionPassword";
 		public const string DefaultUser = "user";
 		public const string DefaultUserKey = "DefaultUser";
 		public const string DefaultUserPassword = "password";

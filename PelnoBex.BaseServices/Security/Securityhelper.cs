@@ -957,7 +957,7 @@ namespace PelnoBex.BaseServices.Security
 
         /// <summary>
         /// Rebuilds the connection string with the password
-        /// replaced by the default one.
+        /// replaced by the DefaultConnectionPassword parameter's one (by default the built-in one).
         /// </summary>
         private static string parseConnectionString(string sRepositoryConnectionString)
         {
@@ -989,7 +989,7 @@ namespace PelnoBex.BaseServices.Security
                         
 						if (sParamUpper.Equals(ConstantsInternal.Password))
 						{
-							sValue = ConstantsInternal.DefaultConnectionPassword;
+							sValue = ParamCache.GlobalWizardParams.FindCustomParamWithDefault(ConstantsInternal.DefaultConnectionPasswordKey, ConstantsInternal.DefaultConnectionPassword);
 						}
 						sParsedConnectionString = sParsedConnectionString + sParam + sEquals + sValue + sSemiColon;
 					}
