@@ -456,7 +456,7 @@ Public Class Template
             If column.Updatable Then
                 If Not (strPatternMatchType = "None") And Not (strRegexPattern = "") Then
                     strCodeToAdd += "			If Not (obj." & column.PascalCaseName & " Is Nothing) AndAlso Not (obj." & column.PascalCaseName & " .ToString().Length = 0) Then" & Environment.NewLine
-                    strCodeToAdd += "				If Validation.RegexValidation(obj." & column.PascalCaseName & ", """ & strRegexPattern & """) Then" & Environment.NewLine
+                    strCodeToAdd += "				If Not Validation.RegexValidation(obj." & column.PascalCaseName & ", """ & strRegexPattern & """) Then" & Environment.NewLine
                     strCodeToAdd += "					obj.ErrorCollection.Add(""" & strFormattedRegexValidationMessage & """)" & Environment.NewLine
                     strCodeToAdd += "				End If" & Environment.NewLine
                     strCodeToAdd += "			End If" & Environment.NewLine

@@ -983,7 +983,7 @@ Public Class Template
             If objColumn.Updatable AndAlso PatternMatchType <> "None" And PatternMatchingString <> "" Then
                 SbStr = SbStr & "			if(this." & objColumn.PascalCaseName & " != null && this." & objColumn.PascalCaseName & " .ToString().Length != 0)" & System.Environment.NewLine
                 SbStr = SbStr & "			{" & System.Environment.NewLine
-                SbStr = SbStr & "				if (Validation.RegexValidation(this." & objColumn.PascalCaseName & ", @""" & PatternMatchingString.Replace("""", """""") & """))" & System.Environment.NewLine
+                SbStr = SbStr & "				if (!Validation.RegexValidation(this." & objColumn.PascalCaseName & ", @""" & PatternMatchingString.Replace("""", """""") & """))" & System.Environment.NewLine
                 SbStr = SbStr & "				{" & System.Environment.NewLine
                 SbStr = SbStr & "					ErrorCollection.Add(""" & FormattedPatternMatchingErrorMessage & """);" & System.Environment.NewLine
                 SbStr = SbStr & "				}" & System.Environment.NewLine
