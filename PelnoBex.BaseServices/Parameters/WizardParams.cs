@@ -1471,6 +1471,7 @@ namespace PelnoBex.BaseServices.Parameters
 					catch
 					{}
 					System.Runtime.Serialization.Formatters.Soap.SoapFormatter sf = new System.Runtime.Serialization.Formatters.Soap.SoapFormatter();
+					sf.Binder = new RepositorySoapBinder();
 					f = System.IO.File.Open(RepositoryPath, System.IO.FileMode.Open, System.IO.FileAccess.Read);
 					CustomParams = (System.Collections.SortedList)sf.Deserialize(f);
 					f.Close();
@@ -1529,6 +1530,7 @@ namespace PelnoBex.BaseServices.Parameters
 					catch
 					{}
 					System.Runtime.Serialization.Formatters.Soap.SoapFormatter sf = new System.Runtime.Serialization.Formatters.Soap.SoapFormatter();
+					sf.Binder = new RepositorySoapBinder();
 					f = System.IO.File.Open(RepositoryPath, System.IO.FileMode.Open, System.IO.FileAccess.Read);
 					CustomParams = (System.Collections.SortedList)sf.Deserialize(f);
 					f.Close();
@@ -1819,6 +1821,30 @@ namespace PelnoBex.BaseServices.Parameters
 			CONTENT_GENERATION = 0,
 			ITEM_TEMPLATE = 1,
 			PROJECT_TEMPLATE = 2,
+		}
+
+		// *********************************************************************
+
+		/// <summary>
+		/// Lets a SOAP repository file build only what a parameter list holds: the SortedList with its
+		/// comparer and arrays, and string, boolean or data set values (a data set also writes its
+		/// version). Any other type is refused.
+		/// </summary>
+		private class RepositorySoapBinder : System.Runtime.Serialization.SerializationBinder
+		{
+			private static readonly Type[] m_AllowedTypes = new Type[] { typeof(System.Collections.SortedList), typeof(System.Collections.Comparer), typeof(System.Globalization.CompareInfo), typeof(object[]), typeof(string), typeof(bool), typeof(DataSet), typeof(Version) };
+
+			public override Type BindToType(string assemblyName, string typeName)
+			{
+				foreach (Type AllowedType in m_AllowedTypes)
+				{
+					if (AllowedType.FullName == typeName)
+					{
+						return AllowedType;
+					}
+				}
+				throw new System.Runtime.Serialization.SerializationException(typeName);
+			}
 		}
 
 		#region Member Variables

@@ -1,6 +1,8 @@
 using System;
+using System.Collections;
 using System.Data;
 using System.IO;
+using System.Runtime.Serialization;
 using PelnoBex.BaseServices.Parameters;
 using Xunit;
 
@@ -101,6 +103,68 @@ namespace PelnoBex.BaseServices.Tests
 			ParamCache.GlobalWizardParams.AddCustomParam("ProjectName=Shop");
 
 			Assert.Equal("Shop", ParamCache.GlobalWizardParams.FindCustomParam("ProjectName"));
+		}
+
+		// Writes a parameter list as the older SOAP repository files hold it.
+		private static string WriteSoapFile(SortedList Params)
+		{
+			string path = Path.Combine(Path.GetTempPath(), "params-" + Guid.NewGuid().ToString("N") + ".xml");
+			IFormatter sf = (IFormatter)Activator.CreateInstance(Type.GetType("System.Runtime.Serialization.Formatters.Soap.SoapFormatter, System.Runtime.Serialization.Formatters.Soap, Version=4.0.0.0, Culture=neutral, PublicKeyToken=b03f5f7f11d50a3a", true));
+			using (Stream f = File.Create(path))
+			{
+				sf.Serialize(f, Params);
+			}
+			return path;
+		}
+
+		[Fact]
+		public void LegacySoapParametersLoad()
+		{
+			DataSet items = new DataSet("ConnectionItems");
+			items.Tables.Add("ConnectionItem").Columns.Add("ConnectionName");
+			items.Tables[0].Rows.Add("Main");
+			SortedList saved = new SortedList();
+			saved.Add("NAMESPACE", "Acme.Shop");
+			saved.Add("SILENT", true);
+			saved.Add("CONNECTIONITEM", items);
+			saved.Add("DESCRIPTION", null);
+			string path = WriteSoapFile(saved);
+			try
+			{
+				ParamCache.GlobalWizardParams.DeserializeParameters(path);
+
+				Assert.Equal("Acme.Shop", ParamCache.GlobalWizardParams.FindCustomParam("Namespace"));
+				Assert.True(ParamCache.GlobalWizardParams.FindCustomParamBoolean("Silent"));
+				DataSet back = (DataSet)ParamCache.GlobalWizardParams.FindCustomParamObject("ConnectionItem");
+				Assert.Equal("Main", back.Tables[0].Rows[0]["ConnectionName"]);
+				Assert.True(ParamCache.GlobalWizardParams.CustomParamExists("Description"));
+			}
+			finally
+			{
+				File.Delete(path);
+			}
+		}
+
+		// The SOAP reader built any type the file named; a parameter holds a string, a boolean or a data set.
+		[Fact]
+		public void LegacySoapFileWithAValueOfAnotherTypeIsNotLoaded()
+		{
+			SortedList saved = new SortedList();
+			saved.Add("NAMESPACE", "Acme.Shop");
+			saved.Add("HOMEPAGE", new Uri("http://localhost/shop/"));
+			string path = WriteSoapFile(saved);
+			try
+			{
+				Exception logged = Record.Exception(() => ParamCache.GlobalWizardParams.DeserializeParameters(path));
+
+				Assert.False(ParamCache.GlobalWizardParams.CustomParamExists("HomePage"));
+				// The refused file is logged, and the error log stops at the hidden pool here (README).
+				Assert.IsType<NullReferenceException>(logged);
+			}
+			finally
+			{
+				File.Delete(path);
+			}
 		}
 	}
 }
