@@ -1350,6 +1350,7 @@ namespace PelnoBex.BaseServices.Parameters
 							if (strParamToDelete == PelnoBex.BaseServices.Constants.TAG_DeployParamNames_MERGEOVERWRITEALL)
 							{
 								m_MergeOverwriteAllChoice = true;
+								m_MergeOverwriteChoice = true;
 								fRetVal = true;
 							}
 							else if (strParamToDelete == PelnoBex.BaseServices.Constants.TAG_DeployParamNames_MERGEPRESERVEALL)
