@@ -1773,6 +1773,7 @@ namespace PelnoBex.BaseServices.Parameters
 				byte[] ByteArray = enc.GetBytes(ByteValue);
 				System.IO.Stream memoryStream = new System.IO.MemoryStream(ByteArray);
 				System.Runtime.Serialization.Formatters.Soap.SoapFormatter serializer = new System.Runtime.Serialization.Formatters.Soap.SoapFormatter();
+				serializer.Binder = new RepositorySoapBinder();
 				MyDataSet = (DataSet)serializer.Deserialize(memoryStream);
 				memoryStream.Close();
 			}
@@ -1827,7 +1828,7 @@ namespace PelnoBex.BaseServices.Parameters
 		// *********************************************************************
 
 		/// <summary>
-		/// Lets a SOAP repository file build only what a parameter list holds: the SortedList with its
+		/// Lets a SOAP repository file or data set value build only what a parameter list holds: the SortedList with its
 		/// comparer and arrays, and string, boolean or data set values (a data set also writes its
 		/// version). Any other type is refused.
 		/// </summary>
