@@ -1828,9 +1828,9 @@ namespace PelnoBex.BaseServices.Parameters
 		// *********************************************************************
 
 		/// <summary>
-		/// Lets a SOAP repository file or data set value build only what a parameter list holds: the SortedList with its
-		/// comparer and arrays, and string, boolean or data set values (a data set also writes its
-		/// version). Any other type is refused.
+		/// Lets a SOAP repository file or data set value build only what a parameter list holds:
+		/// the SortedList with its comparer and arrays, and string, boolean or data set values (a
+		/// data set also writes its version). Any other type is refused.
 		/// </summary>
 		private class RepositorySoapBinder : System.Runtime.Serialization.SerializationBinder
 		{
