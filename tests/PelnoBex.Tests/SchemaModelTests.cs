@@ -140,6 +140,33 @@ namespace PelnoBex.Tests
         }
 
         [Fact]
+        public void ArtifactsCacheReadsTheArtifactsDataFile()
+        {
+            // The other data sets are given as loaded: their XML/XSD loads read the hidden pool.
+            string installDir = System.IO.Path.Combine(System.IO.Path.GetTempPath(), Guid.NewGuid().ToString("N"));
+            System.IO.Directory.CreateDirectory(System.IO.Path.Combine(installDir, Common.ArtifactsFolderName));
+            System.IO.File.WriteAllText(System.IO.Path.Combine(installDir, Common.ArtifactsFolderName, "Artifacts.xml"),
+                "<Artifacts><Artifact><Name>usp_OrdersSelect</Name></Artifact></Artifacts>");
+            try
+            {
+                SchemaCache.dsAttributes = SchemaCache.dsColumnAttributes = SchemaCache.dsAttributeScreens = new DataSet();
+                SchemaCache.dsAttributeTabs = SchemaCache.dsAttributeTabItems = SchemaCache.dsEntities = new DataSet();
+                SchemaCache.dsEntityAttributes = SchemaCache.dsEntityTypes = SchemaCache.dsEntityValues = new DataSet();
+                SchemaCache.dsExcludedTables = SchemaCache.dsMustGenerateTables = SchemaCache.dsTemplateHeaders = new DataSet();
+                SchemaCache.dsQueueManagers = SchemaCache.dsSubSystemPacks = new DataSet();
+                SchemaCache.dsArtifacts = null;
+                PelnoBex.BaseServices.Parameters.ParamCache.GlobalWizardParams.AddCustomParam(Common.ParamInstallDir, installDir);
+                SchemaCache.InitialiseXmlDataSets(false);
+                Assert.Equal("usp_OrdersSelect", SchemaCache.dsArtifacts.Tables["Artifact"].Rows[0]["Name"]);
+            }
+            finally
+            {
+                SchemaCache.ClearXmlDataSets();
+                System.IO.Directory.Delete(installDir, true);
+            }
+        }
+
+        [Fact]
         public void PascalCaseNameStopsAtTheHiddenStringPool()
         {
             // PascalCaseName reads its override key from SchemaDialogs.StringTable, whose data is

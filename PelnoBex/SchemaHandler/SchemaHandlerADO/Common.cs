@@ -53,6 +53,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
 		public const string cTemplateHeaderSchemaFileName = "TemplateHeaders.xsd";
 		public const string cMessageQueueManagerXMLFileName = "MessageQueueManager.xml";
 		public const string cMessageQueueManagerXSDFileName = "MessageQueueManager.xsd";
+		public const string cArtifactsXMLFileName = "Artifacts.xml";
 		public const string cSubSystemPacksFileKey = "SubSystemPacks";
 		public const string cSubSystemPacksXMLFileName = "SubSystemPacks.xml";
 		public const string cSubSystemPacksXSDFileName = "SubSystemPacks.xsd";

@@ -621,7 +621,7 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO {
 				//===========================================================================			
 				string artifactsDirectory = System.IO.Path.Combine( installationDirectory, Common.ArtifactsFolderName );
 				mArtifactsDataFile = System.IO.Path.Combine( artifactsDirectory,
-					Common.cTemplateHeaderDataFileName );
+					Common.cArtifactsXMLFileName );
 
 				//===========================================================================
 				// Initialise Common DataSets used by both Auto and Message Generators (cache of the XML datasets)
