@@ -348,17 +348,17 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                             if (! column.CustomParamExists(strSimpleAttribute))
                                 {
                                 // When the attribute is flagged to use the column name, the value
-                                // is replaced per column data type from the column attribute set.
-                                // strValue is passed by ref, so the replaced value carries on into
-                                // later columns of the same table as well.
+                                // is replaced per column data type from the column attribute set;
+                                // a data type without a row keeps the attribute's own value.
+                                string strColumnValue = strValue;
                                 if (blnUseColumnName)
                                     {
                                     string strDataType = column.DataType;
                                     string strDataTypeOut = "";
-                                    SwapInLookupDataTypeFromDataTable(strSimpleAttribute, strDataType, ref strDataTypeOut, ref strValue);
+                                    SwapInLookupDataTypeFromDataTable(strSimpleAttribute, strDataType, ref strDataTypeOut, ref strColumnValue);
                                     }
 
-                                column.AddCustomParam(strSimpleAttribute, strValue);
+                                column.AddCustomParam(strSimpleAttribute, strColumnValue);
                                 }
                             }
                         }
@@ -923,16 +923,16 @@ namespace PelnoBex.SchemaHandler.SchemaHandlerADO
                                     string DataType = adocolumn.DataType;
                                     if (adocolumn.CustomParamExists(strSimpleAttribute))
                                         {
+                                        string ColumnAlternative = Alternative;
+                                        string ColumnDefaultParamValue = DefaultParamValue;
                                         if (blnUseColumnName)
                                             {
-                                            // Alternative and DefaultParamValue are replaced in
-                                            // place, so the swapped values carry into the rows
-                                            // written for later columns and tables of the same
-                                            // attribute.
-                                            SwapInLookupDataTypeFromDataTable(strSimpleAttribute, DataType, ref Alternative, ref DefaultParamValue);
+                                            // The swapped values hold for this column only; a data
+                                            // type without a row keeps the attribute's own values.
+                                            SwapInLookupDataTypeFromDataTable(strSimpleAttribute, DataType, ref ColumnAlternative, ref ColumnDefaultParamValue);
                                             }
-                                        string DetailOut = adocolumn.FindCustomParamWithDefault(strSimpleAttribute, DefaultParamValue);
-                                        MetaDataHelper.AddOrUpdateCATMetadataColumn(conn, strDatabaseName, adocolumn.ConnectionName, adotable.FullTableName, adocolumn.ColumnName, strSimpleAttribute, adocolumn.OrdinalPosition, DataType, DetailOut, MetaDataType, Alternative, DefaultParamValue);
+                                        string DetailOut = adocolumn.FindCustomParamWithDefault(strSimpleAttribute, ColumnDefaultParamValue);
+                                        MetaDataHelper.AddOrUpdateCATMetadataColumn(conn, strDatabaseName, adocolumn.ConnectionName, adotable.FullTableName, adocolumn.ColumnName, strSimpleAttribute, adocolumn.OrdinalPosition, DataType, DetailOut, MetaDataType, ColumnAlternative, ColumnDefaultParamValue);
                                         }
                                     }
                                 }
