@@ -138,7 +138,7 @@ namespace Cyralor.Framework
 				}
 				Response.End();
 			}
-			catch
+			catch (System.Threading.ThreadAbortException)
 			{
 			}
 		}

@@ -59,6 +59,16 @@ namespace Cyralor.Framework.Tests
 			string nl = Environment.NewLine;
 			Assert.Equal("\"Name\",\"Note\"" + nl + "\"Ann\",\"say \"\"hi\"\"\"" + nl, output.ToString());
 		}
+
+		[Fact]
+		public void DataSetToWebCSVFile_reports_an_empty_data_set_to_the_caller()
+		{
+			WebHost.Init();
+			HttpContext.Current = new HttpContext(new HttpRequest("export.aspx", "http://localhost/export.aspx", ""), new HttpResponse(new StringWriter()));
+
+			Exception error = Assert.Throws<Exception>(() => DataSetTextFile.DataSetToWebCSVFile(new DataSet(), "people.csv", true));
+			Assert.Equal("DataSet is empty", error.Message);
+		}
 	}
 
 	public class WebFormUtilsTests
