@@ -212,9 +212,9 @@ Public Class Template
         Generator.WriteLine("				foreach(string k in this.Page.Request.Params)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					// Get the result of the delete checkbox:")
-        ' IndexOf rather than equality lets the key match when ASP.NET prefixes the posted name
-        ' with naming-container IDs. The loop returns on the first matching key.
-        Generator.WriteLine("					if(k.IndexOf(""FileSaver_chkDelete-"" + this.ID) >= 0)")
+        ' The posted key is the checkbox's UniqueID: the naming-container prefix of this control's
+        ' UniqueID followed by the checkbox's ID. The loop returns on the first matching key.
+        Generator.WriteLine("					if(k == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + ""FileSaver_chkDelete-"" + this.ID)")
         Generator.WriteLine("					{")
         Generator.WriteLine("						if(this.Page.Request[k] != null)")
         Generator.WriteLine("						{")
@@ -250,7 +250,7 @@ Public Class Template
         Generator.WriteLine("				foreach(string k in this.Page.Request.Files)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					// Get the result of the delete checkbox:")
-        Generator.WriteLine("					if(k.IndexOf(""FileSaver_fleinput-"" + this.ID) >= 0)")
+        Generator.WriteLine("					if(k == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + ""FileSaver_fleinput-"" + this.ID)")
         Generator.WriteLine("					{")
         ' A file input left empty still posts an entry with zero length, so ContentLength > 0 is
         ' what marks a real upload. Unlike UploadedFile, this loop checks every matching key and
@@ -276,7 +276,7 @@ Public Class Template
         Generator.WriteLine("				foreach(string k in this.Page.Request.Files.AllKeys)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					// Get the result of the delete checkbox:")
-        Generator.WriteLine("					if(k.IndexOf(""FileSaver_fleinput-"" + this.ID) >= 0)")
+        Generator.WriteLine("					if(k == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + ""FileSaver_fleinput-"" + this.ID)")
         Generator.WriteLine("					{")
         ' The first matching key decides. An empty entry there returns null without looking at
         ' later keys.
@@ -507,14 +507,14 @@ Public Class Template
         Generator.WriteLine("			foreach(string k in this.Page.Request.Params)")
         Generator.WriteLine("			{")
         Generator.WriteLine("				// Get the result of the delete checkbox:")
-        Generator.WriteLine("				if(k.IndexOf(""FileSaver_chkDelete-"" + this.ID) >= 0)")
+        Generator.WriteLine("				if(k == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + ""FileSaver_chkDelete-"" + this.ID)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					if(this.Page.Request[k] != null)")
         Generator.WriteLine("					{")
         Generator.WriteLine("						strDelete = this.Page.Request[k].ToString();")
         Generator.WriteLine("					}")
         Generator.WriteLine("				}")
-        Generator.WriteLine("				else if(k.IndexOf(""FileSaver_txtHFile-"" + this.ID) >= 0)")
+        Generator.WriteLine("				else if(k == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + ""FileSaver_txtHFile-"" + this.ID)")
         Generator.WriteLine("				{")
         Generator.WriteLine("					if(this.Page.Request[k] != null)")
         Generator.WriteLine("					{")

@@ -150,7 +150,7 @@ namespace Cyralor.Framework.Web
 			{
 					foreach (string s in this.Page.Request.Params) 
 					{
-						if (s.IndexOf("FileSaver_chkDelete-" + this.ID) >=0)
+						if (s == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + "FileSaver_chkDelete-" + this.ID)
 						{
 							if (this.Page.Request[s] != null)
 							{
@@ -173,7 +173,7 @@ namespace Cyralor.Framework.Web
 				bool blnReturn=false;
 					foreach (string s in this.Page.Request.Files) 
 					{
-						if (s.IndexOf("FileSaver_fleinput-" + this.ID) >=0)
+						if (s == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + "FileSaver_fleinput-" + this.ID)
 						{
 							if (this.Page.Request.Files[s] != null && this.Page.Request.Files[s].ContentLength > 0)
 							{
@@ -194,7 +194,7 @@ namespace Cyralor.Framework.Web
 			{
 					foreach (string upload in this.Page.Request.Files.AllKeys) 
 					{
-						if (upload.IndexOf("FileSaver_fleinput-" + this.ID) >=0)
+						if (upload == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + "FileSaver_fleinput-" + this.ID)
 							return (this.Page.Request.Files[upload]!=null && this.Page.Request.Files[upload].ContentLength > 0 ? this.Page.Request.Files[upload] : null );
 					}
 				return null;
@@ -301,14 +301,14 @@ namespace Cyralor.Framework.Web
 			string strHiddenFile="";
 			foreach (string s in this.Page.Request.Params) 
 			{
-				if (s.IndexOf("FileSaver_chkDelete-" + this.ID) >=0)
+				if (s == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + "FileSaver_chkDelete-" + this.ID)
 				{
 					if (this.Page.Request[s] != null)
 					{
 						strDelete = this.Page.Request[s];
 					}
 				}
-				else if  (s.IndexOf("FileSaver_txtHFile-" + this.ID) >=0)
+				else if  (s == this.UniqueID.Remove(this.UniqueID.Length - this.ID.Length) + "FileSaver_txtHFile-" + this.ID)
 				{
 					if (this.Page.Request[s] != null)
 						strHiddenFile = this.Page.Request[s];

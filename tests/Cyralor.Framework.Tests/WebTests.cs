@@ -336,5 +336,24 @@ namespace Cyralor.Framework.Tests
 			Assert.Equal("", result);
 			Assert.False(File.Exists(Path.Combine(folder, "old.txt")));
 		}
+
+		[Fact]
+		public void ProcessFile_leaves_the_upload_of_a_control_whose_id_starts_with_the_same_text()
+		{
+			FileSaver saver = NewSaver();
+			FileSaver other = NewSaver();
+			other.ID = "photo2";
+			PlaceHolder both = new PlaceHolder();
+			both.Controls.Add(saver);
+			both.Controls.Add(other);
+			string result = null;
+			HostPage page = new HostPage(both, delegate { result = saver.ProcessFile(); });
+
+			WebHost.Post(page, new string[0], "FileSaver_fleinput-photo2", "b.txt", "other");
+
+			Assert.Null(page.Error);
+			Assert.Equal("", result);
+			Assert.Empty(Directory.GetFiles(folder));
+		}
 	}
 }
