@@ -447,9 +447,14 @@ namespace PelnoBex.BaseServices.UserControls
 			if (m_CurrentViewMode == ViewMode.TableView)	
 			{
 
-				// Only the descendants of the first top-level node are searched, and at least one
-				// top-level node is required.
-				if(!FindCheckedTable(trvAllTables.Nodes[0]))
+				// The descendants of every top-level node are searched; an empty tree has no table.
+				bool blnFindCheckedTable = false;
+				foreach (TreeNode connNode in trvAllTables.Nodes)
+				{
+					blnFindCheckedTable |= FindCheckedTable(connNode);
+				}
+
+				if(!blnFindCheckedTable)
 				{
 					MessageBox.Show("Select at least one table.", "Cat Wizard");
 					return false;

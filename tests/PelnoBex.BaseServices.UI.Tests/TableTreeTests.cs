@@ -17,8 +17,8 @@ namespace PelnoBex.BaseServices.UI.Tests
 	public class TableTreeTests : System.IDisposable
 	{
 		/// <summary>
-		/// An orchestrator whose schema tree is one connection with three tables; it counts the
-		/// tree loads.
+		/// An orchestrator whose schema tree is one connection with three tables and a second
+		/// connection with one; it counts the tree loads.
 		/// </summary>
 		private class SchemaOrchestrator : BaseOrchestrator
 		{
@@ -31,6 +31,9 @@ namespace PelnoBex.BaseServices.UI.Tests
 				conn.Nodes.Add(new ADOTableTreeNode("Shop", "dbo", "OrderLines", "TABLE", true));
 				conn.Nodes.Add(new ADOTableTreeNode("Shop", "dbo", "Customers", "TABLE", true));
 				tvwTables.Nodes.Add(conn);
+				TreeNode store = new TreeNode("Store");
+				store.Nodes.Add(new ADOTableTreeNode("Store", "dbo", "Stock", "TABLE", true));
+				tvwTables.Nodes.Add(store);
 			}
 		}
 
@@ -113,6 +116,34 @@ namespace PelnoBex.BaseServices.UI.Tests
 			Assert.Equal(2, tables.Count);
 			Assert.Equal("Orders", tables[0].Text);
 			Assert.Equal("OrderLines", tables[1].Text);
+		}
+
+		[Fact]
+		public void NextTakesTablesCheckedOnlyUnderTheSecondConnection()
+		{
+			m_Tree.WizardPageEnter();
+			Shown.Nodes[0].Checked = false;
+
+			// A refusal shows a message box; it is recorded and closed so that the click returns.
+			bool refused = false;
+			Timer timer = new Timer();
+			timer.Interval = 200;
+			timer.Tick += delegate
+			{
+				foreach (Form form in Application.OpenForms)
+				{
+					if (form.Text != "Cat Wizard") continue;
+					refused = true;
+					form.Close();
+					return;
+				}
+			};
+			timer.Start();
+			m_Tree.OnNextClick();
+			timer.Dispose();
+
+			Assert.False(refused);
+			Assert.True(m_Tree.Controls["pgbReadSchema"].Visible);
 		}
 	}
 }
