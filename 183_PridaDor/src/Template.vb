@@ -643,10 +643,8 @@ Public Class Template
         Generator.WriteLine("				}")
         Generator.WriteLine("				")
         Generator.WriteLine("				//Display it in the text box:")
-        ' m_strCurrentFile takes the client's name without the fsvid prefix, while the return
-        ' value is the name on disk with the prefix. Callers have to store the returned name to
-        ' link to or delete the file later.
-        Generator.WriteLine("				m_strCurrentFile = strFile;")
+        ' m_strCurrentFile takes the name on disk, with any fsvid prefix, as the return value does.
+        Generator.WriteLine("				m_strCurrentFile = strSaveFileName;")
         Generator.WriteLine("				return strSaveFileName;")
         Generator.WriteLine("			}")
         Generator.WriteLine("			else")
