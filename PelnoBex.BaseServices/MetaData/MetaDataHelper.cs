@@ -119,9 +119,9 @@ namespace PelnoBex.BaseServices.MetaData
 			//since dont have duplicated Label, do insert
             try
 			{
-				// MAX over an empty set gives NULL. This call therefore expects at least one
-				// CATMENU row to exist already for the project. Its value goes into ENTITYID,
-				// while LISTSEQ is computed separately in the SQL batch below.
+				// MAX over an empty set gives NULL, so the first CATMENU row of the project gets 1.
+				// Its value goes into ENTITYID, while LISTSEQ is computed separately in the SQL
+				// batch below.
 				int MenuSeq = GetNextMenuSeq(ConnectionString, ProjectName); //get next available sequence for the project
                 StringBuilder sqlOut = new StringBuilder();
                 // LISTSEQ is the next position among siblings, computed in the same batch as the
@@ -216,9 +216,9 @@ namespace PelnoBex.BaseServices.MetaData
             {
                 StringBuilder sqlOut = new StringBuilder();
                 sqlOut.Append("SELECT MAX(CAST(LISTSEQ AS int)) + 1 FROM CATMENU WHERE PROJECTNAME = " + SqlString(ProjectName));
-                // The unboxing cast needs a non-null Int32. This is why at least one row must
-                // exist for the project.
-                NextMenuSeq = (int)(OleDbHelper.ExecuteScalar(ConnectionString, CommandType.Text, sqlOut.ToString()));
+                // MAX over no rows gives NULL; the project's first row then starts at 1.
+                object MaxMenuSeq = OleDbHelper.ExecuteScalar(ConnectionString, CommandType.Text, sqlOut.ToString());
+                NextMenuSeq = (MaxMenuSeq == DBNull.Value) ? 1 : (int)MaxMenuSeq;
             }
             catch (Exception exInner)
             {
