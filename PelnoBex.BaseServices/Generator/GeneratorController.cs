@@ -83,10 +83,9 @@ namespace PelnoBex.BaseServices.Generator
 			{
 				// Variable-replaced the loaded XML
 				XmlDocument oXmlDoc = XMLXSDWrapper.LoadXMLDOM(strXMLControlFilePath);
-				// Placeholders are replaced in the raw markup text, before any node is read. A
-				// substituted value is parsed as XML when InnerXml is reassigned, so a value
-				// holding markup characters changes the document's structure, or makes this line
-				// throw.
+				// Placeholders are replaced in the raw markup text, before any node is read. Each
+				// substituted value is escaped, so it reads back as plain text when InnerXml is
+				// reassigned.
 				oXmlDoc.InnerXml = ProcessVarWrapUtil(oXmlDoc.InnerXml);
 
 				ProcessXMLNode(oXmlDoc.DocumentElement);
@@ -646,7 +645,7 @@ namespace PelnoBex.BaseServices.Generator
 				// name and end tag. An unknown name gets whatever FindCustomParam returns for it.
 				strNewLoadedXMLDoc = strNewLoadedXMLDoc.Replace(
 					Keyword.XMLFileLayout.bVarWrap_Node_Start_Tag + Keyword.XMLFileLayout.bVarWrap_Node_Value + Keyword.XMLFileLayout.bVarWrap_Node_End_Tag + strParamName + Keyword.XMLFileLayout.bVarWrap_Node_End_Tag,
-					strVariableValue);
+					System.Security.SecurityElement.Escape(strVariableValue));
 
 				strParamName = GetVarWrapName(strNewLoadedXMLDoc, Keyword.XMLFileLayout.bVarWrap_Node_Value);
 			}
