@@ -2014,12 +2014,12 @@ namespace PelnoBex.BaseServices.Generator
                 // Set it to run in process -- microsoft lied just setting it to low wont work properly.
                 // the cy dimension error will be invoked otherwise because of the way wizard discovery
                 // registers assemblies temporarily.
-                approotDirEntry.Invoke("AppCreate", new Object[] { false });  // Admin "INPROC"
+                approotDirEntry.Invoke("AppCreate", new Object[] { true });  // Admin "INPROC"
             }
             else
             {
                 // Set to its own process regardless
-                approotDirEntry.Invoke("AppCreate", new Object[] { 1 });  // Low "OUTPROC"
+                approotDirEntry.Invoke("AppCreate", new Object[] { false });  // Low "OUTPROC"
             }
         }
 
