@@ -1096,7 +1096,7 @@ namespace PelnoBex.BaseServices.UserControls
 				string strXSDPath = System.IO.Path.Combine(filePath, Common.FILENAME_CONNECTIONSTRING);
 				string strXMLPath = System.IO.Path.Combine(filePath, Common.OLEDBPROVIDERDETAIL_XML);				
 				OLE_DB_PROVIDER_LIST = new DataSet();
-				OLE_DB_PROVIDER_LIST = PelnoBex.BaseServices.Orchestration.XMLXSDWrapper.LoadDataSetFromXML(strXMLPath, strXSDPath);
+				OLE_DB_PROVIDER_LIST = PelnoBex.BaseServices.Orchestration.XMLXSDWrapper.LoadDataSetFromXML(strXSDPath, strXMLPath);
 			}
 			catch (Exception ex)
 			{
