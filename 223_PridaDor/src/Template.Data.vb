@@ -609,7 +609,8 @@ Public Class Template
             Generator.WriteLine("		If (withChildren) Then")
             Generator.WriteLine("			Dim sqlWhere As String")
             For Each objRelationship As ADORelationship In Generator.Table.ChildRelationships
-                If TableExists(objRelationship.FKTableName, Generator.Tables) Then
+                optSelectRelationship = objRelationship.FindCustomParam("SelectRelationship")
+                If TableExists(objRelationship.FKTableName, Generator.Tables) AndAlso Generator.GetXMLElement(optSelectRelationship, "RelationshipSelect", "True") = "True" AndAlso Generator.GetXMLElement(optSelectRelationship, "RelationshipChildCollection", "True") = "True" Then
                     Generator.WriteLine("			sqlWhere = """"")
                     strWhereSeparator = " "
                     For Each objColumn As ADORelationshipColumn In objRelationship.RelationshipColumns
@@ -661,7 +662,8 @@ Public Class Template
             Generator.WriteLine("		If (withChildren) Then")
             Generator.WriteLine("			Dim sqlWhere As String")
             For Each objRelationship As ADORelationship In Generator.Table.ChildRelationships
-                If TableExists(objRelationship.FKTableName, Generator.Tables) Then
+                optSelectRelationship = objRelationship.FindCustomParam("SelectRelationship")
+                If TableExists(objRelationship.FKTableName, Generator.Tables) AndAlso Generator.GetXMLElement(optSelectRelationship, "RelationshipSelect", "True") = "True" AndAlso Generator.GetXMLElement(optSelectRelationship, "RelationshipChildCollection", "True") = "True" Then
                     Generator.WriteLine("			sqlWhere = """"")
                     strWhereSeparator = " "
                     For Each objColumn As ADORelationshipColumn In objRelationship.RelationshipColumns
