@@ -259,9 +259,9 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & "/// <param name=""e""></param>")
         Generator.WriteLine(vbTab & vbTab & "private void CheckedChanged(object sender, EventArgs e)")
         Generator.WriteLine(vbTab & vbTab & "{")
-        ' The hosting page must subscribe to GridPageSizeChanged. With no subscriber the event
-        ' field is null, and this generated call throws.
-        Generator.WriteLine(vbTab & vbTab & vbTab & "this.GridPageSizeChanged(this, e);")
+        ' A hosting page need not subscribe to GridPageSizeChanged. With no subscriber the event
+        ' field is null, so the generated call is made only when it is set.
+        Generator.WriteLine(vbTab & vbTab & vbTab & "if (this.GridPageSizeChanged != null) this.GridPageSizeChanged(this, e);")
         Generator.WriteLine(vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & "#endregion" & vbTab & vbTab)
         Generator.WriteLine(vbTab & "}")
