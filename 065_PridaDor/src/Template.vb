@@ -1078,8 +1078,8 @@ Public Class Template
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "}")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "// Handle inherited Attributes")
-		' This step tests only that InheritFrom is set and the checkbox is checked.
-		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (txtInheritFrom.Text.Length != 0)")
+		' As in LoadGrid, the checkbox means "inherit" only on a row showing the single-line box.
+		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (txtInheritFrom.Text.Length != 0 && txtAttributeValue.Visible)")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "if (chkAttributeValue.Checked)")
 		Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "{")
