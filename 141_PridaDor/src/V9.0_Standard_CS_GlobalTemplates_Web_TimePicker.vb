@@ -309,12 +309,12 @@ Public Class Template
         Generator.WriteLine(vbTab & vbTab & vbTab & "try")
         Generator.WriteLine(vbTab & vbTab & vbTab & "{")
         ' A minute that is already a multiple of the interval is used as is. Any other minute
-        ' is rounded to the nearest multiple. With 15, minutes 53 to 59 round to 60, which has
-        ' no list entry, so the lookup fails and the catch leaves nothing selected.
+        ' is rounded to the nearest multiple, but no higher than the last list entry (the
+        ' largest multiple under 60). With 15, minutes 53 to 59 select 45.
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "if (value % mTimeInterval != 0)")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "{")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "// round value to nearest interval")
-        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "MinuteValue = MRound(value,mTimeInterval);")
+        Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & vbTab & "MinuteValue = Math.Min(MRound(value,mTimeInterval), 59 - 59 % mTimeInterval);")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "}")
         Generator.WriteLine(vbTab & vbTab & vbTab & vbTab & "SelectComboValue(ddl, MinuteValue.ToString().PadLeft(2,'0'));")
         Generator.WriteLine(vbTab & vbTab & vbTab & "}")
