@@ -400,9 +400,9 @@ Public Class Template
         Dim bHasUpdatableFields As Boolean = False
         Dim objColumn As ADOColumn
 
-        ' A table whose lower-cased name contains this text is always reported as having no
+        ' A table whose lower-cased name is exactly this text is always reported as having no
         ' updatable fields, so no procedures are generated for it.
-        If objTable.TableName.ToLower().IndexOf("brarolin") <> - 1 Then
+        If objTable.TableName.ToLower() = "brarolin" Then
             Return bHasUpdatableFields
         End If
 
