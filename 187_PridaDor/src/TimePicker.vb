@@ -191,9 +191,8 @@ Public Class Template
 		Generator.WriteLine("     Dim MinuteValue As Double = value ")
 		Generator.WriteLine("     Try ")
 		Generator.WriteLine("       If Not (value Mod mTimeInterval = 0) Then ")
-		' Values that round up to 60 have no list item, so the lookup fails and no minute is
-		' selected.
-		Generator.WriteLine("         MinuteValue = MRound(value, mTimeInterval) ")
+		' Values are rounded no higher than the last list item (the largest multiple under 60).
+		Generator.WriteLine("         MinuteValue = Math.Min(MRound(value, mTimeInterval), 59 - 59 Mod mTimeInterval) ")
 		Generator.WriteLine("       End If ")
 		Generator.WriteLine("       SelectComboValue(ddl, MinuteValue.ToString.PadLeft(2, ""0""C)) ")
 		Generator.WriteLine("     Catch ex As Exception ")
