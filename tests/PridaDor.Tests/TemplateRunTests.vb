@@ -142,9 +142,13 @@ Public Class TemplateRunTests
     <InlineData("PridaDor042", "PageLanguage=VB;PageSuffix=vb", "", "this.")>
     <InlineData("PridaDor056", "ADONETDatabaseClient=SqlServerCe", "Imports System.Data.SqlServerCe", "")>
     <InlineData("PridaDor061", "Namespace=Acme.Orders", "Public Sub New(ByVal message As String, ByVal inner As System.Exception)", "")>
+    <InlineData("PridaDor065", "NameSpace=Acme.Orders", "", "txtInheritFrom.Text.Length != 0)")>
     <InlineData("PridaDor084", "NameSpace=Acme.Orders", "CatResourceTypeEntity objCATR = CatResourceTypeData.Load(DbConnectionName, KeyResourceTypeID);", "")>
     <InlineData("PridaDor099", "FrameworkConfiguration=False;ConfigBlockRegistryNode=Software\Acme;ConfigBlockRegistryRoot=HKEY_CURRENT_USER", "", "ConfigurationManager.Initialize();")>
+    <InlineData("PridaDor115", "Namespace=Acme.Orders", "if (this.GridPageSizeChanged != null) this.GridPageSizeChanged(this, e);", "")>
+    <InlineData("PridaDor141", "NameSpace=Acme.Orders", "MinuteValue = Math.Min(MRound(value,mTimeInterval), 59 - 59 % mTimeInterval);", "")>
     <InlineData("PridaDor162", "PageLanguage=VB;PageSuffix=vb", "", "(bool)")>
+    <InlineData("PridaDor187", "NameSpace=Acme.Orders", "MinuteValue = Math.Min(MRound(value, mTimeInterval), 59 - 59 Mod mTimeInterval)", "")>
     <InlineData("PridaDor195", "Namespace=Acme.Orders", "NodeIndex.Value = Request(""NI"")", "")>
     <InlineData("PridaDor201", "SystemDescription=Order entry", "<assembly: AssemblyTitle(""Order entry"")>", "")>
     <InlineData("PridaDor220", "ADONETDatabaseClient=SqlClient", "Dim lngSecurityTimeout As Long = Session.Timeout", "Context.User.Identity.Name")>
