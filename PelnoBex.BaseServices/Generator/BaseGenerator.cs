@@ -1500,7 +1500,7 @@ namespace PelnoBex.BaseServices.Generator
                 if (strProjectPath.IndexOf(Constants.BACKWARD_SLASH) == 0)
                 {
                     // relative path
-                    ReferenceProjectPath = System.IO.Path.Combine(rootProjectPath, strProjectPath);
+                    ReferenceProjectPath = System.IO.Path.Combine(rootProjectPath, strProjectPath.Substring(1));
                 }
 
                 // Get the Full Path Information
