@@ -589,7 +589,7 @@ Public Class Template
             For Each relationshipcolumn As ADORelationshipColumn In relationship.RelationshipColumns
               Generator.Write("								strWhere += """)
               Generator.Write(separator)
-              Generator.Write(relationshipcolumn.PascalCaseFKColumnName)
+              Generator.Write("[" & relationshipcolumn.FKColumnName & "]")
               Generator.Write(" = ")
               Generator.Write(apostrophe)
               Generator.Write(""" + StringHandling.EncodeSql(txtOriginalValue")

@@ -132,7 +132,7 @@ Public Class Template
         Generator.WriteLine("       If Not (whereClause.Length = 0) Then ")
         Generator.WriteLine("         strSql += "" WHERE "" + whereClause ")
         Generator.WriteLine("       End If ")
-        Generator.WriteLine("       Dim dr As OleDbDataReader ")
+        Generator.WriteLine("       Dim dr As " & DbPrefix & "DataReader ")
         Generator.WriteLine("       Dim arr As ArrayList = New ArrayList ")
         Generator.Write("       dr = ")
         Generator.Write(DbPrefix)
@@ -586,7 +586,7 @@ Public Class Template
                 End If
             End If
         Next
-        Generator.Write("   Public Shared Function Extract(ByVal connectionString As String, ByVal dr As OleDbDataReader, ByVal withChildren As Boolean) As ")
+        Generator.Write("   Public Shared Function Extract(ByVal connectionString As String, ByVal dr As " & DbPrefix & "DataReader, ByVal withChildren As Boolean) As ")
         Generator.Write(Generator.Table.PascalCaseName)
         Generator.WriteLine("Entity ")
         Generator.Write("     Dim obj As ")
@@ -617,7 +617,7 @@ Public Class Template
                         pos = Generator.PascalCaseName(objColumn.PascalCasePKColumnName)
                         Generator.Write("			sqlWhere += """)
                         Generator.Write(strWhereSeparator)
-                        Generator.Write(objColumn.PascalCaseFKColumnName)
+                        Generator.Write("[" & objColumn.FKColumnName & "]")
                         Generator.Write(" = '"" + StringHandling.EncodeSql(obj.")
                         Generator.Write(pos)
                         Generator.WriteLine(".ToString()) + ""'""")
@@ -670,7 +670,7 @@ Public Class Template
                         pos = Generator.PascalCaseName(objColumn.PascalCasePKColumnName)
                         Generator.Write("			sqlWhere += """)
                         Generator.Write(strWhereSeparator)
-                        Generator.Write(objColumn.PascalCaseFKColumnName)
+                        Generator.Write("[" & objColumn.FKColumnName & "]")
                         Generator.Write(" = '"" + StringHandling.EncodeSql(obj.")
                         Generator.Write(pos)
                         Generator.WriteLine(".ToString()) + ""'""")
