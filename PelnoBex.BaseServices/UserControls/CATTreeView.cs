@@ -461,8 +461,8 @@ namespace PelnoBex.BaseServices.UserControls
 				}
 
 				// The schema is read in the same click. Returning false keeps the wizard on this
-				// page to show the progress; the next click takes the SchemaReadView branch and
-				// moves on.
+				// page to show the progress; after a successful read the next click takes the
+				// SchemaReadView branch and moves on.
 				if(this.m_AllowReadSchema)
 				{
 					ChangeViewMode(ViewMode.SchemaReadView);
@@ -1103,6 +1103,9 @@ namespace PelnoBex.BaseServices.UserControls
 			catch (Exception HandlerException)
 			{
                 ExceptionLogger.PublishCATException(HandlerException);
+				// A failed read leaves the page in table view, so the next click reads again.
+				MessageBox.Show(HandlerException.Message, "Cat Wizard");
+				ChangeViewMode(ViewMode.TableView);
 			}
 		}
 
