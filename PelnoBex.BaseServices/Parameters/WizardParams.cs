@@ -769,7 +769,7 @@ namespace PelnoBex.BaseServices.Parameters
 
 				if (ParamKey.IndexOf(PelnoBex.BaseServices.Constants.XPROP_APPLICATION_COMMAND_LINE) != -1)
 				{
-					System.Windows.Forms.MessageBox.Show(ParamKey);
+					PelnoBex.BaseServices.ExceptionHandler.ExceptionLogger.PublishDebugMessage(ParamKey);
 				}
 
 				if (ParamKey.ToUpper() == PelnoBex.BaseServices.Constants.TAG_XPROPS)

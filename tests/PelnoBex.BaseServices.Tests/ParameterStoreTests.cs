@@ -105,6 +105,31 @@ namespace PelnoBex.BaseServices.Tests
 			Assert.Equal("Shop", ParamCache.GlobalWizardParams.FindCustomParam("ProjectName"));
 		}
 
+		// A key naming the command line opened a modal dialog that stopped silent runs.
+		[Fact]
+		public void CommandLineParameterIsStoredWithoutADialog()
+		{
+			// A dialog, if one opens, is recorded and closed so that the call returns.
+			bool dialog = false;
+			System.Windows.Forms.Timer timer = new System.Windows.Forms.Timer();
+			timer.Interval = 200;
+			timer.Tick += delegate
+			{
+				foreach (System.Windows.Forms.Form form in System.Windows.Forms.Application.OpenForms)
+				{
+					dialog = true;
+					form.Close();
+					return;
+				}
+			};
+			timer.Start();
+			ParamCache.GlobalWizardParams.AddCustomParam("ApplicationCommandLine", "devenv /command");
+			timer.Dispose();
+
+			Assert.False(dialog);
+			Assert.Equal("devenv /command", ParamCache.GlobalWizardParams.FindCustomParam("ApplicationCommandLine"));
+		}
+
 		// Writes a parameter list as the older SOAP repository files hold it.
 		private static string WriteSoapFile(SortedList Params)
 		{
