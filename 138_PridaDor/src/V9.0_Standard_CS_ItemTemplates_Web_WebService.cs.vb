@@ -60,10 +60,10 @@ Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerA
     Generator.WriteLine("		{")
     Generator.WriteLine("		}")
 
+    Generator.WriteLine("")
+    Generator.WriteLine("		#region Load Methods")
     If Generator.ParametersBooleanWithDefault("GetMethodAvailable", True) Then
 
-        Generator.WriteLine("")
-        Generator.WriteLine("		#region Load Methods")
         Generator.WriteLine("")
         Generator.WriteLine("		/// <summary>")
         Generator.Write("		/// Loads a single record from the ")
@@ -222,9 +222,9 @@ Public Sub GenerateCode(ByRef Generator As PelnoBex.SchemaHandler.SchemaHandlerA
         End If
 
         Generator.WriteLine("		}")
-        Generator.WriteLine("		#endregion Load Methods")
 
     End If
+    Generator.WriteLine("		#endregion Load Methods")
 
     If Generator.ParametersBooleanWithDefault("AddMethodAvailable", True) Then
 
